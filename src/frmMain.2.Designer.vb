@@ -1,0 +1,54 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolStripContainer1 As ToolStripContainer
+    Friend WithEvents StatMain As StatusStrip
+    Friend WithEvents SpltMain As clsExtendedSplitContainer
+    Friend WithEvents tstMainToolbar As ASToolStrip
+    Friend WithEvents LblAllIndividuals As Label
+    Friend WithEvents lstAllIndividuals As ListBox
+    Friend WithEvents Label2 As Label
+    Friend WithEvents FileToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents OpenToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SaveToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ExitToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents LabStatusMain As ToolStripStatusLabel
+    Friend WithEvents ProgStatusMain As ToolStripProgressBar
+    Friend WithEvents txtFindName As clsExtendedTextBox
+    Friend WithEvents txtFindID As clsExtendedTextBox
+    Friend WithEvents lblFindID As Label
+    Friend WithEvents LabIndBirthTitle As Label
+    Friend WithEvents labIndNameTitleFont As Label
+    Friend WithEvents labIndBirthDate As Label
+    Friend WithEvents LabIndDeathTitle As Label
+    Friend WithEvents LabIndDeathDate As Label
+    Friend WithEvents PanSpouses As Panel
+    Friend WithEvents lstSpouses As ListBox
+    Friend WithEvents Label6 As Label
+    Friend WithEvents PanSiblings As Panel
+    Friend WithEvents LstSiblings As ListBox
+    Friend WithEvents Label8 As Label
+    Friend WithEvents PanChildren As Panel
+    Friend WithEvents lstChildren As ListBox
+    Friend WithEvents Label7 As Label
+    Friend WithEvents PanCensusBMD As Panel
+    Friend WithEvents lstCensusBMDHistory As ListBox
+    Friend WithEvents LabCensusBMDPanel As Label
+    Friend WithEvents aToolTip As ToolTip
+    Friend WithEvents LnkAddChild As LinkLabel
+    Friend WithEvents LnkAddSpouse As LinkLabel
+    Friend WithEvents PanCensusDate As Panel
+    Friend WithEvents txtcensusdate As clsExtendedTextBox
+    Friend WithEvents Label12 As Label
+    Friend WithEvents Label11 As Label
+    Friend WithEvents Label10 As Label
+    Friend WithEvents ErrEntryDate As ErrorProvider
+    Friend WithEvents CmdSelectIndividual As clsExtendedButton
+    Friend WithEvents ChkFocusIndividual As CheckBox
+    Friend WithEvents ContextMenuGrdCensus As ContextMenuStrip
+    Friend WithEvents ContextMenuGrdCensusDeleteRow As ToolStripMenuItem
+    Friend WithEvents SpltSourceTextNote As clsExtendedSplitContainer
+    Friend WithEvents txtSourceText As clsExtendedTextBox
+    Friend WithEvents txtSourceNote As clsExtendedTextBox
+End Class

@@ -1,0 +1,54 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lnkText As LinkLabel
+    Friend WithEvents lnknote As LinkLabel
+    Friend WithEvents PanSource As Panel
+    Friend WithEvents LabSourceLabel As Label
+    Friend WithEvents LabTitleLabel As Label
+    Friend WithEvents LabSourceIDLabel As Label
+    Friend WithEvents TxtTitle As clsExtendedTextBox
+    Friend WithEvents LabSourceID As Label
+    Friend WithEvents lnkAddSibling As LinkLabel
+    Friend WithEvents EditToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As ToolStripSeparator
+    Friend WithEvents NewUnrelatedIndividualToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PanImages As Panel
+    Friend WithEvents LabImageCount As Label
+    Friend WithEvents PicImage2 As PictureBox
+    Friend WithEvents LnkImages As LinkLabel
+    Friend WithEvents Label17 As Label
+    Friend WithEvents ToolStripMenuItem2 As ToolStripMenuItem
+    Friend WithEvents menEdit As ToolStripMenuItem
+    Friend WithEvents MenTools As ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents MenOpenFile As ToolStripMenuItem
+    Friend WithEvents menSave As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As ToolStripSeparator
+    Friend WithEvents ExitToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents tsbOpenFile As ToolStripButton
+    Friend WithEvents tsbSaveFile As ToolStripButton
+    Friend WithEvents SpltIndividuals As clsExtendedSplitContainer
+    Friend WithEvents PanParents As Panel
+    Friend WithEvents LnkAddParent As LinkLabel
+    Friend WithEvents lstParents As ListBox
+    Friend WithEvents Label5 As Label
+    Friend WithEvents dlgOpenFile As OpenFileDialog
+    Friend WithEvents ToolStripProgressBar1 As ToolStripProgressBar
+    Friend WithEvents menDefaultFile As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents menCloseFile As ToolStripMenuItem
+    Friend WithEvents menRecentFiles1 As ToolStripMenuItem
+    Friend WithEvents menRecentFiles2 As ToolStripMenuItem
+    Friend WithEvents menRecentFiles3 As ToolStripMenuItem
+    Friend WithEvents menRecentFiles4 As ToolStripMenuItem
+    Friend WithEvents menRecentFilesTop As ToolStripMenuItem
+    Friend WithEvents menRecentProjectsTop As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As ToolStripSeparator
+    Friend WithEvents MenOpenProject As ToolStripMenuItem
+    Friend WithEvents menRecentProjects1 As ToolStripMenuItem
+    Friend WithEvents menRecentProjects2 As ToolStripMenuItem
+    Friend WithEvents menRecentProjects3 As ToolStripMenuItem
+    Friend WithEvents menRecentProjects4 As ToolStripMenuItem
+    Friend WithEvents ViewLogFilesToolStripMenuItem As ToolStripMenuItem
+End Class

@@ -1,0 +1,57 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MenHelpSearch As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As ToolStripSeparator
+    Friend WithEvents PicImage1 As PictureBox
+    Friend WithEvents menSepEdit2 As ToolStripSeparator
+    Friend WithEvents menAddCurrentIndividualToTheEntry As ToolStripMenuItem
+    Friend WithEvents menSepEdit3 As ToolStripSeparator
+    Friend WithEvents menAutoText As ToolStripMenuItem
+    Friend WithEvents menAddViewImages As ToolStripMenuItem
+    Friend WithEvents menDelete As ToolStripMenuItem
+    Friend WithEvents SplitIndividual As clsExtendedSplitContainer
+    Friend WithEvents ToolStripSeparator8 As ToolStripSeparator
+    Friend WithEvents menSupportForum As ToolStripMenuItem
+    Friend WithEvents menSupportEmail As ToolStripMenuItem
+    Friend WithEvents menWelcome As ToolStripMenuItem
+    Friend WithEvents tsbCensusGridSep As ToolStripSeparator
+    Friend WithEvents tsbCensusGridDelete As ToolStripButton
+    Friend WithEvents tsbCensusGridMoveUp As ToolStripButton
+    Friend WithEvents tsbCensusGridMoveDown As ToolStripButton
+    Friend WithEvents menCensusGridMoveUp As ToolStripMenuItem
+    Friend WithEvents menCensusGridMoveDown As ToolStripMenuItem
+    Friend WithEvents MenuStripTop As ASMenuStrip
+    Friend WithEvents PanCensusMain As Panel
+    Friend WithEvents PanEditMain As Panel
+    Friend WithEvents menAddImagesToExistingSource As ToolStripMenuItem
+    Friend WithEvents PanEditSource As Panel
+    Friend WithEvents Label4 As Label
+    Friend WithEvents Label1 As Label
+    Friend WithEvents PanEditFactsList As Panel
+    Friend WithEvents lvwEditCitations As ListView
+    Friend WithEvents ColType As ColumnHeader
+    Friend WithEvents ColIndividual As ColumnHeader
+    Friend WithEvents ColFact As ColumnHeader
+    Friend WithEvents ColDate As ColumnHeader
+    Friend WithEvents ColPlace As ColumnHeader
+    Friend WithEvents ColWhereInSource As ColumnHeader
+    Friend WithEvents ColInfo As ColumnHeader
+    Friend WithEvents PanEditFilter As Panel
+    Friend WithEvents Label13 As Label
+    Friend WithEvents Label14 As Label
+    Friend WithEvents Label18 As Label
+    Friend WithEvents Label19 As Label
+    Friend WithEvents chkEditSourceNoImages As CheckBox
+    Friend WithEvents ColImageCount As ColumnHeader
+    Friend WithEvents LabEditFilter As Label
+    Friend WithEvents lnkNameChange As LinkLabel
+    Friend WithEvents tsbAddImagesToExistingSource As ToolStripButton
+    Friend WithEvents BackupExportOptionsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RestoreImportOptionsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator9 As ToolStripSeparator
+    Friend WithEvents ColAddress As ColumnHeader
+    Friend WithEvents MenSepEdit4 As ToolStripSeparator
+    Friend WithEvents MenClearResetCurrentEntry As ToolStripMenuItem
+    Friend WithEvents menDeleteNewIndividuals As ToolStripMenuItem
+End Class

@@ -1,0 +1,52 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ConIndividualDeathPlace As ASIndividualBirthPlace
+    Friend WithEvents conFatherBirthPlace As ASIndividualBirthPlace
+    Friend WithEvents ConMotherBirthPlace As ASIndividualBirthPlace
+    Friend WithEvents conSpouseMotherBirthPlace As ASIndividualBirthPlace
+    Friend WithEvents conSpouseFatherBirthPlace As ASIndividualBirthPlace
+    Friend WithEvents ConSpouseMotherAgeBirthDay As ASAgeBirthDay
+    Friend WithEvents ConSpouseFatherAgeBirthDay As ASAgeBirthDay
+    Friend WithEvents ConMotherAgeBirthDay As ASAgeBirthDay
+    Friend WithEvents conFatherAgeBirthDay As ASAgeBirthDay
+    Friend WithEvents tsbExpansionSep As ToolStripSeparator
+    Friend WithEvents tsbExpansionSwitch As ToolStripButton
+    Friend WithEvents menShowAdditionalFieldsDivider As ToolStripSeparator
+    Friend WithEvents menShowAdditionalFields As ToolStripMenuItem
+    Friend WithEvents conBirthRegistrationPerson As ASBirthRegistrationPerson
+    Friend WithEvents conMarriagePlace As ASIndividualBirthPlace
+    Friend WithEvents conMarriageDate As ASEventDate
+    Friend WithEvents menAddNewParent As ToolStripMenuItem
+    Friend WithEvents menAddNewSpouse As ToolStripMenuItem
+    Friend WithEvents menAddNewSibling As ToolStripMenuItem
+    Friend WithEvents menAddNewChild As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator7 As ToolStripSeparator
+    Friend WithEvents lnkTitleLabel As LinkLabel
+    Friend WithEvents Label9 As Label
+    Friend WithEvents rtfSource As ASRichText
+    Friend WithEvents rtfNote As ASRichText
+    Friend WithEvents menSourceTemplateEditor As ToolStripMenuItem
+    Friend WithEvents lnkSourceTemplate As LinkLabel
+    Friend WithEvents SpltFamily As clsExtendedSplitContainer
+    Friend WithEvents menFlags As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator10 As ToolStripSeparator
+    Friend WithEvents menFlagBatchAdd As ToolStripMenuItem
+    Friend WithEvents menSourceConvert As ToolStripMenuItem
+    Friend WithEvents tsbAddJustNameRow As ToolStripButton
+    Friend WithEvents menAddNewRow As ToolStripMenuItem
+    Friend WithEvents tsbCensusFillDown As ToolStripButton
+    Friend WithEvents menCensusFillDown As ToolStripMenuItem
+    Friend WithEvents menYouTube As ToolStripMenuItem
+    Friend WithEvents LabEditFilterCaption As Label
+    Friend WithEvents conTreeView As ASTreeView
+    Friend WithEvents lnkSourceTemplate2 As LinkLabel
+    Friend WithEvents tsbKeyPerson As ToolStripButton
+    Friend WithEvents menKeyPerson As ToolStripMenuItem
+    Friend WithEvents menTemplatedSource As ToolStripMenuItem
+    Friend WithEvents menSourceText As ToolStripMenuItem
+    Friend WithEvents menSourceNote As ToolStripMenuItem
+    Friend WithEvents menRepository As ToolStripMenuItem
+    Friend WithEvents menFit As ToolStripMenuItem
+    Friend WithEvents tsbMI As ToolStripButton
+End Class
