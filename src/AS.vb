@@ -510,74 +510,74 @@ Partial Public Class frmMain
                 Case 1
                     With ConIndividualNameID
                         NewIndividual = False
-                        If .ID > -1 And .OriginalValue <> "" Then
+                        If .IndividualID > -1 And .OriginalValue <> "" Then
                             For Each record In NewRecordsToAdd
                                 If record.RecordType = strucNewRecordsToAdd.EnumRecordType.RecIndividual AndAlso
                                    record.OriginalValue = .OriginalValue Then
-                                    .ID = record.NewValue
+                                    .IndividualID = record.NewValue
                                     NewIndividual = True
                                     Exit For
                                 End If
                             Next
-                        ElseIf .ID > -1 Then
+                        ElseIf .IndividualID > -1 Then
                             ' Check whether ID still present in file
-                            If GL.FindNodeByID(.ID, clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then NewIndividual = True
+                            If GL.FindNodeByID(.IndividualID, clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then NewIndividual = True
                         End If
-                        If .ID > -1 And Not NewIndividual Then .ResetValue(True)
+                        If .IndividualID > -1 And Not NewIndividual Then .ResetValue(True)
                     End With
                 Case 2
                     With ConFatherNameID
                         NewIndividual = False
-                        If .ID > -1 And .OriginalValue <> "" Then
+                        If .IndividualID > -1 And .OriginalValue <> "" Then
                             For Each record In NewRecordsToAdd
                                 If record.RecordType = strucNewRecordsToAdd.EnumRecordType.RecIndividual AndAlso
                                    record.OriginalValue = .OriginalValue Then
-                                    .ID = record.NewValue
+                                    .IndividualID = record.NewValue
                                     NewIndividual = True
                                     Exit For
                                 End If
                             Next
-                        ElseIf .ID > -1 Then
+                        ElseIf .IndividualID > -1 Then
                             ' Check whether ID still present in file
-                            If GL.FindNodeByID(.ID, clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then NewIndividual = True
+                            If GL.FindNodeByID(.IndividualID, clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then NewIndividual = True
                         End If
-                        If .ID > -1 And Not NewIndividual Then .ResetValue(True)
+                        If .IndividualID > -1 And Not NewIndividual Then .ResetValue(True)
                     End With
                 Case 3
                     With ConMotherNameID
                         NewIndividual = False
-                        If .ID > -1 And .OriginalValue <> "" Then
+                        If .IndividualID > -1 And .OriginalValue <> "" Then
                             For Each record In NewRecordsToAdd
                                 If record.RecordType = strucNewRecordsToAdd.EnumRecordType.RecIndividual AndAlso
                                    record.OriginalValue = .OriginalValue Then
-                                    .ID = record.NewValue
+                                    .IndividualID = record.NewValue
                                     NewIndividual = True
                                     Exit For
                                 End If
                             Next
-                        ElseIf .ID > -1 Then
+                        ElseIf .IndividualID > -1 Then
                             ' Check whether ID still present in file
-                            If GL.FindNodeByID(.ID, clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then NewIndividual = True
+                            If GL.FindNodeByID(.IndividualID, clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then NewIndividual = True
                         End If
-                        If .ID > -1 And Not NewIndividual Then .ResetValue(True)
+                        If .IndividualID > -1 And Not NewIndividual Then .ResetValue(True)
                     End With
                 Case 4
                     With ConSpouseNameID
                         NewIndividual = False
-                        If .ID > -1 And .OriginalValue <> "" Then
+                        If .IndividualID > -1 And .OriginalValue <> "" Then
                             For Each record In NewRecordsToAdd
                                 If record.RecordType = strucNewRecordsToAdd.EnumRecordType.RecIndividual AndAlso
                                    record.OriginalValue = .OriginalValue Then
-                                    .ID = record.NewValue
+                                    .IndividualID = record.NewValue
                                     NewIndividual = True
                                     Exit For
                                 End If
                             Next
-                        ElseIf .ID > -1 Then
+                        ElseIf .IndividualID > -1 Then
                             ' Check whether ID still present in file
-                            If GL.FindNodeByID(.ID, clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then NewIndividual = True
+                            If GL.FindNodeByID(.IndividualID, clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then NewIndividual = True
                         End If
-                        If .ID > -1 And Not NewIndividual Then .ResetValue(True)
+                        If .IndividualID > -1 And Not NewIndividual Then .ResetValue(True)
                     End With
             End Select
         Next i
@@ -603,130 +603,130 @@ Partial Public Class frmMain
                 Case 1
                     With ConIndividualNameID
                         NewIndividual = False
-                        If .ID > -1 And .OriginalValue <> "" Then
+                        If .IndividualID > -1 And .OriginalValue <> "" Then
                             For Each record In NewRecordsToAdd
                                 If record.RecordType = strucNewRecordsToAdd.EnumRecordType.RecIndividual AndAlso
                                    record.OriginalValue = .OriginalValue Then
-                                    If .ID <> record.NewValue Then .ID = record.NewValue
+                                    If .IndividualID <> record.NewValue Then .IndividualID = record.NewValue
                                     NewIndividual = True
                                     Exit For
                                 End If
                             Next
-                        ElseIf .ID > -1 Then
+                        ElseIf .IndividualID > -1 Then
                             ' Check whether ID still present in file
-                            If GL.FindNodeByID(.ID, clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then
+                            If GL.FindNodeByID(.IndividualID, clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then
                                 NewIndividual = True
                                 ' IDUpdated is skipped when NameChanged is True, so a name edited
                                 ' by the user is not replaced.
                                 If Not .NameChanged Then .IDUpdated(True)
                             End If
                         End If
-                        If .ID > -1 And Not NewIndividual Then .ResetValue(True)
+                        If .IndividualID > -1 And Not NewIndividual Then .ResetValue(True)
                     End With
                 Case 2
                     With ConFatherNameID
                         NewIndividual = False
-                        If .ID > -1 And .OriginalValue <> "" Then
+                        If .IndividualID > -1 And .OriginalValue <> "" Then
                             For Each record In NewRecordsToAdd
                                 If record.RecordType = strucNewRecordsToAdd.EnumRecordType.RecIndividual AndAlso
                                    record.OriginalValue = .OriginalValue Then
-                                    .ID = record.NewValue
+                                    .IndividualID = record.NewValue
                                     NewIndividual = True
                                     Exit For
                                 End If
                             Next
-                        ElseIf .ID > -1 Then
+                        ElseIf .IndividualID > -1 Then
                             ' Check whether ID still present in file
-                            If GL.FindNodeByID(.ID, clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then
+                            If GL.FindNodeByID(.IndividualID, clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then
                                 NewIndividual = True
                                 If Not .NameChanged Then .IDUpdated(True)
                             End If
                         End If
-                        If .ID > -1 And Not NewIndividual Then .ResetValue(True)
+                        If .IndividualID > -1 And Not NewIndividual Then .ResetValue(True)
                     End With
                 Case 3
                     With ConMotherNameID
                         NewIndividual = False
-                        If .ID > -1 And .OriginalValue <> "" Then
+                        If .IndividualID > -1 And .OriginalValue <> "" Then
                             For Each record In NewRecordsToAdd
                                 If record.RecordType = strucNewRecordsToAdd.EnumRecordType.RecIndividual AndAlso
                                    record.OriginalValue = .OriginalValue Then
-                                    .ID = record.NewValue
+                                    .IndividualID = record.NewValue
                                     NewIndividual = True
                                     Exit For
                                 End If
                             Next
-                        ElseIf .ID > -1 Then
+                        ElseIf .IndividualID > -1 Then
                             ' Check whether ID still present in file
-                            If GL.FindNodeByID(.ID, clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then
+                            If GL.FindNodeByID(.IndividualID, clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then
                                 NewIndividual = True
                                 If Not .NameChanged Then .IDUpdated(True)
                             End If
                         End If
-                        If .ID > -1 And Not NewIndividual Then .ResetValue(True)
+                        If .IndividualID > -1 And Not NewIndividual Then .ResetValue(True)
                     End With
                 Case 4
                     With ConSpouseNameID
                         NewIndividual = False
-                        If .ID > -1 And .OriginalValue <> "" Then
+                        If .IndividualID > -1 And .OriginalValue <> "" Then
                             For Each record In NewRecordsToAdd
                                 If record.RecordType = strucNewRecordsToAdd.EnumRecordType.RecIndividual AndAlso
                                    record.OriginalValue = .OriginalValue Then
-                                    .ID = record.NewValue
+                                    .IndividualID = record.NewValue
                                     NewIndividual = True
                                     Exit For
                                 End If
                             Next
-                        ElseIf .ID > -1 Then
+                        ElseIf .IndividualID > -1 Then
                             ' Check whether ID still present in file
-                            If GL.FindNodeByID(.ID, clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then
+                            If GL.FindNodeByID(.IndividualID, clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then
                                 NewIndividual = True
                                 If Not .NameChanged Then .IDUpdated(True)
                             End If
                         End If
-                        If .ID > -1 And Not NewIndividual Then .ResetValue(True)
+                        If .IndividualID > -1 And Not NewIndividual Then .ResetValue(True)
                     End With
                 Case 5
                     With ConSpouseFatherNameID
                         NewIndividual = False
-                        If .ID > -1 And .OriginalValue <> "" Then
+                        If .IndividualID > -1 And .OriginalValue <> "" Then
                             For Each record In NewRecordsToAdd
                                 If record.RecordType = strucNewRecordsToAdd.EnumRecordType.RecIndividual AndAlso
                                    record.OriginalValue = .OriginalValue Then
-                                    .ID = record.NewValue
+                                    .IndividualID = record.NewValue
                                     NewIndividual = True
                                     Exit For
                                 End If
                             Next
-                        ElseIf .ID > -1 Then
+                        ElseIf .IndividualID > -1 Then
                             ' Check whether ID still present in file
-                            If GL.FindNodeByID(.ID, clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then
+                            If GL.FindNodeByID(.IndividualID, clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then
                                 NewIndividual = True
                                 If Not .NameChanged Then .IDUpdated(True)
                             End If
                         End If
-                        If .ID > -1 And Not NewIndividual Then .ResetValue(True)
+                        If .IndividualID > -1 And Not NewIndividual Then .ResetValue(True)
                     End With
                 Case 6
                     With ConSpouseMotherNameID
                         NewIndividual = False
-                        If .ID > -1 And .OriginalValue <> "" Then
+                        If .IndividualID > -1 And .OriginalValue <> "" Then
                             For Each record In NewRecordsToAdd
                                 If record.RecordType = strucNewRecordsToAdd.EnumRecordType.RecIndividual AndAlso
                                    record.OriginalValue = .OriginalValue Then
-                                    .ID = record.NewValue
+                                    .IndividualID = record.NewValue
                                     NewIndividual = True
                                     Exit For
                                 End If
                             Next
-                        ElseIf .ID > -1 Then
+                        ElseIf .IndividualID > -1 Then
                             ' Check whether ID still present in file
-                            If GL.FindNodeByID(.ID, clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then
+                            If GL.FindNodeByID(.IndividualID, clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then
                                 NewIndividual = True
                                 If Not .NameChanged Then .IDUpdated(True)
                             End If
                         End If
-                        If .ID > -1 And Not NewIndividual Then .ResetValue(True)
+                        If .IndividualID > -1 And Not NewIndividual Then .ResetValue(True)
                     End With
             End Select
         Next i
@@ -746,56 +746,56 @@ Partial Public Class frmMain
                 Case 1
                     With ConIndividualNameID
                         NewIndividual = False
-                        If .ID > -1 And .OriginalValue <> "" Then
+                        If .IndividualID > -1 And .OriginalValue <> "" Then
                             For Each record In NewRecordsToAdd
                                 If record.RecordType = strucNewRecordsToAdd.EnumRecordType.RecIndividual AndAlso
                                    record.OriginalValue = .OriginalValue Then
-                                    .ID = record.NewValue
+                                    .IndividualID = record.NewValue
                                     NewIndividual = True
                                     Exit For
                                 End If
                             Next
-                        ElseIf .ID > -1 Then
+                        ElseIf .IndividualID > -1 Then
                             ' Check whether ID still present in file
-                            If GL.FindNodeByID(.ID, clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then NewIndividual = True
+                            If GL.FindNodeByID(.IndividualID, clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then NewIndividual = True
                         End If
-                        If .ID > -1 And Not NewIndividual Then .ResetValue(True)
+                        If .IndividualID > -1 And Not NewIndividual Then .ResetValue(True)
                     End With
                 Case 2
                     With ConFatherNameID
                         NewIndividual = False
-                        If .ID > -1 And .OriginalValue <> "" Then
+                        If .IndividualID > -1 And .OriginalValue <> "" Then
                             For Each record In NewRecordsToAdd
                                 If record.RecordType = strucNewRecordsToAdd.EnumRecordType.RecIndividual AndAlso
                                    record.OriginalValue = .OriginalValue Then
-                                    .ID = record.NewValue
+                                    .IndividualID = record.NewValue
                                     NewIndividual = True
                                     Exit For
                                 End If
                             Next
-                        ElseIf .ID > -1 Then
+                        ElseIf .IndividualID > -1 Then
                             ' Check whether ID still present in file
-                            If GL.FindNodeByID(.ID, clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then NewIndividual = True
+                            If GL.FindNodeByID(.IndividualID, clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then NewIndividual = True
                         End If
-                        If .ID > -1 And Not NewIndividual Then .ResetValue(True)
+                        If .IndividualID > -1 And Not NewIndividual Then .ResetValue(True)
                     End With
                 Case 3
                     With ConMotherNameID
                         NewIndividual = False
-                        If .ID > -1 And .OriginalValue <> "" Then
+                        If .IndividualID > -1 And .OriginalValue <> "" Then
                             For Each record In NewRecordsToAdd
                                 If record.RecordType = strucNewRecordsToAdd.EnumRecordType.RecIndividual AndAlso
                                    record.OriginalValue = .OriginalValue Then
-                                    .ID = record.NewValue
+                                    .IndividualID = record.NewValue
                                     NewIndividual = True
                                     Exit For
                                 End If
                             Next
-                        ElseIf .ID > -1 Then
+                        ElseIf .IndividualID > -1 Then
                             ' Check whether ID still present in file
-                            If GL.FindNodeByID(.ID, clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then NewIndividual = True
+                            If GL.FindNodeByID(.IndividualID, clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then NewIndividual = True
                         End If
-                        If .ID > -1 And Not NewIndividual Then .ResetValue(True)
+                        If .IndividualID > -1 And Not NewIndividual Then .ResetValue(True)
                     End With
             End Select
         Next i

@@ -101,11 +101,11 @@ Public Class ASIndividualBirthPlace
             ElseIf SubKey = "PLACE.MEDIUM" Then
                 OutText = Lanlevo_Sources_Functions.GetMediumPlaceAddress(ConPlaceAddress.AutoTextPlace(SourceTemplateField))
             ElseIf SubKey = "ADDRESS" Then
-                OutText = ConPlaceAddress.Address(SourceTemplateField)
+                OutText = ConPlaceAddress.AutoTextAddress(SourceTemplateField)
             ElseIf SubKey = "ADDRESS.SHORT" Then
-                OutText = Lanlevo_Sources_Functions.GetShortPlaceAddress(ConPlaceAddress.Address(SourceTemplateField))
+                OutText = Lanlevo_Sources_Functions.GetShortPlaceAddress(ConPlaceAddress.AutoTextAddress(SourceTemplateField))
             ElseIf SubKey = "ADDRESS.MEDIUM" Then
-                OutText = Lanlevo_Sources_Functions.GetMediumPlaceAddress(ConPlaceAddress.Address(SourceTemplateField))
+                OutText = Lanlevo_Sources_Functions.GetMediumPlaceAddress(ConPlaceAddress.AutoTextAddress(SourceTemplateField))
             End If
         End If
         Return OutText

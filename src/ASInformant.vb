@@ -126,7 +126,7 @@ Public Class ASInformant
             Me.PanInformantName.Visible = True
         End If
         ' The auto text is refreshed only when either mode holds an informant.
-        If Me.txtInformantName.Text.Trim <> "" Or Me.conInformantName(True) <> -1 Then
+        If Me.txtInformantName.Text.Trim <> "" Or Me.conInformantName.IndividualID(True) <> -1 Then
             frmMain.AutoUpdateAutoText()
         End If
     End Sub
@@ -152,14 +152,14 @@ Public Class ASInformant
     End Function
     Private Sub DisplayIndividual(ByVal IndividualID As Long)
         CurrentInd = IndividualID
-        conInformantName(True) = IndividualID
+        conInformantName.IndividualID(True) = IndividualID
         UpdateInformantDescription()
     End Sub
     Private Sub UpdateInformantDescription()
         ' Fill the description from the relationship to the main individual unless the user chose
         ' one. Skipped when no main individual is set (-1).
-        If (Me.cmbDescription.Text = "" Or DescriptionManuallyEdited = False) And frmMain.ConIndividualNameID(True) <> -1 Then
-            Me.cmbDescription.Text = GL.FindRelationship(frmMain.ConIndividualNameID(True), CurrentInd)
+        If (Me.cmbDescription.Text = "" Or DescriptionManuallyEdited = False) And frmMain.ConIndividualNameID.IndividualID(True) <> -1 Then
+            Me.cmbDescription.Text = GL.FindRelationship(frmMain.ConIndividualNameID.IndividualID(True), CurrentInd)
             ' Setting Text above raises TextChanged, which marks a non-empty description as
             ' manually edited. Resetting here afterwards keeps it automatic, so this must stay
             ' after the assignment.
@@ -194,19 +194,19 @@ Public Class ASInformant
     ''' </summary>
     Public Sub CheckEntryFollowingReload()
         Dim FoundMatch As Boolean = False
-        If conInformantName(True) > -1 Then
+        If conInformantName.IndividualID(True) > -1 Then
             If conInformantName.OriginalValue <> "" Then
                 For Each ItemToAdd In NewRecordsToAdd
                     If ItemToAdd.RecordType = strucNewRecordsToAdd.EnumRecordType.RecIndividual Then
                         If ItemToAdd.OriginalValue = conInformantName.OriginalValue Then
-                            conInformantName(True) = ItemToAdd.NewValue
+                            conInformantName.IndividualID(True) = ItemToAdd.NewValue
                             FoundMatch = True
                             Exit For
                         End If
                     End If
                 Next
             Else
-                If GL.FindNodeByID(conInformantName(True), clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then
+                If GL.FindNodeByID(conInformantName.IndividualID(True), clsGEDCOMNode.TopLevelNodeTypes.gcIndividual) IsNot Nothing Then
                     FoundMatch = True
                 End If
             End If

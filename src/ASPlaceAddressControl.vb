@@ -78,7 +78,7 @@ Public Class ASPlaceAddressControl
             End If
         End Set
     End Property
-    Default Public ReadOnly Property AutoTextAddress(ByVal SourceTemplateField As Boolean, ByVal FULL As Boolean) As String
+    Default Public ReadOnly Property AutoTextAddress(ByVal SourceTemplateField As Boolean, Optional ByVal FULL As Boolean = False) As String
         Get
             Dim returnstring As String
             returnstring = CombAddresses.Text
@@ -93,7 +93,7 @@ Public Class ASPlaceAddressControl
             Return returnstring
         End Get
     End Property
-    Public ReadOnly Property AutoTextPlace(ByVal SourceTemplateField As Boolean, ByVal Full As Boolean) As String
+    Public ReadOnly Property AutoTextPlace(ByVal SourceTemplateField As Boolean, Optional ByVal Full As Boolean = False) As String
         Get
             Dim returnstring As String
             returnstring = TxtPlace.Text

@@ -278,38 +278,38 @@ Partial Public Class ASRichText
 
             ElseIf CurrentEntryType = "02" Or CurrentEntryType = "06" Then 'Baptism or memorial
 
-                MenIndividualAdd(frmMain.ConIndividualNameID(True), frmMain.ConIndividualNameID)
-                MenIndividualAdd(frmMain.ConFatherNameID(True), frmMain.ConFatherNameID)
-                MenIndividualAdd(frmMain.ConMotherNameID(True), frmMain.ConMotherNameID)
+                MenIndividualAdd(frmMain.ConIndividualNameID.IndividualID(True), frmMain.ConIndividualNameID)
+                MenIndividualAdd(frmMain.ConFatherNameID.IndividualID(True), frmMain.ConFatherNameID)
+                MenIndividualAdd(frmMain.ConMotherNameID.IndividualID(True), frmMain.ConMotherNameID)
 
             ElseIf CurrentEntryType = "03" Then 'Marriage
 
-                MenIndividualAdd(frmMain.ConIndividualNameID(True), frmMain.ConIndividualNameID)
-                MenIndividualAdd(frmMain.ConSpouseNameID(True), frmMain.ConSpouseNameID)
-                MenIndividualAdd(frmMain.ConFatherNameID(True), frmMain.ConFatherNameID)
-                MenIndividualAdd(frmMain.ConMotherNameID(True), frmMain.ConMotherNameID)
-                MenIndividualAdd(frmMain.ConSpouseFatherNameID(True), frmMain.ConSpouseFatherNameID)
-                MenIndividualAdd(frmMain.ConSpouseMotherNameID(True), frmMain.ConSpouseMotherNameID)
+                MenIndividualAdd(frmMain.ConIndividualNameID.IndividualID(True), frmMain.ConIndividualNameID)
+                MenIndividualAdd(frmMain.ConSpouseNameID.IndividualID(True), frmMain.ConSpouseNameID)
+                MenIndividualAdd(frmMain.ConFatherNameID.IndividualID(True), frmMain.ConFatherNameID)
+                MenIndividualAdd(frmMain.ConMotherNameID.IndividualID(True), frmMain.ConMotherNameID)
+                MenIndividualAdd(frmMain.ConSpouseFatherNameID.IndividualID(True), frmMain.ConSpouseFatherNameID)
+                MenIndividualAdd(frmMain.ConSpouseMotherNameID.IndividualID(True), frmMain.ConSpouseMotherNameID)
 
             ElseIf CurrentEntryType = "05" Or CurrentEntryType = "04" Then '  Burial or death
 
-                MenIndividualAdd(frmMain.ConIndividualNameID(True), frmMain.ConIndividualNameID)
-                MenIndividualAdd(frmMain.ConSpouseNameID(True), frmMain.ConSpouseNameID)
-                MenIndividualAdd(frmMain.ConFatherNameID(True), frmMain.ConFatherNameID)
-                MenIndividualAdd(frmMain.ConMotherNameID(True), frmMain.ConMotherNameID)
+                MenIndividualAdd(frmMain.ConIndividualNameID.IndividualID(True), frmMain.ConIndividualNameID)
+                MenIndividualAdd(frmMain.ConSpouseNameID.IndividualID(True), frmMain.ConSpouseNameID)
+                MenIndividualAdd(frmMain.ConFatherNameID.IndividualID(True), frmMain.ConFatherNameID)
+                MenIndividualAdd(frmMain.ConMotherNameID.IndividualID(True), frmMain.ConMotherNameID)
 
             ElseIf CurrentEntryType = "08" Or CurrentEntryType = "07" Then 'Probate multi-individual
 
                 For Each PMII As ASProbateMIIndividual In frmMain.conProbateMI.FlwMain.Controls
 
-                    MenIndividualAdd(PMII.conIndividual(True), Nothing)
+                    MenIndividualAdd(PMII.conIndividual.IndividualID(True), Nothing)
 
                 Next
             End If
 
             ' Memorials and deaths also offer the informant.
             If CurrentEntryType = "06" Or CurrentEntryType = "04" Then
-                MenIndividualAdd(frmMain.ConInformant.conInformantName(True), frmMain.ConInformant.conInformantName)
+                MenIndividualAdd(frmMain.ConInformant.conInformantName.IndividualID(True), frmMain.ConInformant.conInformantName)
             End If
 
 

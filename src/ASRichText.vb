@@ -11,7 +11,7 @@ Partial Public Class ASRichText
     Private components As System.ComponentModel.IContainer
 
     Private WithEvents rtfHidden As FullRichtextBox
-    Private WithEvents rtfSource As FullRichtextBox
+    Friend WithEvents rtfSource As FullRichtextBox
     Friend WithEvents tsbIndividual As System.Windows.Forms.ToolStripDropDownButton
     Friend WithEvents InsertIndividualToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tsbTable As System.Windows.Forms.ToolStripDropDownButton
@@ -19,7 +19,6 @@ Partial Public Class ASRichText
     Private WithEvents cmbFontList As clsExtendedComboBox
 
 #Disable Warning CA1416
-    Private Const WM_SETREDRAW As Integer = &HB
     <DllImport("user32.dll")> Private Shared Function SendMessage(hWnd As IntPtr, msg As Integer, _
                        wParam As IntPtr, lParam As IntPtr) As IntPtr
     End Function
@@ -35,6 +34,10 @@ Partial Public Class ASRichText
     Public Event TextUpdated As TextUpdatedEventHandler
 
     Public Event Loaded As LoadedEventHandler
+
+    Public Delegate Sub TextUpdatedEventHandler()
+
+    Public Delegate Sub LoadedEventHandler()
 
 #End Region
 

@@ -475,6 +475,29 @@ Public Module AncestralSourcesGlobals
     End Enum
 
     ''' <summary>
+    ''' Values of the "Method" option: 1 builds the source title from the template; 2 cites a
+    ''' chosen source and puts the reference in the citation's where-in-source.
+    ''' </summary>
+    Public Enum ESourceTitleMethod As Integer
+        eMethodTemplate = 1
+    End Enum
+
+    ''' <summary>
+    ''' Values of the "Method2AddImages" option, passed on as LinkObject: 0 no images, 1 images
+    ''' linked to the citation, 2 images linked to the fact.
+    ''' </summary>
+    Public Enum ESourceImage As Integer
+        eAddImages = 1
+    End Enum
+
+    ''' <summary>
+    ''' Values of the "ReligionRecordingLocation" option: 1 records the religion as a RELI fact.
+    ''' </summary>
+    Public Enum ESourceReligionLocation As Integer
+        eAsSelected = 1
+    End Enum
+
+    ''' <summary>
     ''' Stores information to creates a new person
     ''' </summary>
     ''' <remarks></remarks>

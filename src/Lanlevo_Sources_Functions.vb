@@ -3,10 +3,10 @@ Imports System.Runtime.InteropServices
 
 Public Module Lanlevo_Sources_Functions
     
-    Private Const WM_SETREDRAW As Integer = &HB
+    Friend Const WM_SETREDRAW As Integer = &HB
     
     <DllImport("user32.dll")>
-    Private Function SendMessage(hWnd As IntPtr, msg As Integer, wParam As IntPtr, lParam As IntPtr) As IntPtr
+    Friend Function SendMessage(hWnd As IntPtr, msg As Integer, wParam As IntPtr, lParam As IntPtr) As IntPtr
     End Function
 
     <DllImport("kernel32.dll", SetLastError:=True)>
@@ -365,7 +365,7 @@ Public Module Lanlevo_Sources_Functions
         Dim NewSourceNode As clsGEDCOMNode
         ' A source type containing { or = is treated as auto text and expanded before saving.
         If SourceType.Contains("{") Or SourceType.Contains("=") Then
-            SourceType = AutoTextFunctions.ParseTextString(CurrentEntryType, SourceType)
+            SourceType = AutoTextFunctions.SimpleParse(CurrentEntryType, SourceType)
         End If
         ' The titles are ByVal, so the ID updates affect only what is saved, not the caller's
         ' strings.
@@ -831,7 +831,7 @@ Public Module Lanlevo_Sources_Functions
     
     Public mHelpParent As Form
     
-    Public Sub ShowHelp(ByVal HelpParameter As String, Optional ByVal navigator As HelpNavigator = HelpNavigator.Topic, Optional ParentMainForm As Boolean = True)
+    Public Sub ShowHelp(Optional ByVal HelpParameter As String = "", Optional ByVal navigator As HelpNavigator = HelpNavigator.Topic, Optional ParentMainForm As Boolean = True)
         If navigator = HelpNavigator.Topic Then HelpParameter = "html\hs" & HelpParameter.Trim & ".htm"
         ParentMainForm = False
         If Not ParentMainForm Then
@@ -1090,8 +1090,8 @@ Public Module Lanlevo_Sources_Functions
         'Return value 0 - do not allow selection
         'Return value 1 - allow selection
         'Return value 2 - allow full selection process to continue
-        If frmMain.ConIndividualNameID.ItemData <> -1 Then
-            Dim Fams As List(Of clsGEDCOMTree.FamilyParentStruc) = GL.GetIndividualFamilyParents(frmMain.ConIndividualNameID.ItemData)
+        If frmMain.ConIndividualNameID.IndividualID <> -1 Then
+            Dim Fams As List(Of clsGEDCOMTree.FamilyParentStruc) = GL.GetIndividualFamilyParents(frmMain.ConIndividualNameID.IndividualID)
             If Fams.Count > 1 Then
                 ASMessageBox("As this individual already has more than 1 set of parents defined, Ancestral Sources will not allow you to choose other individuals to be their parents using this method: use 'Add Parents' first.")
                 CanSelectParent = 0
@@ -1104,11 +1104,11 @@ Public Module Lanlevo_Sources_Functions
                 If Fams(0).Parent1 = -1 Then
                     If Fams(0).Parent2 = -1 Then
                         CanSelectParent = 1
-                    ElseIf Fams(0).Parent2 = OtherNameID.ItemData Then
+                    ElseIf Fams(0).Parent2 = OtherNameID.IndividualID Then
                         CanSelectParent = 1
                     ElseIf Fams(0).Parent2 = SelectedIndividual Then
                         CanSelectParent = 1
-                    ElseIf OtherNameID.ItemData = -1 Then
+                    ElseIf OtherNameID.IndividualID = -1 Then
                         CanSelectParent = 1
                     Else
                         ASMessageBox("This individual already has parents defined and therefore Ancestral Sources will not allow you to choose other individuals to be their parents.")
@@ -1118,11 +1118,11 @@ Public Module Lanlevo_Sources_Functions
                     If Fams(0).Parent2 = -1 Then
                         If Fams(0).Parent1 = -1 Then
                             CanSelectParent = 1
-                        ElseIf Fams(0).Parent1 = OtherNameID.ItemData Then
+                        ElseIf Fams(0).Parent1 = OtherNameID.IndividualID Then
                             CanSelectParent = 1
                         ElseIf Fams(0).Parent1 = SelectedIndividual Then
                             CanSelectParent = 1
-                        ElseIf OtherNameID.ItemData = -1 Then
+                        ElseIf OtherNameID.IndividualID = -1 Then
                             CanSelectParent = 1
                         Else
                             ASMessageBox("This individual already has parents defined and therefore Ancestral Sources will not allow you to choose other individuals to be their parents.")
@@ -1240,9 +1240,9 @@ Public Module Lanlevo_Sources_Functions
             Dim SelectResult As Integer = CanSelectParent(SelectedIndividual, ConNameID)
             If SelectResult <> 0 Then
                 If SelectResult = 1 Then
-                    ConNameID.ItemData = SelectedIndividual
+                    ConNameID.IndividualID = SelectedIndividual
                 Else
-                    ConNameID.ItemData = SelectedIndividual
+                    ConNameID.IndividualID = SelectedIndividual
                     Dim Spouses As New List(Of clsGEDCOMTree.IndividualIDAndFamilyIDStruc)
                     Dim CustomString As Boolean = Opt.GetBooleanValue("Custom ID", "00")
                     Spouses = GL.GetIndividualsSpouses(SelectedIndividual)
@@ -1275,11 +1275,11 @@ Public Module Lanlevo_Sources_Functions
                     If ok Then
                         If ConNameID Is frmMain.ConFatherNameID Then
                             ' The other parent box is filled only while it is still empty.
-                            If Not (SpouseChosen.Value = -1) And frmMain.ConMotherNameID.ItemData = -1 Then
-                                frmMain.ConMotherNameID.ItemData = SpouseChosen.Value
+                            If Not (SpouseChosen.Value = -1) And frmMain.ConMotherNameID.IndividualID = -1 Then
+                                frmMain.ConMotherNameID.IndividualID = SpouseChosen.Value
                             End If
-                        ElseIf Not (SpouseChosen.Value = -1) And frmMain.ConFatherNameID.ItemData = -1 Then
-                            frmMain.ConFatherNameID.ItemData = SpouseChosen.Value
+                        ElseIf Not (SpouseChosen.Value = -1) And frmMain.ConFatherNameID.IndividualID = -1 Then
+                            frmMain.ConFatherNameID.IndividualID = SpouseChosen.Value
                         End If
                     End If
                 End If
@@ -1302,12 +1302,12 @@ Public Module Lanlevo_Sources_Functions
             ImageViewerOnTopCheckAfter()
             ' After the dialog may have filled them, empty boxes are hidden and the parent tab is
             ' laid out again.
-            frmMain.HideFather = frmMain.ConFatherNameID.ItemData = -1
-            frmMain.HideMother = frmMain.ConMotherNameID.ItemData = -1
-            frmMain.HideSpouse = frmMain.ConSpouseNameID.ItemData = -1
+            frmMain.HideFather = frmMain.ConFatherNameID.IndividualID = -1
+            frmMain.HideMother = frmMain.ConMotherNameID.IndividualID = -1
+            frmMain.HideSpouse = frmMain.ConSpouseNameID.IndividualID = -1
             frmMain.TabParents_Resize(Nothing, Nothing)
         Else
-            ConNameID.ItemData = SelectedIndividual
+            ConNameID.IndividualID = SelectedIndividual
         End If
         ' Any answer other than OK clears the box.
         If answer <> DialogResult.OK Then
@@ -1318,7 +1318,7 @@ Public Module Lanlevo_Sources_Functions
     End Sub
     
     Private Sub AddIndividualOrSpouse(ByVal SelectedIndividual As Long, ByVal ConNameID As ASIndividualNameID)
-        ConNameID.ItemData = SelectedIndividual 'Set Name first for refresh of name display
+        ConNameID.IndividualID = SelectedIndividual 'Set Name first for refresh of name display
         Dim Spouses As New List(Of clsGEDCOMTree.IndividualIDAndFamilyIDStruc)
         Dim CustomString As Boolean = Opt.GetBooleanValue("Custom ID", "00")
         Dim newlistboxitem As strucListbox
@@ -1383,41 +1383,41 @@ Public Module Lanlevo_Sources_Functions
                     ' to the mother box unless it is taken. The spare box takes a second parent of
                     ' the same type, so one person never fills both boxes. Other parent types are
                     ' ignored.
-                    If .Parent1Type = clsGEDCOMTree.enumFamilyIndividualType.fiMaleIndividual Then
+                    If .Parent1Type = clsGEDCOMTree.enumFamilyIndividualType.fiHusband Then
                         If FoundFather Then
-                            SpouseCon.ItemData = .Parent1
+                            SpouseCon.IndividualID = .Parent1
                             FoundMother = True
                         Else
-                            ParentsCon.ItemData = .Parent1
+                            ParentsCon.IndividualID = .Parent1
                             FoundFather = True
                         End If
                     End If
                     If .Parent1Type = clsGEDCOMTree.enumFamilyIndividualType.fiWife Then
                         If Not FoundMother Then
-                            SpouseCon.ItemData = .Parent1
+                            SpouseCon.IndividualID = .Parent1
                             FoundMother = True
                         Else
-                            ParentsCon.ItemData = .Parent1
+                            ParentsCon.IndividualID = .Parent1
                             FoundFather = True
                         End If
                     End If
                 End If
                 If .Parent2 <> -1 Then 'Set names and clear parent types to default
-                    If .Parent2Type = clsGEDCOMTree.enumFamilyIndividualType.fiMaleIndividual Then
+                    If .Parent2Type = clsGEDCOMTree.enumFamilyIndividualType.fiHusband Then
                         If FoundFather Then
-                            SpouseCon.ItemData = .Parent2
+                            SpouseCon.IndividualID = .Parent2
                             FoundMother = True
                         Else
-                            ParentsCon.ItemData = .Parent2
+                            ParentsCon.IndividualID = .Parent2
                             FoundFather = True
                         End If
                     End If
                     If .Parent2Type = clsGEDCOMTree.enumFamilyIndividualType.fiWife Then
                         If Not FoundMother Then
-                            SpouseCon.ItemData = .Parent2
+                            SpouseCon.IndividualID = .Parent2
                             FoundMother = True
                         Else
-                            ParentsCon.ItemData = .Parent2
+                            ParentsCon.IndividualID = .Parent2
                             FoundFather = True
                         End If
                     End If
@@ -1439,7 +1439,7 @@ Public Module Lanlevo_Sources_Functions
             ' below finds this box filled and never prompts again.
             Dim OtherSpouse As ASIndividualNameID
             If ConNameID Is frmMain.ConIndividualNameID Then OtherSpouse = frmMain.ConSpouseNameID Else OtherSpouse = frmMain.ConIndividualNameID
-            If OtherSpouse.ItemData = -1 Then
+            If OtherSpouse.IndividualID = -1 Then
                 Dim Spouses2 As List(Of clsGEDCOMTree.IndividualIDAndFamilyIDStruc) = GL.GetIndividualsSpouses(SelectedIndividual)
                 ChooseParentsCollection.Clear()
                 For i = 0 To Spouses2.Count - 1
@@ -1893,8 +1893,8 @@ Public Module Lanlevo_Sources_Functions
         'Existing citations are completely updated to the current settings.
         'When a new source is created, no linking to existing facts occurs. Fact-specific citations can be added in Edit Source data once the new source is saved.
         'When editing an existing source, whole person and name citations can be added, and existing citations updated.
-        Dim ExistingCitationIDWhole As Long
-        Dim ExistingCitationIDName As Long
+        Dim ExistingCitationIDWhole As GedcomTreeresult
+        Dim ExistingCitationIDName As GedcomTreeresult
         ' New individuals and pending name changes are excluded here because
         ' NewIndividualsSaveCitations writes their citations.
         If Opt.GetIntegerValue("WholePersonCitations") = 2 AndAlso Not IndividualIsNewIndividual(ThisIndividualID) Then

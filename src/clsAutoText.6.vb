@@ -248,15 +248,15 @@ Partial Public Class clsAutoText
                     Dim PlaceVal As String = ""
                     If AutoTextExecuteValues.SourceConvert Then
                         'Source convert window
-                        PlaceVal = CType(AutoTextExecuteValues.CallingForm, frmSourceConvert).conPlaceAddress.Address(False, Keyword2Value = "FULL")
+                        PlaceVal = CType(AutoTextExecuteValues.CallingForm, frmSourceConvert).conPlaceAddress.AutoTextAddress(False, Keyword2Value = "FULL")
                     ElseIf AutoTextExecuteValues.CurrentEntryType = "10" Then
                         'Source amendments
                         PlaceVal = SourceEditInformation.FactAddress
                     ElseIf AutoTextExecuteValues.CurrentEntryType = "06" And KeyWordValue = "MARRIAGEADDRESS" Then
                         'Marriage Place address
-                        PlaceVal = frmMain.conMarriagePlace.ConPlaceAddress.Address(AutoTextExecuteValues.SourceTemplateField, Keyword2Value = "FULL")
+                        PlaceVal = frmMain.conMarriagePlace.ConPlaceAddress.AutoTextAddress(AutoTextExecuteValues.SourceTemplateField, Keyword2Value = "FULL")
                     Else
-                        PlaceVal = frmMain.ConPlaceAddress.Address(AutoTextExecuteValues.SourceTemplateField, Keyword2Value = "FULL")
+                        PlaceVal = frmMain.ConPlaceAddress.AutoTextAddress(AutoTextExecuteValues.SourceTemplateField, Keyword2Value = "FULL")
                     End If
                     ' Unlike PLACE, the address is looked up first and the sample is applied
                     ' afterwards.

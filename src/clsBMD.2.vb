@@ -32,12 +32,12 @@ Partial Public Class clsBMD
 
         ' Only existing records can clash here. A person to be created has ID -1, so two -1 values
         ' do not mean the same person.
-        If MotherExists And frmMain.ConMotherNameID(True) <> -1 Then
-            If FatherExists And frmMain.ConFatherNameID(True) = frmMain.ConMotherNameID(True) Then 'Father and mother are the same
+        If MotherExists And frmMain.ConMotherNameID.IndividualID(True) <> -1 Then
+            If FatherExists And frmMain.ConFatherNameID.IndividualID(True) = frmMain.ConMotherNameID.IndividualID(True) Then 'Father and mother are the same
                 ASMessageBox($"You have specified the father and mother of the {PersonTypeText} to be the same person!", "Ancestral Sources", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1, Nothing)
                 Return False
             Else
-                If frmMain.ConIndividualNameID(True) = frmMain.ConMotherNameID(True) Then 'Individual and mother are the same
+                If frmMain.ConIndividualNameID.IndividualID(True) = frmMain.ConMotherNameID.IndividualID(True) Then 'Individual and mother are the same
                     ASMessageBox($"You have specified the {PersonTypeText} and their mother to be the same person!", "Ancestral Sources",
                         MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1, Nothing)
                     Return False
@@ -47,7 +47,7 @@ Partial Public Class clsBMD
 
         ' The individual > -1 test keeps a new individual and a new father, both -1, from being
         ' reported as the same person.
-        If FatherExists And frmMain.ConIndividualNameID(True) > -1 And frmMain.ConIndividualNameID(True) = frmMain.ConFatherNameID(True) Then
+        If FatherExists And frmMain.ConIndividualNameID.IndividualID(True) > -1 And frmMain.ConIndividualNameID.IndividualID(True) = frmMain.ConFatherNameID.IndividualID(True) Then
             'Individual and father are the same
             ASMessageBox($"You have specified the {PersonTypeText} and their father to be the same person!", "Ancestral Sources", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1, Nothing)
             Return False
@@ -60,17 +60,17 @@ Partial Public Class clsBMD
         ' it is rolled back, so it must be taken before any record is created below. With an empty
         ' list it is -1.
         Dim NewRecordLastItemBeforeBMDEntry As Integer = NewRecordsToAdd.Count - 1
-        If frmMain.ConIndividualNameID(True) > -1 Then
-            IndividualFamilyParent = GL.GetIndividualFamilyParents(frmMain.ConIndividualNameID(True)) 'get in this order for the place on hold to work
-            IndividualIDstr = frmMain.ConIndividualNameID(True).ToString
+        If frmMain.ConIndividualNameID.IndividualID(True) > -1 Then
+            IndividualFamilyParent = GL.GetIndividualFamilyParents(frmMain.ConIndividualNameID.IndividualID(True)) 'get in this order for the place on hold to work
+            IndividualIDstr = frmMain.ConIndividualNameID.IndividualID(True).ToString
         Else
             ' A new individual gets its ID string from AddNewIndividual. A temporary "X" ID is
             ' turned into a real one after the records are copied to the tree.
             IndividualIDstr = frmMain.ConIndividualNameID.AddNewIndividual
         End If
-        If frmMain.ConFatherNameID(True) > -1 Then
-            FatherFamilyParentAsParent = GL.GetIndividualFamilyAsParent(frmMain.ConFatherNameID(True))
-            FatherIDstr = frmMain.ConFatherNameID(True).ToString
+        If frmMain.ConFatherNameID.IndividualID(True) > -1 Then
+            FatherFamilyParentAsParent = GL.GetIndividualFamilyAsParent(frmMain.ConFatherNameID.IndividualID(True))
+            FatherIDstr = frmMain.ConFatherNameID.IndividualID(True).ToString
         Else
             ' The father is neither selected nor confirmed absent, so a new record is created for
             ' him.
@@ -78,9 +78,9 @@ Partial Public Class clsBMD
                 FatherIDstr = frmMain.ConFatherNameID.AddNewIndividual
             End If
         End If
-        If frmMain.ConMotherNameID(True) > -1 Then
-            MotherFamilyParentAsParent = GL.GetIndividualFamilyAsParent(frmMain.ConMotherNameID(True))
-            MotherIDstr = frmMain.ConMotherNameID(True).ToString
+        If frmMain.ConMotherNameID.IndividualID(True) > -1 Then
+            MotherFamilyParentAsParent = GL.GetIndividualFamilyAsParent(frmMain.ConMotherNameID.IndividualID(True))
+            MotherIDstr = frmMain.ConMotherNameID.IndividualID(True).ToString
         Else
             If MotherExists Then
                 MotherIDstr = frmMain.ConMotherNameID.AddNewIndividual
@@ -90,15 +90,15 @@ Partial Public Class clsBMD
         Dim FamilyFoundButError As Boolean = False
         Dim AllowInsert As Boolean = Opt.GetBooleanValue("Custom ID", "00")
 
-        If frmMain.ConIndividualNameID(True) > -1 AndAlso IndividualFamilyParent.Count > 0 Then 'individual not entered as new and already linked as a child in a family
+        If frmMain.ConIndividualNameID.IndividualID(True) > -1 AndAlso IndividualFamilyParent.Count > 0 Then 'individual not entered as new and already linked as a child in a family
             Dim FamilyCheck As Boolean = False
             For Each FamilyParent In IndividualFamilyParent
                 ' Parents may sit in either slot, so the father is tried as Parent1 and then as
                 ' Parent2. An ID of -1 matches an empty slot only when that parent was confirmed
                 ' absent, because a parent about to be created also has -1 and must not match.
-                If FamilyParent.Parent1 = frmMain.ConFatherNameID(True) And (frmMain.ConFatherNameID(True) > -1 Or (frmMain.ConFatherNameID(True) = -1 And FatherExists = False)) Then
+                If FamilyParent.Parent1 = frmMain.ConFatherNameID.IndividualID(True) And (frmMain.ConFatherNameID.IndividualID(True) > -1 Or (frmMain.ConFatherNameID.IndividualID(True) = -1 And FatherExists = False)) Then
                     'family found with the same father
-                    If FamilyParent.Parent2 = frmMain.ConMotherNameID(True) And (frmMain.ConMotherNameID(True) > -1 Or (frmMain.ConMotherNameID(True) = -1 And MotherExists = False)) Then
+                    If FamilyParent.Parent2 = frmMain.ConMotherNameID.IndividualID(True) And (frmMain.ConMotherNameID.IndividualID(True) > -1 Or (frmMain.ConMotherNameID.IndividualID(True) = -1 And MotherExists = False)) Then
                         'family found with the same mother
                         FamilyCheck = True
                         ' FamilyIDstr stays empty because the individual is already a child of
@@ -106,8 +106,8 @@ Partial Public Class clsBMD
                         ' marriage details.
                         FamilyId = FamilyParent.FamilyID
                     End If
-                ElseIf FamilyParent.Parent2 = frmMain.ConFatherNameID(True) And (frmMain.ConFatherNameID(True) > -1 Or (frmMain.ConFatherNameID(True) = -1 And FatherExists = False)) Then
-                    If FamilyParent.Parent1 = frmMain.ConMotherNameID(True) And (frmMain.ConMotherNameID(True) > -1 Or (frmMain.ConMotherNameID(True) = -1 And MotherExists = False)) Then
+                ElseIf FamilyParent.Parent2 = frmMain.ConFatherNameID.IndividualID(True) And (frmMain.ConFatherNameID.IndividualID(True) > -1 Or (frmMain.ConFatherNameID.IndividualID(True) = -1 And FatherExists = False)) Then
+                    If FamilyParent.Parent1 = frmMain.ConMotherNameID.IndividualID(True) And (frmMain.ConMotherNameID.IndividualID(True) > -1 Or (frmMain.ConMotherNameID.IndividualID(True) = -1 And MotherExists = False)) Then
                         FamilyCheck = True
                         FamilyId = FamilyParent.FamilyID
                     End If
@@ -134,29 +134,29 @@ Partial Public Class clsBMD
                     ' entered parent is added. Otherwise the family belongs to different parents
                     ' and the entry is refused.
                     If IndividualFamilyParentSingle.Parent1 = -1 Then 'parent1 empty
-                        If IndividualFamilyParentSingle.Parent2 = frmMain.ConFatherNameID(True) Then
+                        If IndividualFamilyParentSingle.Parent2 = frmMain.ConFatherNameID.IndividualID(True) Then
                             parent2IsEmpty = True
-                        ElseIf IndividualFamilyParentSingle.Parent2 = frmMain.ConMotherNameID(True) Then
+                        ElseIf IndividualFamilyParentSingle.Parent2 = frmMain.ConMotherNameID.IndividualID(True) Then
                             parent1IsEmpty = True
                         Else
-                            ASMessageBox($"Individual {GL.NameForenamesSurnameID(frmMain.ConIndividualNameID(True), AllowInsert, "")} is already linked as a child in a family and therefore this entry can not be saved with the selected parent(s).",
+                            ASMessageBox($"Individual {GL.NameForenamesSurnameID(frmMain.ConIndividualNameID.IndividualID(True), AllowInsert, "")} is already linked as a child in a family and therefore this entry can not be saved with the selected parent(s).",
                                 "Ancestral Sources", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, Nothing)
                             FamilyFoundButError = True
                         End If
 
 
                     ElseIf IndividualFamilyParentSingle.Parent2 = -1 Then
-                        If IndividualFamilyParentSingle.Parent1 = frmMain.ConFatherNameID(True) Then
+                        If IndividualFamilyParentSingle.Parent1 = frmMain.ConFatherNameID.IndividualID(True) Then
                             parent2IsEmpty = True
-                        ElseIf IndividualFamilyParentSingle.Parent1 = frmMain.ConMotherNameID(True) Then
+                        ElseIf IndividualFamilyParentSingle.Parent1 = frmMain.ConMotherNameID.IndividualID(True) Then
                             parent1IsEmpty = True
                         Else
-                            ASMessageBox($"Individual {GL.NameForenamesSurnameID(frmMain.ConIndividualNameID(True), AllowInsert, "")} is already linked as a child in a family and therefore this entry can not be saved with the selected parent(s).",
+                            ASMessageBox($"Individual {GL.NameForenamesSurnameID(frmMain.ConIndividualNameID.IndividualID(True), AllowInsert, "")} is already linked as a child in a family and therefore this entry can not be saved with the selected parent(s).",
                                 "Ancestral Sources", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, Nothing)
                             FamilyFoundButError = True
                         End If
                     Else 'neither parent empty
-                        ASMessageBox($"Individual {GL.NameForenamesSurnameID(frmMain.ConIndividualNameID(True), AllowInsert, "")} is already linked as a child in a family and therefore this entry can not be saved with the selected parent(s).",
+                        ASMessageBox($"Individual {GL.NameForenamesSurnameID(frmMain.ConIndividualNameID.IndividualID(True), AllowInsert, "")} is already linked as a child in a family and therefore this entry can not be saved with the selected parent(s).",
                             "Ancestral Sources", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, Nothing)
                         FamilyFoundButError = True
                     End If
@@ -197,7 +197,7 @@ Partial Public Class clsBMD
             ' parents.
             If Not FamilyFoundButError Then
                 If Not FamilyCheck Then
-                    ASMessageBox($"Individual {GL.NameForenamesSurnameID(frmMain.ConIndividualNameID(True), AllowInsert, "")} is already linked as a child in a family and therefore this entry can not be saved with the selected parent(s).",
+                    ASMessageBox($"Individual {GL.NameForenamesSurnameID(frmMain.ConIndividualNameID.IndividualID(True), AllowInsert, "")} is already linked as a child in a family and therefore this entry can not be saved with the selected parent(s).",
                      "Ancestral Sources", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, Nothing)
                     FamilyFoundButError = True
                 End If
@@ -207,7 +207,7 @@ Partial Public Class clsBMD
             If Not FatherExists Or Not MotherExists Then ' only one of the parents is missing
                 ' A new parent, or one who is not a parent in any family, has nothing to choose
                 ' from, so the user is only asked whether to create a single-parent family.
-                If (FatherExists And frmMain.ConFatherNameID(True) = -1) Or (MotherExists And frmMain.ConMotherNameID(True) = -1) Or
+                If (FatherExists And frmMain.ConFatherNameID.IndividualID(True) = -1) Or (MotherExists And frmMain.ConMotherNameID.IndividualID(True) = -1) Or
                     (FatherExists And FatherFamilyParentAsParent.Count = 0) Or (MotherExists And MotherFamilyParentAsParent.Count = 0) Then
                     'parent family record does not exist so will need to be created if parent selected
                     Dim TempFramNewParent As ASIndividualNameID
@@ -359,7 +359,7 @@ Partial Public Class clsBMD
                                 ' since only those have room for the other parent.
                                 If CurrentParentFamilyAsParent.Parent2 = -1 Then
                                     FamilyAddParentStr.Value = FamilyIndex
-                                    If CurrentParentFamilyAsParent.Parent1 = frmMain.ConFatherNameID(True) Then
+                                    If CurrentParentFamilyAsParent.Parent1 = frmMain.ConFatherNameID.IndividualID(True) Then
                                         FamilyAddParentStr.Data = "Add parent " & frmMain.ConMotherNameID.IndividualFriendlyName
                                     Else
                                         FamilyAddParentStr.Data = "Add parent " & frmMain.ConFatherNameID.IndividualFriendlyName

@@ -75,16 +75,16 @@ Partial Public Class clsBMD
 
         ' An ID above -1 means an individual has been chosen; the birth check only warns and can
         ' be overridden.
-        If frmMain.ConIndividualNameID(True) > -1 And Not GL.BornBeforeEvent(frmMain.ConIndividualNameID(True), frmMain.ConEventDate.DateGedcomValue) Then
-            If ASMessageBox("This " & EntryTypeString & " date is before the recorded date of birth for " & GL.NameForenamesSurnameID(frmMain.ConIndividualNameID(True)) & ". Are you sure you want to save this record?", "Ancestral Sources", MessageBoxButtons.OKCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2, Nothing) = DialogResult.Cancel Then
+        If frmMain.ConIndividualNameID.IndividualID(True) > -1 And Not GL.BornBeforeEvent(frmMain.ConIndividualNameID.IndividualID(True), frmMain.ConEventDate.DateGedcomValue) Then
+            If ASMessageBox("This " & EntryTypeString & " date is before the recorded date of birth for " & GL.NameForenamesSurnameID(frmMain.ConIndividualNameID.IndividualID(True), Opt.GetBooleanValue("Custom ID", "00")) & ". Are you sure you want to save this record?", "Ancestral Sources", MessageBoxButtons.OKCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2, Nothing) = DialogResult.Cancel Then
                 frmMain.TabMainDetails.SelectedTab = frmMain.TabMainTab
                 frmMain.ConEventDate.Focus()
                 Return False
             End If
         End If
 
-        If frmMain.ConSpouseNameID(True) > -1 And Not GL.BornBeforeEvent(frmMain.ConSpouseNameID(True), frmMain.ConEventDate.DateGedcomValue) Then
-            If ASMessageBox("This " & EntryTypeString & " date is before the recorded date of birth for " & GL.NameForenamesSurnameID(frmMain.ConSpouseNameID(True)) & ". Are you sure you want to save this record?", "Ancestral Sources", MessageBoxButtons.OKCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2, Nothing) = DialogResult.Cancel Then
+        If frmMain.ConSpouseNameID.IndividualID(True) > -1 And Not GL.BornBeforeEvent(frmMain.ConSpouseNameID.IndividualID(True), frmMain.ConEventDate.DateGedcomValue) Then
+            If ASMessageBox("This " & EntryTypeString & " date is before the recorded date of birth for " & GL.NameForenamesSurnameID(frmMain.ConSpouseNameID.IndividualID(True), Opt.GetBooleanValue("Custom ID", "00")) & ". Are you sure you want to save this record?", "Ancestral Sources", MessageBoxButtons.OKCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2, Nothing) = DialogResult.Cancel Then
                 frmMain.TabMainDetails.SelectedTab = frmMain.TabMainTab
                 frmMain.ConEventDate.Focus()
                 Return False
@@ -370,7 +370,7 @@ Partial Public Class clsBMD
         ' Replaces any IDs with the index of that ID in the sources index
         If RTFSource Then FillInRTFLinkedIndividualIDs()
 
-        UpdateIndividualIDsInText(RTFSource)
+        UpdateIndividualIDsInSourceTextNoteAndTitle(RTFSource)
 
         ' This saves the image information to the newimagerecords strucarraylist
         If ASImages.ImageCount > 0 Then
@@ -415,7 +415,7 @@ Partial Public Class clsBMD
                     ' on as PreviousSourceID. The free-form note is left empty so the text is not
                     ' stored twice.
                     If Opt.GetBooleanValue("Method2SharedNote", CurrentEntryType) Then
-                        Dim thisNode As clsGEDCOMNode = GL.AddNoteNode(frmMain.GetSourceText, CLng(Val(frmMain.LabSourceID.Text)), Citation, GetAssessment(CurrentEntryType), CitationDateStr, RTFModeOn)
+                        Dim thisNode As clsGEDCOMNode = GL.AddNoteNode(frmMain.GetSourceText, CLng(Val(frmMain.LabSourceID.Text)), Citation, GetAssessment(CurrentEntryType), CitationDateStr, RTFModeOn, Nothing)
                         PreviousSourceID = GL.GetTopLevelIDFromNode(thisNode)
                         ASLog.AddAmendTopLevelEntry(clsLog.EntryTypesEnum.asNote, PreviousSourceID.ToString.Trim, "", True)
                         FreeformNoteStr = ""

@@ -134,19 +134,19 @@ Partial Public Class clsBMD
             If frmMain.ConInformant.InformantInFile Then
                 ' The informant is cited only when linked to a file individual and not already
                 ' cited, for example when the father is also named as informant.
-                If frmMain.ConInformant.conInformantName(True) <> -1 And Not PersonCitationIndividuals.Contains(frmMain.ConInformant.conInformantName(True)) Then
+                If frmMain.ConInformant.conInformantName.IndividualID(True) <> -1 And Not PersonCitationIndividuals.Contains(frmMain.ConInformant.conInformantName.IndividualID(True)) Then
                     'Creating Person Citations for the Informant
-                    SaveCreateWholePersonCitation(frmMain.ConInformant.conInformantName(True), sourceid, Noteid, WhereInSource, CitationEntryDate, CitationText, Assessment, ImageCountMainFact <> 0, RTFModeOn, SourceTemplate)
-                    PersonCitationIndividuals.Add(frmMain.ConInformant.conInformantName(True))
+                    SaveCreateWholePersonCitation(frmMain.ConInformant.conInformantName.IndividualID(True), sourceid, Noteid, WhereInSource, CitationEntryDate, CitationText, Assessment, ImageCountMainFact <> 0, RTFModeOn, SourceTemplate)
+                    PersonCitationIndividuals.Add(frmMain.ConInformant.conInformantName.IndividualID(True))
                 End If
             End If
         ElseIf CurrentEntryType = "06" Then
             ' For a birth only an informant of type Other is cited here.
             If frmMain.conBirthRegistrationPerson.Value = ASBirthRegistrationPerson.RegistrationPersonEnum.Other And frmMain.ConInformant.InformantInFile Then
-                If frmMain.ConInformant.conInformantName(True) <> -1 And Not PersonCitationIndividuals.Contains(frmMain.ConInformant.conInformantName(True)) Then
+                If frmMain.ConInformant.conInformantName.IndividualID(True) <> -1 And Not PersonCitationIndividuals.Contains(frmMain.ConInformant.conInformantName.IndividualID(True)) Then
                     'Creating Person Citations for the Informant
-                    SaveCreateWholePersonCitation(frmMain.ConInformant.conInformantName(True), sourceid, Noteid, WhereInSource, CitationEntryDate, CitationText, Assessment, ImageCountMainFact <> 0, RTFModeOn, SourceTemplate)
-                    PersonCitationIndividuals.Add(frmMain.ConInformant.conInformantName(True))
+                    SaveCreateWholePersonCitation(frmMain.ConInformant.conInformantName.IndividualID(True), sourceid, Noteid, WhereInSource, CitationEntryDate, CitationText, Assessment, ImageCountMainFact <> 0, RTFModeOn, SourceTemplate)
+                    PersonCitationIndividuals.Add(frmMain.ConInformant.conInformantName.IndividualID(True))
                 End If
             End If
         End If
@@ -390,14 +390,14 @@ Partial Public Class clsBMD
             ' witness is added.
             If CurrentEntryType = "04" Then
                 CheckInformant = True
-            ElseIf frmMain.conBirthRegistrationPerson.Value = ASBirthRegistrationPerson.RegistrationPersonEnum.Father And frmMain.ConFatherNameID(True) <> -1 Then
+            ElseIf frmMain.conBirthRegistrationPerson.Value = ASBirthRegistrationPerson.RegistrationPersonEnum.Father And frmMain.ConFatherNameID.IndividualID(True) <> -1 Then
                 AddInformantWitness = True
                 InformantNameOnly = False
-                InformantID = frmMain.ConFatherNameID(True)
-            ElseIf frmMain.conBirthRegistrationPerson.Value = ASBirthRegistrationPerson.RegistrationPersonEnum.Mother And frmMain.ConMotherNameID(True) <> -1 Then
+                InformantID = frmMain.ConFatherNameID.IndividualID(True)
+            ElseIf frmMain.conBirthRegistrationPerson.Value = ASBirthRegistrationPerson.RegistrationPersonEnum.Mother And frmMain.ConMotherNameID.IndividualID(True) <> -1 Then
                 AddInformantWitness = True
                 InformantNameOnly = False
-                InformantID = frmMain.ConMotherNameID(True)
+                InformantID = frmMain.ConMotherNameID.IndividualID(True)
             ElseIf frmMain.conBirthRegistrationPerson.Value = ASBirthRegistrationPerson.RegistrationPersonEnum.Other Then
                 CheckInformant = True
             End If
@@ -406,11 +406,11 @@ Partial Public Class clsBMD
                 ' An informant in the file with an ID gives a linked witness. An informant outside
                 ' the file with a typed name gives a name-only witness. An informant in the file
                 ' with no ID gives nothing.
-                If frmMain.ConInformant.InformantInFile And frmMain.ConInformant.conInformantName(True) <> -1 Then
+                If frmMain.ConInformant.InformantInFile And frmMain.ConInformant.conInformantName.IndividualID(True) <> -1 Then
                     'The informant is an individual in the file
                     AddInformantWitness = True
                     InformantNameOnly = False
-                    InformantID = frmMain.ConInformant.conInformantName(True)
+                    InformantID = frmMain.ConInformant.conInformantName.IndividualID(True)
                 ElseIf Not frmMain.ConInformant.InformantInFile And frmMain.ConInformant.txtInformantName.Text.Trim <> "" Then
                     'Only the informant's name is known
                     AddInformantWitness = True
@@ -776,16 +776,16 @@ Partial Public Class clsBMD
         ' by the registration date when entered, otherwise by the event date.
         If CurrentEntryType = "04" Then
             If frmMain.ConInformant.InformantInFile Then
-                If frmMain.ConInformant.conInformantName(True) <> -1 Then
+                If frmMain.ConInformant.conInformantName.IndividualID(True) <> -1 Then
                     If frmMain.ConInformant.conInformantPlace.ConPlaceAddress.TxtPlace.Text.Trim <> "" Or frmMain.ConInformant.conInformantPlace.ConPlaceAddress.CombAddresses.Text.Trim <> "" Then
 
                         Dim InfResDate As String = frmMain.ConEventDate.DateGedcomValue
                         If frmMain.ConRegistrationOrDeathDate.DateGedcomValue <> "" Then InfResDate = frmMain.ConRegistrationOrDeathDate.DateGedcomValue
                         'then the place/address has been entered
-                        GL.AddEventNode(frmMain.ConInformant.conInformantName(True), True, "RESI", "", InfResDate, frmMain.ConInformant.conInformantPlace.ConPlaceAddress.TxtPlace.Text.Trim, frmMain.ConInformant.conInformantPlace.ConPlaceAddress.CombAddresses.Text.Trim,
+                        GL.AddEventNode(frmMain.ConInformant.conInformantName.IndividualID(True), True, "RESI", "", InfResDate, frmMain.ConInformant.conInformantPlace.ConPlaceAddress.TxtPlace.Text.Trim, frmMain.ConInformant.conInformantPlace.ConPlaceAddress.CombAddresses.Text.Trim,
                                         "", "", Val(Trim(Str(sourceid))), WhereInSource,
                                         Assessment, ImageCount, ASImages, CitationEntryDate, CitationText, Noteid, RTFModeOn, SourceTemplate, "", "", True)
-                        ASLog.AddSubEntry(clsLog.EntryTypesEnum.asIndividual, frmMain.ConInformant.conInformantName(True).ToString.Trim, clsLog.EntryTypesEnum.asFact, "Residence")
+                        ASLog.AddSubEntry(clsLog.EntryTypesEnum.asIndividual, frmMain.ConInformant.conInformantName.IndividualID(True).ToString.Trim, clsLog.EntryTypesEnum.asFact, "Residence")
                     End If
                 End If
 
@@ -795,17 +795,17 @@ Partial Public Class clsBMD
 
             If frmMain.conBirthRegistrationPerson.Value = ASBirthRegistrationPerson.RegistrationPersonEnum.Other Then
                 If frmMain.ConInformant.InformantInFile Then
-                    If frmMain.ConInformant.conInformantName(True) <> -1 Then
+                    If frmMain.ConInformant.conInformantName.IndividualID(True) <> -1 Then
                         If frmMain.ConInformant.conInformantPlace.ConPlaceAddress.TxtPlace.Text.Trim <> "" Or frmMain.ConInformant.conInformantPlace.ConPlaceAddress.CombAddresses.Text.Trim <> "" Then
 
                             Dim InfResDate As String = frmMain.ConEventDate.DateGedcomValue
                             If frmMain.ConRegistrationOrDeathDate.DateGedcomValue <> "" Then InfResDate = frmMain.ConRegistrationOrDeathDate.DateGedcomValue
 
                             'then the place/address has been entered
-                            GL.AddEventNode(frmMain.ConInformant.conInformantName(True), True, "RESI", "", InfResDate, frmMain.ConInformant.conInformantPlace.ConPlaceAddress.TxtPlace.Text.Trim, frmMain.ConInformant.conInformantPlace.ConPlaceAddress.CombAddresses.Text.Trim,
+                            GL.AddEventNode(frmMain.ConInformant.conInformantName.IndividualID(True), True, "RESI", "", InfResDate, frmMain.ConInformant.conInformantPlace.ConPlaceAddress.TxtPlace.Text.Trim, frmMain.ConInformant.conInformantPlace.ConPlaceAddress.CombAddresses.Text.Trim,
                                             "", "", Val(Trim(Str(sourceid))), WhereInSource,
                                             Assessment, ImageCount, ASImages, CitationEntryDate, CitationText, Noteid, RTFModeOn, SourceTemplate, "", "", True)
-                            ASLog.AddSubEntry(clsLog.EntryTypesEnum.asIndividual, frmMain.ConInformant.conInformantName(True).ToString.Trim, clsLog.EntryTypesEnum.asFact, "Residence")
+                            ASLog.AddSubEntry(clsLog.EntryTypesEnum.asIndividual, frmMain.ConInformant.conInformantName.IndividualID(True).ToString.Trim, clsLog.EntryTypesEnum.asFact, "Residence")
                         End If
                     End If
                 End If

@@ -145,22 +145,22 @@ Partial Public Class clsBMD
     Public Sub BMDIndividualChangeName(CurrentIndividualID As Long)
         ' These checks are separate Ifs, not ElseIf, because one person can fill several name
         ' boxes at once and each matching box must be renamed.
-        If frmMain.ConIndividualNameID.IDValue = CurrentIndividualID Then
+        If frmMain.ConIndividualNameID.IndividualID = CurrentIndividualID Then
             frmMain.ConIndividualNameID.TxtName.Text = GL.GetNameGedcomFormat(CurrentIndividualID)
         End If
-        If frmMain.ConFatherNameID.IDValue = CurrentIndividualID Then
+        If frmMain.ConFatherNameID.IndividualID = CurrentIndividualID Then
             frmMain.ConFatherNameID.TxtName.Text = GL.GetNameGedcomFormat(CurrentIndividualID)
         End If
-        If frmMain.ConMotherNameID.IDValue = CurrentIndividualID Then
+        If frmMain.ConMotherNameID.IndividualID = CurrentIndividualID Then
             frmMain.ConMotherNameID.TxtName.Text = GL.GetNameGedcomFormat(CurrentIndividualID)
         End If
-        If frmMain.ConSpouseNameID.IDValue = CurrentIndividualID Then
+        If frmMain.ConSpouseNameID.IndividualID = CurrentIndividualID Then
             frmMain.ConSpouseNameID.TxtName.Text = GL.GetNameGedcomFormat(CurrentIndividualID)
         End If
-        If frmMain.ConSpouseFatherNameID.IDValue = CurrentIndividualID Then
+        If frmMain.ConSpouseFatherNameID.IndividualID = CurrentIndividualID Then
             frmMain.ConSpouseFatherNameID.TxtName.Text = GL.GetNameGedcomFormat(CurrentIndividualID)
         End If
-        If frmMain.ConSpouseMotherNameID.IDValue = CurrentIndividualID Then
+        If frmMain.ConSpouseMotherNameID.IndividualID = CurrentIndividualID Then
             frmMain.ConSpouseMotherNameID.TxtName.Text = GL.GetNameGedcomFormat(CurrentIndividualID)
         End If
 

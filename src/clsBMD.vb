@@ -72,7 +72,7 @@ Partial Public Class clsBMD
         Else
             BMDName = "death"
         End If
-        If frmMain.ConIndividualNameID(True) = -1 Then
+        If frmMain.ConIndividualNameID.IndividualID(True) = -1 Then
             ASMessageBox("You have not specified the individual for this " & BMDName & "!", "Ancestral Sources", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, Nothing)
             Return False
         ElseIf frmMain.ConIndividualNameID.ValidateIsEntry AndAlso
@@ -156,10 +156,10 @@ Partial Public Class clsBMD
                 frmMain.ConMotherNameID.NameChangeCreateRecord()
                 frmMain.ConSpouseNameID.NameChangeCreateRecord()
                 CopyUnlinkedRecordsToTree()
-                IndividualID = frmMain.ConIndividualNameID(True)
-                FatherID = frmMain.ConFatherNameID(True)
-                MotherID = frmMain.ConMotherNameID(True)
-                SpouseID = frmMain.ConSpouseNameID(True)
+                IndividualID = frmMain.ConIndividualNameID.IndividualID(True)
+                FatherID = frmMain.ConFatherNameID.IndividualID(True)
+                MotherID = frmMain.ConMotherNameID.IndividualID(True)
+                SpouseID = frmMain.ConSpouseNameID.IndividualID(True)
                 Return True
             End If
         End If
@@ -171,10 +171,10 @@ Partial Public Class clsBMD
     ''' details, and replaces any existing marriage fact. False means nothing further is recorded.
     ''' </summary>
     Function ValidateAndAddIndividualsMarriageEntry() As Boolean
-        If frmMain.ConIndividualNameID(True) = -1 Then
+        If frmMain.ConIndividualNameID.IndividualID(True) = -1 Then
             ASMessageBox("You have not specified the individual for this marriage!", "Ancestral Sources", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, Nothing)
             Return False
-        ElseIf frmMain.ConSpouseNameID(True) = -1 Then
+        ElseIf frmMain.ConSpouseNameID.IndividualID(True) = -1 Then
             ASMessageBox("You have not specified the spouse for this marriage!", "Ancestral Sources", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, Nothing)
             Return False
         ElseIf Not frmMain.ConIndividualNameID.ValidateCheckEntry("a marriage for a new individual") Then
@@ -193,7 +193,7 @@ Partial Public Class clsBMD
         ElseIf frmMain.ConSpouseMotherNameID.ValidateIsEntry() AndAlso
                Not frmMain.ConSpouseMotherNameID.ValidateCheckEntry("a mother for this spouse") Then
             Return False
-        ElseIf frmMain.ConIndividualNameID(True) = frmMain.ConSpouseNameID(True) Then
+        ElseIf frmMain.ConIndividualNameID.IndividualID(True) = frmMain.ConSpouseNameID.IndividualID(True) Then
             ASMessageBox("You have specified the individual and their spouse to be the same person!", "Ancestral Sources", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, Nothing)
             Return False
         Else
@@ -203,8 +203,8 @@ Partial Public Class clsBMD
             Dim Items As List(Of strucListbox) = Nothing
             Dim ListItem As strucListbox
 
-            IndividualID = frmMain.ConIndividualNameID(True)
-            SpouseID = frmMain.ConSpouseNameID(True)
+            IndividualID = frmMain.ConIndividualNameID.IndividualID(True)
+            SpouseID = frmMain.ConSpouseNameID.IndividualID(True)
             ' get list of all individuals's marriages
             FamilyList = GL.GetIndividualsSpouses(IndividualID)
             Dim SpouseFound As Long = -1 'marriage exists between individual and spouse
@@ -448,10 +448,10 @@ Partial Public Class clsBMD
                 ' FamilyID was declared again as a local, which hides the field. Me.FamilyID is
                 ' the only line that stores the chosen or newly created family on the object.
                 Me.FamilyID = FamilyID
-                FatherID = frmMain.ConFatherNameID(True)
-                MotherID = frmMain.ConMotherNameID(True)
-                SpouseFatherID = frmMain.ConSpouseFatherNameID(True)
-                SpouseMotherID = frmMain.ConSpouseMotherNameID(True)
+                FatherID = frmMain.ConFatherNameID.IndividualID(True)
+                MotherID = frmMain.ConMotherNameID.IndividualID(True)
+                SpouseFatherID = frmMain.ConSpouseFatherNameID.IndividualID(True)
+                SpouseMotherID = frmMain.ConSpouseMotherNameID.IndividualID(True)
                 Return True
             End If
 

@@ -65,7 +65,7 @@ Partial Public Class clsGEDCOMTree
         End If
         Return b
     End Function
-    Function NameSurnameForenames(ByVal ID As Long, ByVal UppercaseSurname As Boolean, ByVal Optional commaspace As Boolean = True, ByVal Optional SuppliedName As String = "") As String
+    Function NameSurnameForenames(ByVal ID As Long, ByVal Optional UppercaseSurname As Boolean = False, ByVal Optional commaspace As Boolean = True, ByVal Optional SuppliedName As String = "") As String
         Dim b As String
         ' A valid ID always wins here, even when SuppliedName is given. NameForenamesSurname reads
         ' SuppliedName whenever it is not empty.
@@ -106,7 +106,7 @@ Partial Public Class clsGEDCOMTree
         End If
         Return c
     End Function
-    Function NameForenamesSurname(ByVal ID As Long, ByVal UppercaseSurname As Boolean, ByVal Optional SuppliedName As String = "") As String
+    Function NameForenamesSurname(ByVal ID As Long, ByVal Optional UppercaseSurname As Boolean = False, ByVal Optional SuppliedName As String = "") As String
         Dim b As String
         ' SuppliedName is used when ID is -1 or when it is not empty. This lets
         ' GetAllNameForenamesSurname format a rebuilt name.
@@ -214,7 +214,7 @@ Partial Public Class clsGEDCOMTree
         End If
         Return b
     End Function
-    Function NameSurname(ByVal ID As Long, ByVal UppercaseSurname As Boolean, ByVal Optional SuppliedName As String = "") As String
+    Function NameSurname(ByVal ID As Long, ByVal Optional UppercaseSurname As Boolean = False, ByVal Optional SuppliedName As String = "") As String
         Dim b As String
         If ID > -1 Then
             b = GetNameGedcomFormat(ID)
@@ -238,7 +238,7 @@ Partial Public Class clsGEDCOMTree
             Return ""
         End If
     End Function
-    Function NameForenames(ByVal ID As Long, ByVal UppercaseForenames As Boolean, ByVal FirstNameOnly As Boolean, ByVal OtherNamesOnly As Boolean, ByVal Optional SuppliedName As String = "") As String
+    Function NameForenames(ByVal ID As Long, ByVal Optional UppercaseForenames As Boolean = False, ByVal Optional FirstNameOnly As Boolean = False, ByVal Optional OtherNamesOnly As Boolean = False, ByVal Optional SuppliedName As String = "") As String
         Dim FullName As String
         If ID > -1 Then
             FullName = GetNameGedcomFormat(ID)
@@ -278,7 +278,7 @@ Partial Public Class clsGEDCOMTree
         End If
         Return strFirstnames
     End Function
-    Function NameInitials(ByVal ID As Long, ByVal Periods As Boolean, ByVal OtherNamesOnly As Boolean, ByVal Optional SuppliedName As String = "") As String
+    Function NameInitials(ByVal ID As Long, ByVal Optional Periods As Boolean = False, ByVal Optional OtherNamesOnly As Boolean = False, ByVal Optional SuppliedName As String = "") As String
         ' Forenames are always uppercased here, so "John Henry" gives "J H", or "J. H." with
         ' Periods.
         Dim strFirstnames = NameForenames(ID, True, False, OtherNamesOnly, SuppliedName)

@@ -169,11 +169,11 @@ Partial Public Class clsGEDCOMTree
                 End While
                 SpouseNode = FindKeywordUnderNodeAtOneLevelBelow(FamilyNode, "WIFE", False)
                 While Not SpouseNode Is Nothing
-                    spouseIDintGEDCOMFormat = clsGEDCOMTree.GetTopLevelID(SpouseNode.value)
+                    spouseIDintGEDCOMFormat = GetTopLevelID(SpouseNode.value)
                     If spouseIDintGEDCOMFormat <> ID Then
                         FamilyID = spouseIDintGEDCOMFormat
                     End If
-                    SpouseNode = clsGEDCOMTree.FindKeywordAfterNodeAtSameLevel(SpouseNode, "WIFE")
+                    SpouseNode = FindKeywordAfterNodeAtSameLevel(SpouseNode, "WIFE")
                 End While
                 If FamilyID <> -1 Then
                     MarrNode = FindKeywordUnderNodeAtOneLevelBelow(FamilyNode, "MARR", False)
@@ -230,7 +230,7 @@ Partial Public Class clsGEDCOMTree
                         End While
                     End If
                 End If
-                FamsNode = clsGEDCOMTree.FindKeywordAfterNodeAtSameLevel(FamsNode, "FAMS")
+                FamsNode = FindKeywordAfterNodeAtSameLevel(FamsNode, "FAMS")
             End While
         End If
         If GetIndividualsMarriages.Count > 0 Then
@@ -730,24 +730,24 @@ Partial Public Class clsGEDCOMTree
         ' Dictionary.Item throws KeyNotFoundException if FamilyID is not a loaded family.
         SpouseNode = FindKeywordUnderNodeAtOneLevelBelow(families.Item(FamilyID), "HUSB", False)
         If Not SpouseNode Is Nothing Then
-            Individual1ID = clsGEDCOMTree.GetTopLevelID(SpouseNode.value)
-            SpouseNode = clsGEDCOMTree.FindKeywordAfterNodeAtSameLevel(SpouseNode, "HUSB")
+            Individual1ID = GetTopLevelID(SpouseNode.value)
+            SpouseNode = FindKeywordAfterNodeAtSameLevel(SpouseNode, "HUSB")
             If Not SpouseNode Is Nothing Then
-                Individual2ID = clsGEDCOMTree.GetTopLevelID(SpouseNode.value)
+                Individual2ID = GetTopLevelID(SpouseNode.value)
                 Exit Sub
             End If
         End If
-        SpouseNode = clsGEDCOMTree.FindKeywordUnderNodeAtOneLevelBelow(families.Item(FamilyID), "WIFE", False)
+        SpouseNode = FindKeywordUnderNodeAtOneLevelBelow(families.Item(FamilyID), "WIFE", False)
         If Not SpouseNode Is Nothing Then
             If Individual1ID = -1 Then
-                Individual1ID = clsGEDCOMTree.GetTopLevelID(SpouseNode.value)
+                Individual1ID = GetTopLevelID(SpouseNode.value)
             Else
-                Individual2ID = clsGEDCOMTree.GetTopLevelID(SpouseNode.value)
+                Individual2ID = GetTopLevelID(SpouseNode.value)
                 Exit Sub
             End If
-            SpouseNode = clsGEDCOMTree.FindKeywordAfterNodeAtSameLevel(SpouseNode, "WIFE")
+            SpouseNode = FindKeywordAfterNodeAtSameLevel(SpouseNode, "WIFE")
             If Not SpouseNode Is Nothing Then
-                Individual2ID = clsGEDCOMTree.GetTopLevelID(SpouseNode.value)
+                Individual2ID = GetTopLevelID(SpouseNode.value)
             End If
         End If
     End Sub
@@ -764,34 +764,34 @@ Partial Public Class clsGEDCOMTree
         ' Dictionary.Item throws KeyNotFoundException if SourceID is not a loaded source.
         SourceNode = sources.Item(SourceID)
 
-        Mainnode = clsGEDCOMTree.FindKeywordUnderNodeAtOneLevelBelow(SourceNode, "TITL", False)
+        Mainnode = FindKeywordUnderNodeAtOneLevelBelow(SourceNode, "TITL", False)
         If Not Mainnode Is Nothing Then
             SourceTitle = Mainnode.value
         Else
             SourceTitle = ""
         End If
-        Mainnode = clsGEDCOMTree.FindKeywordUnderNodeAtOneLevelBelow(SourceNode, "_TYPE", False)
+        Mainnode = FindKeywordUnderNodeAtOneLevelBelow(SourceNode, "_TYPE", False)
         If Not Mainnode Is Nothing Then
             SourceType = Mainnode.value
         Else
             SourceType = ""
         End If
-        Mainnode = clsGEDCOMTree.FindKeywordUnderNodeAtOneLevelBelow(SourceNode, "ABBR", False)
+        Mainnode = FindKeywordUnderNodeAtOneLevelBelow(SourceNode, "ABBR", False)
         If Not Mainnode Is Nothing Then
             SourceShortTitle = Mainnode.value
         Else
             SourceShortTitle = ""
         End If
-        Mainnode = clsGEDCOMTree.FindKeywordUnderNodeAtOneLevelBelow(SourceNode, "OBJE", False)
+        Mainnode = FindKeywordUnderNodeAtOneLevelBelow(SourceNode, "OBJE", False)
         If Not Mainnode Is Nothing Then
             ImagesAttached = True
         Else
             ImagesAttached = False
         End If
-        Mainnode = clsGEDCOMTree.FindKeywordUnderNodeAtOneLevelBelow(SourceNode, "TEXT", False)
+        Mainnode = FindKeywordUnderNodeAtOneLevelBelow(SourceNode, "TEXT", False)
         If Not Mainnode Is Nothing Then
             HasSourceText = True
-            childnode = clsGEDCOMTree.FindKeywordUnderNodeAtOneLevelBelow(Mainnode, "_FMT", False)
+            childnode = FindKeywordUnderNodeAtOneLevelBelow(Mainnode, "_FMT", False)
             If Not childnode Is Nothing Then
                 ' Only a _FMT value of exactly "1" marks the source text as rich text.
                 If childnode.value = "1" Then
@@ -806,12 +806,12 @@ Partial Public Class clsGEDCOMTree
             HasSourceText = False
             HasRichSourceText = False
         End If
-        Mainnode = clsGEDCOMTree.FindKeywordUnderNodeAtOneLevelBelow(SourceNode, "_SRCT", False)
+        Mainnode = FindKeywordUnderNodeAtOneLevelBelow(SourceNode, "_SRCT", False)
         If Not Mainnode Is Nothing Then
             HasTemplatedSource = True
             ' Citation fields count only if the template record pointed to by _SRCT is in
             ' sourcetemplatesWithCitationFields.
-            If sourcetemplatesWithCitationFields.ContainsKey(clsGEDCOMTree.GetTopLevelID(Mainnode.value)) Then
+            If sourcetemplatesWithCitationFields.ContainsKey(GetTopLevelID(Mainnode.value)) Then
                 HasTemplatedSourceCitationFields = True
             Else
                 HasTemplatedSourceCitationFields = False
@@ -826,9 +826,9 @@ Partial Public Class clsGEDCOMTree
         Dim Mainnode As clsGEDCOMNode
 
         SourceNode = sources.Item(SourceID)
-        Mainnode = clsGEDCOMTree.FindKeywordUnderNodeAtOneLevelBelow(SourceNode, "_SRCT", False)
+        Mainnode = FindKeywordUnderNodeAtOneLevelBelow(SourceNode, "_SRCT", False)
         If Not Mainnode Is Nothing Then
-            Return clsGEDCOMTree.GetTopLevelID(Mainnode.value)
+            Return GetTopLevelID(Mainnode.value)
         Else
             ' -1 means the source has no _SRCT template pointer.
             Return -1
@@ -841,7 +841,7 @@ Partial Public Class clsGEDCOMTree
         Dim Mainnode As clsGEDCOMNode
 
         SourceNode = sources.Item(SourceID)
-        Mainnode = clsGEDCOMTree.FindKeywordUnderNodeAtOneLevelBelow(SourceNode, "PUBL", False)
+        Mainnode = FindKeywordUnderNodeAtOneLevelBelow(SourceNode, "PUBL", False)
         If Not Mainnode Is Nothing Then
             Return Mainnode.value
         Else

@@ -1,5 +1,5 @@
 Imports System.IO
-Imports A = AncestralSourcesGlobals
+Imports A = AncestralSources.AncestralSourcesGlobals
 
 Partial Public Class clsGEDCOMTree
 

@@ -1,4 +1,4 @@
-Imports AncestralSourcesGlobals
+Imports AncestralSources.AncestralSourcesGlobals
 Imports System.IO
 Imports System.globalization
 Imports System.Text.RegularExpressions

@@ -324,16 +324,16 @@ Partial Public Class clsOptions
             ' Keys that are only in the current table are dropped.
             If Merge = False Then
                 Accents.Clear()
-                For Each chr In accXlate.Keys
+                For Each chr As Char In accXlate.Keys
                     Accents(chr) = accXlate.Item(chr)
                 Next
             Else
                 ' merge
                 Dim AccentsList As New List(Of Char)
-                For Each chr In Accents.Keys
+                For Each chr As Char In Accents.Keys
                     AccentsList.Add(chr)
                 Next
-                For Each chr In AccentsList
+                For Each chr As Char In AccentsList
                     Dim FHAccents As String = ""
                     ' Existing characters keep their order and only new ones are appended in file
                     ' order. For example, "éè" merged with "èêë" gives "éèêë". The growing string
@@ -349,7 +349,7 @@ Partial Public Class clsOptions
                     End If
                 Next
                 ' Keys found only in the file are added with the file's value unchanged.
-                For Each chr In accXlate.Keys
+                For Each chr As Char In accXlate.Keys
                     If Not Accents.ContainsKey(chr) Then
                         Accents(chr) = accXlate.Item(chr)
                     End If

@@ -131,7 +131,7 @@ Public Class frmCensusCreatorImportExport
             ' Each template's initial tick comes from its Export flag.
             Me.lstCensus.Items.Add(ACensus, ACensus.Export)
 
-            If Not ACensus.FactType = AncestralSourcesGlobals.EnumFactTypes.EventDefault Then
+            If Not ACensus.FactType = clsCensus.EnumCensusFactOption.DefaultFact Then
                 FactsUsed = True
             End If
 
@@ -511,7 +511,7 @@ Public Class frmCensusCreatorImportExport
         If reset = False Then
             ImportPath = modFileRoutines.ImportTemplatesChoose(True)
         Else
-            ImportPath = System.AppDomain.CurrentDomain.BaseDirectory() & "Autotext.xml"
+            ImportPath = System.AppDomain.CurrentDomain.BaseDirectory() & "AutoText.xml"
         End If
 
 

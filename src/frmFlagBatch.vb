@@ -60,7 +60,7 @@ Public Class frmFlagBatch
             Next
 
             ' Add in custom types
-            For Each Typename In {"02", "05", "06", "03", "04"}
+            For Each Typename As String In {"02", "05", "06", "03", "04"}
                 Dim CT As clsGEDCOMTree.strucFlags
                 CT.Flagname = Opt.GetStringValue("FlagName", Typename)
                 CT.FlagTag = Opt.GetStringValue("FlagTag", Typename)

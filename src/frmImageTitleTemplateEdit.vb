@@ -181,12 +181,12 @@ Public Class frmImageTitleTemplateEdit
     Private Sub DisplayKeyPersonListCensus()
 
         Dim ThisSourceID = ReturnSelectedSourceID(frmMain.ddlEditSourceList)
-        Dim CitationList As List(Of EditSourceCitation) = GL.ReturnCitationsForSource(ThisSourceID)
+        Dim CitationList As List(Of clsGEDCOMTree.EditSourceCitation) = GL.ReturnCitationsForSource(ThisSourceID)
         Dim IndividualsArrayList As New ArrayList
 
         Dim ThisCitationNumber As Int32 = 0
         For Each ThisCitation In CitationList
-            If ThisCitation.CitationType = enumSourceCitationTypes.sctIndividualFact Then
+            If ThisCitation.CitationType = clsGEDCOMTree.enumSourceCitationTypes.sctIndividualFact Then
                 If Not IndividualsArrayList.Contains(ThisCitation.ID) Then ' no need to add the same individual twice
                     If ListItemExistsOrTicked(ThisCitationNumber) Then
                         IndividualsArrayList.Add(ThisCitation.ID)

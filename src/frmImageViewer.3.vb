@@ -230,7 +230,7 @@ Partial Public Class frmImageViewer
         frmImageViewer_Resize(Nothing, Nothing)
         Call DisplayImage()
     End Sub
-    Private Sub LoadImage(PicLocation As String, ByRef PastedImage As Image)
+    Private Sub LoadImage(PicLocation As String, Optional ByRef PastedImage As Image = Nothing)
         Dim FileExists As Boolean
 
         FileExists = True

@@ -355,7 +355,7 @@ Private Sub DisplayExistingImageList()
         Next KeyValue
         SourceFilterList.Clear()
 
-        Dim AutoTextKeyword As String = AutoTextFunctions.GetSourceTypeKeywordValue(CurrentEntryType).ToUpper()
+        Dim AutoTextKeyword As String = AutoTextFunctions.GetSourceTypeKeywordValue(CurrentEntryType, False).ToUpper()
 
         If InStr(SourceImageTitle.ToUpper(), AutoTextKeyword) > 0 OrElse
           InStr(SourceImagePath.ToUpper(), AutoTextKeyword) > 0 Then

@@ -6,6 +6,7 @@ Imports System.Windows.Forms.VisualStyles.VisualStyleElement
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
+    Private Declare Function ShowScrollBar Lib "user32.dll" (ByVal hWnd As IntPtr, ByVal wBar As Integer, ByVal bShow As Boolean) As Boolean
 
 #Region "Tab Control Resize Events"
 

@@ -55,12 +55,12 @@ Partial Public Class frmMain
                 conTreeView.IndividualsAddedUpdate(Individual.IndividualID)
             Next
         Else
-            conTreeView.IndividualsAddedUpdate(ConIndividualNameID.IndividID)
-            conTreeView.IndividualsAddedUpdate(ConFatherNameID.IndividID)
-            conTreeView.IndividualsAddedUpdate(ConMotherNameID.IndividID)
-            conTreeView.IndividualsAddedUpdate(ConSpouseFatherNameID.IndividID)
-            conTreeView.IndividualsAddedUpdate(ConSpouseMotherNameID.IndividID)
-            conTreeView.IndividualsAddedUpdate(ConInformant.conInformantName.IndividID)
+            conTreeView.IndividualsAddedUpdate(ConIndividualNameID.IndividualID)
+            conTreeView.IndividualsAddedUpdate(ConFatherNameID.IndividualID)
+            conTreeView.IndividualsAddedUpdate(ConMotherNameID.IndividualID)
+            conTreeView.IndividualsAddedUpdate(ConSpouseFatherNameID.IndividualID)
+            conTreeView.IndividualsAddedUpdate(ConSpouseMotherNameID.IndividualID)
+            conTreeView.IndividualsAddedUpdate(ConInformant.conInformantName.IndividualID)
 
             For Each AssocIndivid As ASLinkedIndividuals.AssocIndivid In ConLinkedIndividuals.lstAssociated.Items
                 ' An IndID of -1 is an associated entry without a linked individual, so it is

@@ -267,9 +267,9 @@ Partial Public Class frmMain
         ConIndividualOccupation.Clear() : ConSpouseOccupation.Clear()
 
         'retain father
-        If Not RetainedSettings.RetainSettings Or (RetainedSettings.RetainSettings AndAlso RetainedSettings.FatherID = -1) Then ConFatherNameID.Clear(True) Else ConFatherNameID.Value = RetainedSettings.FatherID
+        If Not RetainedSettings.RetainSettings Or (RetainedSettings.RetainSettings AndAlso RetainedSettings.FatherID = -1) Then ConFatherNameID.Clear(True) Else ConFatherNameID.IndividualID = RetainedSettings.FatherID
         'retain mother
-        If Not RetainedSettings.RetainSettings Or (RetainedSettings.RetainSettings AndAlso RetainedSettings.MotherID = -1) Then ConMotherNameID.Clear(True) Else ConMotherNameID.Value = RetainedSettings.MotherID
+        If Not RetainedSettings.RetainSettings Or (RetainedSettings.RetainSettings AndAlso RetainedSettings.MotherID = -1) Then ConMotherNameID.Clear(True) Else ConMotherNameID.IndividualID = RetainedSettings.MotherID
 
 
         conBirthRegistrationPerson.Value = ASBirthRegistrationPerson.RegistrationPersonEnum.None

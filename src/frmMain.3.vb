@@ -57,11 +57,11 @@ Partial Public Class frmMain
 
   End Function
 
-  Private Sub txtFindName_KeyUp(sender As Object, e As KeyEventArgs)
+  Private Sub txtFindName_KeyUp(sender As Object, e As KeyEventArgs) Handles txtFindName.KeyUp
 
   End Sub
 
-  Private Sub txtFindID_KeyUp(sender As Object, e As KeyEventArgs)
+  Private Sub txtFindID_KeyUp(sender As Object, e As KeyEventArgs) Handles txtFindID.KeyUp
     Dim l As Long
 
     If Len(txtFindID.Text) > 0 Then
@@ -118,14 +118,14 @@ Partial Public Class frmMain
     lstAllIndividuals.SelectedIndex = i
   End Sub
 
-  Private Sub ValidationDigitsOnly(sender As Object, e As System.Windows.Forms.KeyPressEventArgs)
+  Private Sub ValidationDigitsOnly(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles txtFindID.KeyPress
     ' Control characters are allowed so that Backspace and similar keys still work.
     If Char.IsDigit(e.KeyChar) = False And Char.IsControl(e.KeyChar) = False Then
       e.Handled = True
     End If
   End Sub
 
-  Private Sub lstAllIndividuals_SelectedIndexChanged(sender As Object, e As EventArgs)
+  Private Sub lstAllIndividuals_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstAllIndividuals.SelectedIndexChanged
     'Selects and displays the individual according to their individual reference via the ListBox
     Dim LBEntry As strucListbox
 
@@ -166,7 +166,8 @@ Partial Public Class frmMain
     End If
   End Sub
 
-  Private Sub LstIndividualListBoxes_SelectedIndexChanged(sender As Object, e As EventArgs)
+  Private Sub LstIndividualListBoxes_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstSpouses.SelectedIndexChanged, lstParents.SelectedIndexChanged,
+                                                                                                    lstChildren.SelectedIndexChanged, LstSiblings.SelectedIndexChanged
     'Selects and displays the individual according to their individual reference via the ListBox
     Dim LBEntry As strucListbox
 
@@ -183,7 +184,8 @@ Partial Public Class frmMain
 
   End Sub
 
-  Private Sub LstIndividualListBoxes_DoubleClick(sender As Object, e As EventArgs)
+  Private Sub LstIndividualListBoxes_DoubleClick(sender As Object, e As EventArgs) Handles lstAllIndividuals.DoubleClick, lstSpouses.DoubleClick, lstParents.DoubleClick,
+                                                                                           lstChildren.DoubleClick, LstSiblings.DoubleClick
     If CmdSelectIndividual.Enabled = True Then CmdSelectIndividual_Click(sender, e)
   End Sub
 
@@ -312,7 +314,8 @@ Partial Public Class frmMain
     Next
   End Sub
 
-  Private Sub lstToolTips_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs)
+  Private Sub lstToolTips_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles lstAllIndividuals.MouseMove, lstSpouses.MouseMove,
+    lstParents.MouseMove, lstChildren.MouseMove, LstSiblings.MouseMove, lstCensusBMDHistory.MouseMove, labIndNameTitleFont.MouseMove, labIndBirthDate.MouseMove, LabIndDeathDate.MouseMove
     Dim index As Integer
     Dim g As Graphics
 
@@ -356,7 +359,7 @@ Partial Public Class frmMain
     End Try
   End Sub
 
-  Private Sub ddlRecordType_SelectedIndexChanged(sender As Object, e As EventArgs)
+  Private Sub ddlRecordType_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ddlRecordType.SelectedIndexChanged
     Dim UserResponse As DialogResult
     Dim Country As String
 
@@ -412,7 +415,7 @@ Partial Public Class frmMain
 
   End Sub
 
-  Private Sub DDLCensusCountries_SelectedIndexChanged(sender As Object, e As EventArgs)
+  Private Sub DDLCensusCountries_SelectedIndexChanged(sender As Object, e As EventArgs) Handles DDLCensusCountries.SelectedIndexChanged
     Dim UserResponse As DialogResult
     Dim Country As String
 
@@ -463,7 +466,7 @@ Partial Public Class frmMain
     End If
   End Sub
 
-  Public Sub DDLCensusYear_SelectedIndexChanged(sender As Object, e As EventArgs)
+  Public Sub DDLCensusYear_SelectedIndexChanged(sender As Object, e As EventArgs) Handles DDLCensusYear.SelectedIndexChanged
     Dim UserResponse As DialogResult
     Dim CensusYear As String
 
@@ -556,7 +559,7 @@ Partial Public Class frmMain
 
   End Sub
 
-  Private Sub txtcensusdate_LostFocus(sender As Object, e As EventArgs)
+  Private Sub txtcensusdate_LostFocus(sender As Object, e As EventArgs) Handles txtcensusdate.LostFocus
     ' This guard stops a nested run while the text, the error icon and the auto text are being
     ' updated below.
     If InLostFocusTxtCensusDate = True Then Exit Sub

@@ -103,8 +103,8 @@ Partial Public Class frmMain
                     Else
                         ' A bare trailing year unit is dropped, so "7y" is stored as "7". "1y 6m"
                         ' ends in "m" and is kept as typed.
-                        If Right(tbc.txtTextBox.Text, 1) = "y" Then
-                            tbc.txtTextBox.Text = Left(tbc.txtTextBox.Text, Len(tbc.txtTextBox.Text) - 1)
+                        If Strings.Right(tbc.txtTextBox.Text, 1) = "y" Then
+                            tbc.txtTextBox.Text = Strings.Left(tbc.txtTextBox.Text, Len(tbc.txtTextBox.Text) - 1)
                         End If
                     End If
 

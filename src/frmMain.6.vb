@@ -128,14 +128,14 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub ChangeParentFollowingNewIndividual(ByVal Ind As ASIndividualNameID, ByVal Fath As ASIndividualNameID, ByVal Moth As ASIndividualNameID)
         ' Nothing is done unless the person is set and at least one parent box is empty.
-        If Ind.ID <> -1 And (Fath.ID = -1 Or Moth.ID = -1) Then
-            Dim Parents As List(Of clsGEDCOMTree.FamilyParentStruc) = GL.GetIndividualFamilyParents(Ind.ID)
+        If Ind.IndividualID <> -1 And (Fath.IndividualID = -1 Or Moth.IndividualID = -1) Then
+            Dim Parents As List(Of clsGEDCOMTree.FamilyParentStruc) = GL.GetIndividualFamilyParents(Ind.IndividualID)
             Dim SamePair As Boolean = False
 
             ' First pass: if some family already has exactly the shown pair, in either order, the
             ' boxes are left as they are.
             For Each Parent As clsGEDCOMTree.FamilyParentStruc In Parents
-                If (Parent.Parent1 = Fath.ID And Parent.Parent2 = Moth.ID) Or (Parent.Parent2 = Fath.ID And Parent.Parent1 = Moth.ID) Then
+                If (Parent.Parent1 = Fath.IndividualID And Parent.Parent2 = Moth.IndividualID) Or (Parent.Parent2 = Fath.IndividualID And Parent.Parent1 = Moth.IndividualID) Then
                     SamePair = True
                     Exit For
                 End If
@@ -146,21 +146,21 @@ Partial Public Class frmMain
                 ' family that holds that parent with a real partner. The <> -1 tests stop an empty
                 ' box from matching an empty family slot.
                 For Each Parent As clsGEDCOMTree.FamilyParentStruc In Parents
-                    If Parent.Parent1 = Fath.ID And Parent.Parent1 <> -1 And Parent.Parent2 > -1 And Moth.ID = -1 Then
+                    If Parent.Parent1 = Fath.IndividualID And Parent.Parent1 <> -1 And Parent.Parent2 > -1 And Moth.IndividualID = -1 Then
                         SamePair = True
-                        Moth.ID = Parent.Parent2
+                        Moth.IndividualID = Parent.Parent2
                         Exit For
-                    ElseIf Parent.Parent1 = Moth.ID And Parent.Parent1 <> -1 And Parent.Parent2 > -1 And Fath.ID = -1 Then
+                    ElseIf Parent.Parent1 = Moth.IndividualID And Parent.Parent1 <> -1 And Parent.Parent2 > -1 And Fath.IndividualID = -1 Then
                         SamePair = True
-                        Fath.ID = Parent.Parent2
+                        Fath.IndividualID = Parent.Parent2
                         Exit For
-                    ElseIf Parent.Parent2 = Fath.ID And Parent.Parent2 <> -1 And Parent.Parent1 > -1 And Moth.ID = -1 Then
+                    ElseIf Parent.Parent2 = Fath.IndividualID And Parent.Parent2 <> -1 And Parent.Parent1 > -1 And Moth.IndividualID = -1 Then
                         SamePair = True
-                        Moth.ID = Parent.Parent1
+                        Moth.IndividualID = Parent.Parent1
                         Exit For
-                    ElseIf Parent.Parent2 = Moth.ID And Parent.Parent2 <> -1 And Parent.Parent1 > -1 And Fath.ID = -1 Then
+                    ElseIf Parent.Parent2 = Moth.IndividualID And Parent.Parent2 <> -1 And Parent.Parent1 > -1 And Fath.IndividualID = -1 Then
                         SamePair = True
-                        Fath.ID = Parent.Parent1
+                        Fath.IndividualID = Parent.Parent1
                         Exit For
                     End If
                 Next
@@ -168,19 +168,19 @@ Partial Public Class frmMain
                 ' Third pass, used only when both boxes are empty: each family's parent is placed
                 ' by link type. The loop does not exit, so a later family overwrites values taken
                 ' from an earlier one.
-                If SamePair = False And Fath.ID = -1 And Moth.ID = -1 Then
+                If SamePair = False And Fath.IndividualID = -1 And Moth.IndividualID = -1 Then
                     For Each Parent As clsGEDCOMTree.FamilyParentStruc In Parents
                         If Parent.Parent1 > -1 Then
-                            If Parent.Parent1Type = clsGEDCOMTree.eLinkType.Father Then
-                                Fath.ID = Parent.Parent1
+                            If Parent.Parent1Type = clsGEDCOMTree.enumFamilyIndividualType.fiHusband Then
+                                Fath.IndividualID = Parent.Parent1
                             Else
-                                Moth.ID = Parent.Parent1
+                                Moth.IndividualID = Parent.Parent1
                             End If
                         ElseIf Parent.Parent2 > -1 Then
-                            If Parent.Parent2Type = clsGEDCOMTree.eLinkType.Father Then
-                                Fath.ID = Parent.Parent2
+                            If Parent.Parent2Type = clsGEDCOMTree.enumFamilyIndividualType.fiHusband Then
+                                Fath.IndividualID = Parent.Parent2
                             Else
-                                Moth.ID = Parent.Parent2
+                                Moth.IndividualID = Parent.Parent2
                             End If
                         End If
                     Next

@@ -502,7 +502,7 @@ Partial Public Class frmMain
         If CurrentEntryType <> NewEntryType And CurrentGEDCOMFilePath <> "" Then
             ' With a file open, switching type needs confirmation and discards all pending new
             ' records. Choosing the type already shown does nothing.
-            If ConfirmCloseFileOrChangeEntryType Then
+            If ConfirmCloseFileOrChangeEntryType(False, 0) Then
                 RetainedSettings.Clear()
                 DeleteAllNewRecordsToAdd()
                 'clear entry screen, preserving repository, source type and author if needed

@@ -9,39 +9,39 @@ Partial Public Class frmMain
     Friend WithEvents ConRefIDOther As AncestralSources.ASRefIDOther
     Friend WithEvents EditListsMenuItem As ToolStripMenuItem
 
-    Private SelectedIndividual As Long = -1L
-    Private FocusIndividual As Long = -1L
+    Friend SelectedIndividual As Long = -1L
+    Friend FocusIndividual As Long = -1L
     Private ValidateFailed As Boolean = False
-    Private CensusGridMinWidth As Long = -1L
+    Friend CensusGridMinWidth As Long = -1L
     Private GrdCensusRowSelected As Integer = -1
     Private LstBoxDisplayOnly As Boolean = False
-    Private CensusGridAutoSized As Boolean = False
+    Friend CensusGridAutoSized As Boolean = False
     Private InFormActivated As Boolean = False
     Private Reloading As Boolean = False
-    Private Saving As Boolean = False
+    Friend Saving As Boolean = False
     Private SourceTextEdited As Boolean = False
     Private BeenInFormLoad As Boolean = False
     Private ReloadHasOccurred As Boolean = False
     Private InFormLoad As Boolean = False
     Private InSourceTitleDecision As Boolean = False
-    Private HideFather As Boolean = False
-    Private HideMother As Boolean = False
-    Private HideSpouse As Boolean = False
+    Friend HideFather As Boolean = False
+    Friend HideMother As Boolean = False
+    Friend HideSpouse As Boolean = False
     Private PreviousLongTitle As String = ""
     Private PreviousShortTitle As String = ""
     Private TitleLongWarning As Boolean = True
     Private TitleShortWarning As Boolean = True
-    Private TitleLong As Boolean = True
-    Private CurrentLongTitle As String = ""
-    Private CurrentShortTitle As String = ""
-    Private CensusKeyPerson As Integer = -1
+    Friend TitleLong As Boolean = True
+    Friend CurrentLongTitle As String = ""
+    Friend CurrentShortTitle As String = ""
+    Friend CensusKeyPerson As Integer = -1
     Private FitClicked As Boolean = False
     Private InLostFocusTxtCensusDate As Boolean = False
     Private RepositoryRetainAcrossSource As Long = -1L
     Private PreviousMenuScalingApplied As Integer = Me.DeviceDpi
     Private ClosingFromReload As Boolean = False
     Private PrevDDLCountryIndex As Integer = -1
-    Private PrevDDLCensusYear As String = ""
+    Friend PrevDDLCensusYear As String = ""
     Private PrevDDLRecordTypeIndex As Integer = -1
     Private GrdCensustextplacedown As Boolean = False
     Private GrdCensusCurrentKeyDown As Char = ChrW(0)
@@ -49,6 +49,9 @@ Partial Public Class frmMain
     Private GrdCensuslastkeydownpos As Integer = 0
     Private GrdCensusIgnoreKeyDown As Boolean = False
     Private GrdCensusIgnoreKeyUp As Boolean = False
+    Private SourceText As Boolean = False
+    Private PrevMousePosition As Point
+    Friend AutoTextTemplate As clsAutoText.clsAutoTextTemplate
 
     Public Sub New()
         MyBase.New()
@@ -148,6 +151,7 @@ Partial Public Class frmMain
         ElseIf CurrentEntryType <> "10" Then
             CommandLineArguments.SourceID()
         End If
+        LoadFonts()
         FirstLoad()
         DisableMainScreen()
         SetupInitialScreen()

@@ -6,6 +6,15 @@ Public Class frmMessageBoxGeneric
 		Dim ButtonPressed As Integer
 		Dim CheckBoxTicked As Boolean
 	End Structure
+	'Passed as DefaultButton: OK_or_Cancel makes the first (OK) button the default one
+	Public Enum EnumMessageBoxTypes
+		OK_or_Cancel = 0
+	End Enum
+	'Compared with ReturnResult.ButtonPressed: 0 is the first button, 1 the second
+	Public Enum EnumMessageBoxGenericResult
+		OK = 0
+		Cancel = 1
+	End Enum
 
 	''' <summary>
 	''' Button2Text is shown only when Button1Text is non-empty. An empty CheckBoxCaption hides the

@@ -211,9 +211,9 @@ Module modNewRecords
                     BMDFunctions.BMDIndividualChangeName(IndividualID)
                     Exit Sub
                 ElseIf Not SelectedFound Then
-                    If frmMain.ConIndividualNameID(True) = IndividualID Then frmMain.ConIndividualNameID.Clear(True)
-                    If frmMain.ConFatherNameID(True) = IndividualID Then frmMain.ConFatherNameID.Clear(True)
-                    If frmMain.ConMotherNameID(True) = IndividualID Then frmMain.ConMotherNameID.Clear(True)
+                    If frmMain.ConIndividualNameID.IndividualID(True) = IndividualID Then frmMain.ConIndividualNameID.Clear(True)
+                    If frmMain.ConFatherNameID.IndividualID(True) = IndividualID Then frmMain.ConFatherNameID.Clear(True)
+                    If frmMain.ConMotherNameID.IndividualID(True) = IndividualID Then frmMain.ConMotherNameID.Clear(True)
                     frmMain.ConLinkedIndividuals.CheckEntriesFollowingReload(False)
                     frmMain.AutoUpdateAutoText()
                 End If
@@ -222,12 +222,12 @@ Module modNewRecords
                     BMDFunctions.BMDIndividualChangeName(IndividualID)
                     Exit Sub
                 ElseIf Not SelectedFound Then
-                    If frmMain.ConIndividualNameID(True) = IndividualID Then frmMain.ConIndividualNameID.Clear(True)
-                    If frmMain.ConSpouseNameID(True) = IndividualID Then frmMain.ConSpouseNameID.Clear(True)
-                    If frmMain.ConFatherNameID(True) = IndividualID Then frmMain.ConFatherNameID.Clear(True)
-                    If frmMain.ConMotherNameID(True) = IndividualID Then frmMain.ConMotherNameID.Clear(True)
-                    If frmMain.ConSpouseFatherNameID(True) = IndividualID Then frmMain.ConSpouseFatherNameID.Clear(True)
-                    If frmMain.ConSpouseMotherNameID(True) = IndividualID Then frmMain.ConSpouseMotherNameID.Clear(True)
+                    If frmMain.ConIndividualNameID.IndividualID(True) = IndividualID Then frmMain.ConIndividualNameID.Clear(True)
+                    If frmMain.ConSpouseNameID.IndividualID(True) = IndividualID Then frmMain.ConSpouseNameID.Clear(True)
+                    If frmMain.ConFatherNameID.IndividualID(True) = IndividualID Then frmMain.ConFatherNameID.Clear(True)
+                    If frmMain.ConMotherNameID.IndividualID(True) = IndividualID Then frmMain.ConMotherNameID.Clear(True)
+                    If frmMain.ConSpouseFatherNameID.IndividualID(True) = IndividualID Then frmMain.ConSpouseFatherNameID.Clear(True)
+                    If frmMain.ConSpouseMotherNameID.IndividualID(True) = IndividualID Then frmMain.ConSpouseMotherNameID.Clear(True)
                     frmMain.ConLinkedIndividuals.CheckEntriesFollowingReload(False)
                     frmMain.AutoUpdateAutoText()
                 End If
@@ -236,9 +236,9 @@ Module modNewRecords
                     BMDFunctions.BMDIndividualChangeName(IndividualID)
                     Exit Sub
                 ElseIf Not SelectedFound Then
-                    If frmMain.ConIndividualNameID(True) = IndividualID Then frmMain.ConIndividualNameID.Clear(True)
-                    If frmMain.ConSpouseNameID(True) = IndividualID Then frmMain.ConSpouseNameID.Clear(True)
-                    If frmMain.ConFatherNameID(True) = IndividualID Then frmMain.ConFatherNameID.Clear(True)
+                    If frmMain.ConIndividualNameID.IndividualID(True) = IndividualID Then frmMain.ConIndividualNameID.Clear(True)
+                    If frmMain.ConSpouseNameID.IndividualID(True) = IndividualID Then frmMain.ConSpouseNameID.Clear(True)
+                    If frmMain.ConFatherNameID.IndividualID(True) = IndividualID Then frmMain.ConFatherNameID.Clear(True)
                     frmMain.ConLinkedIndividuals.CheckEntriesFollowingReload(False)
                     frmMain.AutoUpdateAutoText()
                 End If
@@ -247,10 +247,10 @@ Module modNewRecords
                     BMDFunctions.BMDIndividualChangeName(IndividualID)
                     Exit Sub
                 ElseIf Not SelectedFound Then
-                    If frmMain.ConIndividualNameID(True) = IndividualID Then frmMain.ConIndividualNameID.Clear(True)
-                    If frmMain.ConSpouseNameID(True) = IndividualID Then frmMain.ConSpouseNameID.Clear(True)
-                    If frmMain.ConFatherNameID(True) = IndividualID Then frmMain.ConFatherNameID.Clear(True)
-                    If frmMain.ConInformant.conInformantName(True) = IndividualID Then frmMain.ConInformant.conInformantName.Clear(True)
+                    If frmMain.ConIndividualNameID.IndividualID(True) = IndividualID Then frmMain.ConIndividualNameID.Clear(True)
+                    If frmMain.ConSpouseNameID.IndividualID(True) = IndividualID Then frmMain.ConSpouseNameID.Clear(True)
+                    If frmMain.ConFatherNameID.IndividualID(True) = IndividualID Then frmMain.ConFatherNameID.Clear(True)
+                    If frmMain.ConInformant.conInformantName.IndividualID(True) = IndividualID Then frmMain.ConInformant.conInformantName.Clear(True)
                     frmMain.ConLinkedIndividuals.CheckEntriesFollowingReload(False)
                     frmMain.AutoUpdateAutoText()
                 End If

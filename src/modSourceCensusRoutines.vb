@@ -31,11 +31,10 @@ Public Module modSourceCensusRoutines
             Dim KeyField As String
 
             ''' <summary>
-            ''' Me = New resets every field first. An empty title defaults to the item itself, so
+            ''' An empty title defaults to the item itself, so
             ''' New("M", "Married") shows as "M (Title: Married)" and New("Deaf") as "Deaf".
             ''' </summary>
             Public Sub New(l As String, Optional n As String = "", Optional k As String = "")
-                Me = New strucColumnItemList
                 ListItem = l
                 If n = "" Then
                     NoteTitle = l

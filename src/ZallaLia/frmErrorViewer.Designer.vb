@@ -1,5 +1,4 @@
 Imports AncestralSources
-Namespace Global.ZallaLia
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class frmErrorViewer
     Inherits System.Windows.Forms.Form
@@ -26,14 +25,14 @@ Partial Class frmErrorViewer
     Private Sub InitializeComponent()
         Me.PanMain = New System.Windows.Forms.Panel()
         Me.lblTopMessage = New System.Windows.Forms.Label()
-        Me.txtErrorText = New ZallaLia.clsExtendedTextBox()
+        Me.txtErrorText = New AncestralSources.clsExtendedTextBox()
         Me.LabFile = New System.Windows.Forms.Label()
         Me.LabEntryType = New System.Windows.Forms.Label()
         Me.LabEntryTime = New System.Windows.Forms.Label()
         Me.Panel1 = New System.Windows.Forms.Panel()
-        Me.cmdExitAS = New ZallaLia.clsExtendedButton()
-        Me.cmdCopy = New ZallaLia.clsExtendedButton()
-        Me.cmdOK = New ZallaLia.clsExtendedButton()
+        Me.cmdExitAS = New AncestralSources.clsExtendedButton()
+        Me.cmdCopy = New AncestralSources.clsExtendedButton()
+        Me.cmdOK = New AncestralSources.clsExtendedButton()
         Me.PanMain.SuspendLayout()
         Me.Panel1.SuspendLayout()
         Me.SuspendLayout()
@@ -190,4 +189,3 @@ Partial Class frmErrorViewer
     Friend WithEvents cmdCopy As clsExtendedButton
     Friend WithEvents cmdExitAS As clsExtendedButton
 End Class
-End Namespace

@@ -1,5 +1,4 @@
 Imports AncestralSources
-Namespace Global.ZallaLia
 Public Class frmErrorViewer
 
     Private Sub frmLogFileViewer_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
@@ -76,4 +75,3 @@ Public Class frmErrorViewer
     End Sub
 
 End Class
-End Namespace
