@@ -131,10 +131,11 @@ Public Class ASOccupationControl
         End Get
     End Property
     Private Sub ASOccupationControl_Load(sender As Object, e As EventArgs) Handles Me.Load
+        AddDpiHandler(Me, "ASOccupationControl_Resize", "DpiChangedAfterParent", cmbOccupation)
         ASOccupationControl_Resize(Nothing, Nothing)
         SetColours()
     End Sub
-    Public Sub ASOccupationControl_Resize(sender As Object, e As EventArgs) Handles Me.Resize, Me.FontChanged, cmbOccupation.DpiChangedAfterParent
+    Public Sub ASOccupationControl_Resize(sender As Object, e As EventArgs) Handles Me.Resize, Me.FontChanged
         SetControlSizeToRight(cmbOccupation, 5)
         ' The link must be placed before the label is sized, since the label stops short of it.
         SetControlLocationRightAligned(lnkClear, 5)

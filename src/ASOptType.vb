@@ -3,6 +3,7 @@ Public Class ASOptType
     Private _optionClass As clsOptions = Nothing
 
     Private Sub ASOptType_Load(sender As Object, e As EventArgs) Handles Me.Load
+        AddDpiHandler(Me, "ASOptType_Resize", "DpiChangedAfterParent", Me)
         ' Set the background colour to the sub-panel colour of the current colour scheme
         If ColourSchemeCurrent IsNot Nothing Then
             Me.BackColor = ColourSchemeCurrent.ColourSubPanel
@@ -81,7 +82,7 @@ Public Class ASOptType
     ''' Load and Reset also call this directly with Nothing arguments, so sender and e must not be
     ''' used.
     ''' </summary>
-    Private Sub ASOptType_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize, MyBase.FontChanged, MyBase.DpiChangedAfterParent
+    Private Sub ASOptType_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize, MyBase.FontChanged
         GroupBox1.Left = 0
         GroupBox1.Top = 0
         GroupBox1.Width = Me.Width

@@ -62,7 +62,7 @@ Public Class ASOptionAssessment
         ASOptionAssessment_Resize(Nothing, Nothing)
     End Sub
 
-    Private Sub ASOptionAssessment_Resize(sender As Object, e As EventArgs) Handles Me.Resize, Me.FontChanged, Me.DpiChangedAfterParent
+    Private Sub ASOptionAssessment_Resize(sender As Object, e As EventArgs) Handles Me.Resize, Me.FontChanged
         GrpAssessment.Left = 0
         GrpAssessment.Top = 0
         GrpAssessment.Width = Me.Width

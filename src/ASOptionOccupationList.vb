@@ -35,6 +35,7 @@ Public Class ASOptionOccupationList
     End Property
 
     Private Sub ASOptionOccupationList_Load(sender As Object, e As EventArgs) Handles Me.Load
+        AddDpiHandler(Me, "ASOptType_Resize", "DpiChangedAfterParent", Me)
         If ColourSchemeCurrent IsNot Nothing Then Me.BackColor = ColourSchemeCurrent.ColourSubPanel
         ' Sizes the drop-down to the panel width before any resize event arrives.
         ASOptType_Resize(Nothing, Nothing)
@@ -74,7 +75,7 @@ Public Class ASOptionOccupationList
         End If
     End Sub
 
-    Private Sub ASOptType_Resize(sender As Object, e As EventArgs) Handles Me.Resize, Me.FontChanged, Me.DpiChangedAfterParent
+    Private Sub ASOptType_Resize(sender As Object, e As EventArgs) Handles Me.Resize, Me.FontChanged
         SetControlSizeToRight(cmbOccupation, 5)
     End Sub
 End Class

@@ -42,7 +42,7 @@ Public Class ASOptionShortTitleTemplate
         ASOptionShortTitleTemplate_Resize(Nothing, Nothing)
     End Sub
 
-    Private Sub ASOptionShortTitleTemplate_Resize(sender As Object, e As EventArgs) Handles Me.Resize, Me.FontChanged, Me.DpiChangedAfterParent
+    Private Sub ASOptionShortTitleTemplate_Resize(sender As Object, e As EventArgs) Handles Me.Resize, Me.FontChanged
         ' The template sits under the check box and takes the rest of the control.
         conTemplate.Left = 0
         conTemplate.Top = chkShortTitle.Bottom + 3

@@ -385,7 +385,7 @@ Public Class ASOptionTitleTemplate
     ''' <summary>
     ''' This is also run on font and DPI changes, because both alter control sizes.
     ''' </summary>
-    Public Sub ASOptionTitleTemplate_Resize(sender As Object, e As EventArgs) Handles Me.Resize, Me.FontChanged, Me.DpiChangedAfterParent
+    Public Sub ASOptionTitleTemplate_Resize(sender As Object, e As EventArgs) Handles Me.Resize, Me.FontChanged
         GrpTitle.Left = 0
         GrpTitle.Top = 0
         GrpTitle.Width = Me.Width
@@ -398,6 +398,7 @@ Public Class ASOptionTitleTemplate
     End Sub
 
     Private Sub ASOptionTitleTemplate_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        AddDpiHandler(Me, "ASOptionTitleTemplate_Resize", "DpiChangedAfterParent", Me)
         If ASFont IsNot Nothing Then Lanlevo_Sources_Functions.UpdateContextMenuStripColourFont(MnuKeywords, Me.ParentForm.Font, False)
         ' Runs the layout once with the sizes known at load.
         ASOptionTitleTemplate_Resize(Nothing, Nothing)

@@ -57,10 +57,13 @@ Partial Public Class ASRichText
     End Sub
 
     Private PreviewHandled As Boolean = False
-    Private PreviousToolBarScalingApplied As Integer = Me.DeviceDpi
+    Private PreviousToolBarScalingApplied As Integer = DeviceDpiOf(Me)
     Private BeforeDPIChangeRTF As String = ""
 
     Private Sub ASRichText_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+        AddDpiHandler(Me, "Panel1_DpiChangedAfterParent", "DpiChangedAfterParent", Panel1)
+        AddDpiHandler(Me, "ASRichText_DpiChangedAfterParent", "DpiChangedAfterParent", Me)
+        AddDpiHandler(Me, "ASRichText_DpiChangedBeforeParent", "DpiChangedBeforeParent", Me)
         ' TextUpdated stays suppressed while the control sets its fonts and lists.
         IgnoreRTFUpdate = True
         Dim MyRender As New MyRenderer

@@ -471,7 +471,7 @@ Partial Public Class ASRichText
         End If
     End Sub
 
-    Private Sub Panel1_DpiChangedAfterParent(sender As Object, e As EventArgs) Handles Panel1.DpiChangedAfterParent
+    Private Sub Panel1_DpiChangedAfterParent(sender As Object, e As EventArgs)
 
         'Update font of toolbar, context menu and each item within them to reflect DPI change
 
@@ -503,7 +503,7 @@ Partial Public Class ASRichText
         End If
     End Sub
 
-    Private Sub ASRichText_DpiChangedAfterParent(sender As Object, e As EventArgs) Handles Me.DpiChangedAfterParent
+    Private Sub ASRichText_DpiChangedAfterParent(sender As Object, e As EventArgs)
         ' IgnoreRTFUpdate is raised around the restore so change handlers ignore it. The text
         ' saved before scaling replaces whatever scaling did to the RTF.
         IgnoreRTFUpdate = True
@@ -514,7 +514,7 @@ Partial Public Class ASRichText
         IgnoreRTFUpdate = False
     End Sub
 
-    Private Sub ASRichText_DpiChangedBeforeParent(sender As Object, e As EventArgs) Handles Me.DpiChangedBeforeParent
+    Private Sub ASRichText_DpiChangedBeforeParent(sender As Object, e As EventArgs)
         'Store rtf
         BeforeDPIChangeRTF = rtfSource.Rtf
     End Sub

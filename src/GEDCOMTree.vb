@@ -242,11 +242,11 @@ Partial Public Class clsGEDCOMTree
 
     ''' <summary>
     ''' Reads the header as ASCII looking for a "1 CHAR" line. UTF8, UTF-8 or UNICODE in it selects
-    ''' UTF-8. Any other value, or no CHAR line before the next level-0 record, keeps
-    ''' Encoding.Default.
+    ''' UTF-8 (without a byte order mark, as the file has none). Any other value, or no CHAR line
+    ''' before the next level-0 record, keeps the ANSI code page.
     ''' </summary>
     Private Function Get8BitFileEncoding(ByVal srcFile As String) As Encoding
-        Dim current As Encoding = System.Text.Encoding.Default
+        Dim current As Encoding = System.Text.Encoding.GetEncoding(Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage)
         Dim streamReader As StreamReader
         Dim line As String = ""
         streamReader = New StreamReader(srcFile, System.Text.Encoding.ASCII)
@@ -257,7 +257,7 @@ Partial Public Class clsGEDCOMTree
             ' The prefix test is case-sensitive, while the value test ignores case.
             If line.StartsWith("1 CHAR") Then
                 If line.ToUpper.Contains("UTF8") Or line.ToUpper.Contains("UTF-8") Or line.ToUpper.Contains("UNICODE") Then
-                    current = System.Text.Encoding.UTF8
+                    current = New UTF8Encoding(False)
                 End If
                 Exit Do
             End If
@@ -290,8 +290,7 @@ Partial Public Class clsGEDCOMTree
             Dim fileStream As New FileStream(filepath, FileMode.Open, FileAccess.Read, FileShare.Read, 65536, FileOptions.SequentialScan)
             ' Passing True lets a byte order mark in the file override the encoding passed in.
             ' WriteFile reuses Fileencoding as GetFileEncoding returned it, not the reader's
-            ' detected encoding. When that is Encoding.UTF8, the saved file starts with a UTF-8
-            ' byte order mark even if the loaded file had none.
+            ' detected encoding, so a byte order mark is written back only where the file had one.
             streamReader = New StreamReader(fileStream, Fileencoding, True, 65536)
             placesTemp.Clear()
             ImageKeywordsReset()
@@ -307,9 +306,9 @@ Partial Public Class clsGEDCOMTree
 
             Do
                 strline = streamReader.ReadLine
-                ' In Visual Basic an empty string compares equal to Nothing, so a blank line ends
-                ' the read just as end of file does, and nothing after it is loaded.
-                If strline = Nothing Then Exit Do
+                ' Only end of file ends the read. A blank line adds no node, so the lines after it
+                ' are still loaded.
+                If strline Is Nothing Then Exit Do
                 ' The header must be the very first line. Any other first line stops the loop
                 ' before a node is added, and the file is then rejected.
                 If GEDCOMHeaderFound = False Then
@@ -422,6 +421,7 @@ Partial Public Class clsGEDCOMTree
 RetrySave:
         Try
             F = New StreamWriter(filepath, False, Fileencoding)
+            F.NewLine = vbCrLf
             If ParentForm Is frmMain Then frmMain.StatusStart("Saving File...", True)
             linecount = 0
             Dim percentold As Integer = 0

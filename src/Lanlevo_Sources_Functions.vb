@@ -762,7 +762,8 @@ Public Module Lanlevo_Sources_Functions
         For Each ti As ToolStripItem In menItemCollection
             If TypeOf ti Is ToolStripMenuItem Then
                 ti.ForeColor = ColourSchemeCurrent.ColourText
-                If CType(ti, ToolStripMenuItem).HasDropDownItems Or CType(ti, ToolStripMenuItem).HasDropDown Then
+                ' HasDropDown (missing from Mono) adds nothing here: a drop-down without items has nothing to colour.
+                If CType(ti, ToolStripMenuItem).HasDropDownItems Then
                     UpdateMenuStripItemColourFont(CType(ti, ToolStripMenuItem).DropDownItems, f, ColoursOnly)
                 End If
             End If
@@ -1984,6 +1985,27 @@ Public Module Lanlevo_Sources_Functions
     End Function
     
 #Region "Scaling"
+
+    ''' <summary>
+    ''' Joins the method MethodName of Handler to the DPI event EventName of each target. Mono's
+    ''' Windows Forms has neither the DPI events nor DeviceDpi, and a Handles clause on a missing
+    ''' event stops the form from loading, so these are reached by name where the framework has them.
+    ''' </summary>
+    Public Sub AddDpiHandler(Handler As Object, MethodName As String, EventName As String, ParamArray Targets() As Control)
+        For Each Target As Control In Targets
+            Dim DpiEvent As Reflection.EventInfo = Target.GetType.GetEvent(EventName)
+            If DpiEvent IsNot Nothing Then DpiEvent.AddEventHandler(Target, [Delegate].CreateDelegate(DpiEvent.EventHandlerType, Handler,
+                Handler.GetType.GetMethod(MethodName, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic)))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The control's DeviceDpi, or 96 where the framework (Mono) has no DeviceDpi.
+    ''' </summary>
+    Public Function DeviceDpiOf(Target As Control) As Integer
+        Dim DpiProperty As Reflection.PropertyInfo = GetType(Control).GetProperty("DeviceDpi")
+        Return If(DpiProperty Is Nothing, 96, CInt(DpiProperty.GetValue(Target, Nothing)))
+    End Function
     
     ''' <summary>
     ''' 96 DPI is 100 %, so 144 DPI gives 1.5.

@@ -297,7 +297,8 @@ Public Class clsExtendedComboBox
             Return
         End If
 
-        If m.Msg = WM_PAINT AndAlso Me.DropDownStyle <> ComboBoxStyle.Simple Then
+        ' Mono hands no Windows device context to a paint message, so there the base control paints.
+        If m.Msg = WM_PAINT AndAlso Me.DropDownStyle <> ComboBoxStyle.Simple AndAlso Type.GetType("Mono.Runtime") Is Nothing Then
 
             Dim rect = Me.ClientRectangle
             Dim btnWidth = ButtonWidth

@@ -38,7 +38,7 @@ nHeight As Integer) As Boolean
     End Sub
 
     Protected Overrides Sub OnForeColorChanged(e As EventArgs)
-        caretBitmap.Dispose()
+        caretBitmap?.Dispose() ' Mono's TextBox sets ForeColor before this class's constructor has run
         ChangeCursorColour()
         MyBase.OnForeColorChanged(e)
     End Sub

@@ -241,6 +241,8 @@ Partial Public Class clsOptions
         ' The "s" format gives a sortable "yyyy-MM-ddTHH:mm:ss" string with no time zone suffix.
         ' The value is in UTC, so readers must parse it as UTC.
         SetStringValue("UpdateCheckDateTime", DateTime.UtcNow.ToString("s"), "00", True, False)
+        ' The address UpdateCheck loads update.xml from; kept in the registry of this computer only.
+        SetStringValue("UpdateCheckAddress", "https://updates.example/version/update.xml", "00", True, False)
         SetBooleanValue("NoFlagSupportWarning", False, "00", True, True)
         SetBooleanValue("TemplatedSources", False, "00", True, True)
         SetBooleanValue("TemplatedSourcesDuplicateRepository", False, "00", True, True)

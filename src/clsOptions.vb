@@ -5,7 +5,7 @@ Partial Public Class clsOptions
     Private Const ASRegistrySubRoot As String = "Software\Ancestral Sources"
     Private LastSaveTime As Date
     Private ImagePathList As List(Of strucCensusImagePath) = New List(Of strucCensusImagePath) 'Storage for paths to various census images
-    Private ComputerName As String = "" 'Used as part of options save file to identify which options set is for which computer
+    Private ComputerName As String = Environment.MachineName.ToString 'Used as part of options save file to identify which options set is for which computer
     Public Accents As New Dictionary(Of Char, String)
     Private _options As New Dictionary(Of String, strucOption)
     Public ASList As New List(Of ASListRecord)

@@ -48,6 +48,7 @@ Public Class frmAccentDialog
     ''' <param name="e">The key press event arguments</param>
     ''' <param name="CaretPosition">The position of the caret within the calling control</param>
     Public Overloads Function ShowDialog(ParentForm As Form, Sender As Object, ByRef e As KeyPressEventArgs, CaretPosition As Integer) As DialogResult
+        AddDpiHandler(Me, "frmAccentDialog_Shown", "DpiChangedAfterParent", panClose)
         Me.TopMost = True
         TextBoxActualPos = Sender.PointToScreen(New Point(0, 0))
         CallingObject = Sender
@@ -169,7 +170,7 @@ Public Class frmAccentDialog
     ''' <summary>
     ''' Also repositions the form after a DPI change.
     ''' </summary>
-    Private Sub frmAccentDialog_Shown(sender As Object, e As EventArgs) Handles Me.Shown, panClose.DpiChangedAfterParent
+    Private Sub frmAccentDialog_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         ' The form sits directly above the calling control.
         Me.Top = TextBoxActualPos.Y - Me.Height
         Dim TempLeft As Integer

@@ -26,6 +26,7 @@ Public Class frmAssociatedIndividuals
     Private AssocPersonItem As ToolStripMenuItem = Nothing
 
     Public Overloads Function ShowDialog(SourceType As String, CurrentAIType As String) As DialogResult
+        AddDpiHandler(Me, "PanMain_DpiChangedAfterParent", "DpiChangedAfterParent", PanMain)
 
         'Used to set default form values - both before and after control repositioning 
         Call SetAllControlsVisibleAndRecord(Me)
@@ -863,7 +864,7 @@ Public Class frmAssociatedIndividuals
         Call MoveFormToCentre(Me, Owner)
     End Sub
 
-    Private Sub PanMain_DpiChangedAfterParent(sender As Object, e As EventArgs) Handles PanMain.DpiChangedAfterParent
+    Private Sub PanMain_DpiChangedAfterParent(sender As Object, e As EventArgs)
         'Fix the text size for the keyword context menus
         Call UpdateContextMenuStripColourFont(MnuKeywords, Me.Font, False)
     End Sub

@@ -59,7 +59,7 @@ Public Class frmAutoTextTemplate
     Public Sub New()
         MyBase.New()
         ' The starting DPI is recorded as the base for later rescaling in frm_DpiChanged.
-        PreviousScalingApplied = Me.DeviceDpi
+        PreviousScalingApplied = DeviceDpiOf(Me)
         InitializeComponent()
     End Sub
 
@@ -109,6 +109,7 @@ Public Class frmAutoTextTemplate
     ''' template. After that, a template chosen on the main screen, if any, is selected.
     ''' </summary>
     Private Sub frmAutoTextTemplate_Load(sender As Object, e As EventArgs) Handles Me.Load
+        AddDpiHandler(Me, "frm_DpiChanged", "DpiChanged", Me)
 
         SetAllSubControlsVisibleAndRecord(Me)
         SetAllControlsInvisibleAgain(Me)
@@ -1487,7 +1488,7 @@ Public Class frmAutoTextTemplate
     ''' Context menus are not in the form's control tree, so their fonts are rescaled here by the
     ''' new DPI over the old. A 9 pt font going from 96 to 144 DPI becomes 13.5 pt.
     ''' </summary>
-    Private Sub frm_DpiChanged(sender As Object, e As DpiChangedEventArgs) Handles Me.DpiChanged
+    Private Sub frm_DpiChanged(sender As Object, e As DpiChangedEventArgs)
 
         '/// Scaling changed - alter fonts
         If PreviousScalingApplied <> Me.DeviceDpi Then

@@ -2072,6 +2072,7 @@ Public Class frmBMDBirths
     End Sub
 
     Private Sub frmBMDBirths_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        AddDpiHandler(Me, "ConBirthPlaceAddress_DpiChangedAfterParent", "DpiChangedAfterParent", ConBirthPlaceAddress)
         SetAllControlsVisibleAndRecord(Me)
         SetAllControlsInvisibleAgain(Me)
 
@@ -2107,7 +2108,7 @@ Public Class frmBMDBirths
     ''' A DPI change rescales the controls, so the gaps are measured again and the place control is
     ''' stretched to the right edge again.
     ''' </summary>
-    Private Sub ConBirthPlaceAddress_DpiChangedAfterParent(sender As Object, e As EventArgs) Handles ConBirthPlaceAddress.DpiChangedAfterParent
+    Private Sub ConBirthPlaceAddress_DpiChangedAfterParent(sender As Object, e As EventArgs)
         SetSizeAndPosition()
         SetControlSizeToRight(ConBirthPlaceAddress, 10)
         ConBirthPlaceAddress.Refresh()

@@ -141,6 +141,7 @@ Public Class frmCensusCreator
     ''' column drop-downs must be filled before any column can be displayed.
     ''' </summary>
     Private Sub frmCensusCreator_Load(sender As Object, e As EventArgs) Handles Me.Load
+        AddDpiHandler(Me, "Button_ScaleImage", "DpiChangedAfterParent", cmdDownFlatButton, cmdUpFlatButton, cmdRemoveCensusColumnFlatButton, cmdAddCensusColumnFlatButton)
         SetColours()
         SetFormFont(Me, ASFont, False)
         RecordTypeFill()
@@ -1383,7 +1384,7 @@ Public Class frmCensusCreator
     ''' The image is rebuilt from the resource on each DPI change, so scaling always starts from
     ''' the unscaled original. Load calls this once for each of the four buttons.
     ''' </summary>
-    Private Sub Button_ScaleImage(sender As Object, e As EventArgs) Handles cmdDownFlatButton.DpiChangedAfterParent, cmdUpFlatButton.DpiChangedAfterParent, cmdRemoveCensusColumnFlatButton.DpiChangedAfterParent, cmdAddCensusColumnFlatButton.DpiChangedAfterParent
+    Private Sub Button_ScaleImage(sender As Object, e As EventArgs)
         ' tool to scale unscalable buttons
         Dim img As Image = Nothing
         Select Case sender.Name

@@ -108,6 +108,7 @@ Public Class frmCensusCreatorItems
     End Sub
 
     Private Sub frmCensusCreatorItems_Load(sender As Object, e As EventArgs) Handles Me.Load
+        AddDpiHandler(Me, "Button_ScaleImage", "DpiChangedAfterParent", cmdDownFlatButton, cmdAddFlatButton, cmdRemoveFlatButton, cmdUpFlatButton)
         SetColours()
         SetFormFont(Me, ASFont, False)
         SetIcon(Me)
@@ -356,8 +357,8 @@ Public Class frmCensusCreatorItems
     Private Sub cmdOK_Click(sender As Object, e As EventArgs) Handles cmdOK.Click
         'Save values
         If CurrentListItem = -1 Or (CurrentListItem > -1 AndAlso SaveItemChange(CurrentListItem)) Then
-            My.Forms.frmCensusCreator.lstListItems.Items.Clear()
-            My.Forms.frmCensusCreator.lstListItems.Items.AddRange(lstListItems.Items)
+            CType(Me.Owner, frmCensusCreator).lstListItems.Items.Clear()
+            CType(Me.Owner, frmCensusCreator).lstListItems.Items.AddRange(lstListItems.Items)
             Me.Close()
         End If
     End Sub
@@ -379,8 +380,7 @@ Public Class frmCensusCreatorItems
         MoveMouseOverDefaultButtonIfRequired(Me)
     End Sub
 
-    Private Sub Button_ScaleImage(sender As Object, e As EventArgs) Handles cmdDownFlatButton.DpiChangedAfterParent, cmdAddFlatButton.DpiChangedAfterParent,
-        cmdRemoveFlatButton.DpiChangedAfterParent, cmdUpFlatButton.DpiChangedAfterParent
+    Private Sub Button_ScaleImage(sender As Object, e As EventArgs)
 
         Dim NewImage As Image = Nothing
         ' The image is chosen by control name, so renaming one of these buttons stops its image

@@ -6,6 +6,7 @@ Public Class frmFlagBatch
     Private NeedToSave As Boolean = False
 
     Private Sub frmFlagBatch_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        AddDpiHandler(Me, "frmFlagBatch_Resize", "DpiChangedAfterParent", PanSourcePicker)
         SetColours()
         SetFormFont(Me, ASFont, False)
         SetIcon(Me)
@@ -184,7 +185,7 @@ Public Class frmFlagBatch
 
     End Sub
 
-    Private Sub frmFlagBatch_Resize(sender As Object, e As EventArgs) Handles Me.Resize, PanSourcePicker.DpiChangedAfterParent
+    Private Sub frmFlagBatch_Resize(sender As Object, e As EventArgs) Handles Me.Resize
         SetControlSizeToRight(PanSourcePicker, 8)
     End Sub
 End Class

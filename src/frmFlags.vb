@@ -22,6 +22,7 @@ Public Class frmFlags
     End Sub
 
     Private Sub frmFlags_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        AddDpiHandler(Me, "lvwCensusFlags_DpiChangedAfterParent", "DpiChangedAfterParent", lvwCensusFlags)
         SetAllControlsVisibleAndRecord(Me)
         SetAllControlsInvisibleAgain(Me)
         SetColours()
@@ -519,7 +520,7 @@ Public Class frmFlags
         MoveMouseOverDefaultButtonIfRequired(Me)
     End Sub
 
-    Private Sub lvwCensusFlags_DpiChangedAfterParent(sender As Object, e As EventArgs) Handles lvwCensusFlags.DpiChangedAfterParent
+    Private Sub lvwCensusFlags_DpiChangedAfterParent(sender As Object, e As EventArgs)
         ' Column widths are recomputed after a DPI change, using the same empty-list rule as on
         ' load.
         AutoSizeColumns(IIf(CensusFlagCopy.Count > 0, True, False))

@@ -130,9 +130,10 @@ Public Class frmImageKeywords
     End Sub
 
     Private Sub frmImageKeywords_Load(sender As Object, e As EventArgs) Handles Me.Load
+        AddDpiHandler(Me, "frmImageKeywords_DpiChangedBeforeParent", "DpiChangedBeforeParent", Me)
     End Sub
 
-    Private Sub frmImageKeywords_DpiChangedBeforeParent(sender As Object, e As EventArgs) Handles Me.DpiChangedBeforeParent
+    Private Sub frmImageKeywords_DpiChangedBeforeParent(sender As Object, e As EventArgs)
     End Sub
 
     Private Sub frmImageKeywords_Shown(sender As Object, e As EventArgs) Handles Me.Shown

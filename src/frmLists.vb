@@ -27,6 +27,8 @@ Public Class frmLists
 #Region " Form "
 
     Private Sub frmLists_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        AddDpiHandler(Me, "PanBottom_Resize", "DpiChangedAfterParent", PanBottom)
+        AddDpiHandler(Me, "Button_ScaleImage", "DpiChangedAfterParent", cmdUpFlatButton, cmdDownFlatButton, cmdAddFlatButton, cmdRemoveFlatButton)
 
         ' ***Form Control***
         SetAllControlsVisibleAndRecord(Me)
@@ -384,7 +386,7 @@ Public Class frmLists
 
     End Function
 
-    Private Sub PanBottom_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles PanBottom.Resize, PanBottom.DpiChangedAfterParent
+    Private Sub PanBottom_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles PanBottom.Resize
         ' Best because anchored doesn't centre
         Dim l As Integer = CInt((PanBottom.Width - panButton.Width) / 2)
         panButton.Left = l
@@ -595,8 +597,7 @@ Public Class frmLists
         MoveFormToCentre(Me, frmMain)
     End Sub
 
-    Private Sub Button_ScaleImage(ByVal sender As Object, ByVal e As EventArgs) Handles cmdUpFlatButton.DpiChangedAfterParent, cmdUpFlatButton.DpiChangedAfterParent, cmdDownFlatButton.DpiChangedAfterParent _
-        , cmdAddFlatButton.DpiChangedAfterParent, cmdRemoveFlatButton.DpiChangedAfterParent
+    Private Sub Button_ScaleImage(ByVal sender As Object, ByVal e As EventArgs)
         ' Select the image to scale.
 
         Dim ImageToScale As System.Drawing.Image = Nothing

@@ -24,6 +24,7 @@ Public Class frmLogFileViewer
     End Sub
 
     Private Sub frmLogFileViewer_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        AddDpiHandler(Me, "frmLogFileViewer_DpiChanged", "DpiChanged", Me)
 
         'are we being run under the control of someone who wants to check control positioning?
         SetAllControlsVisibleAndRecord(Me)
@@ -602,8 +603,8 @@ Public Class frmLogFileViewer
     ''' This is set when the form is constructed. It holds the DPI the toolbar font was last scaled
     ''' for.
     ''' </summary>
-    Private PreviousToolBarScalingApplied As Integer = Me.DeviceDpi
-    Private Sub frmLogFileViewer_DpiChanged(sender As Object, e As DpiChangedEventArgs) Handles MyBase.DpiChanged
+    Private PreviousToolBarScalingApplied As Integer = DeviceDpiOf(Me)
+    Private Sub frmLogFileViewer_DpiChanged(sender As Object, e As DpiChangedEventArgs)
 
         'this sub occurs when the form is dragged between different screens with different scaling.
         'the toolbar is scaled but its font is not, so the font is rescaled here by the dpi ratio.

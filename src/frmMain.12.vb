@@ -502,7 +502,11 @@ Partial Public Class frmMain
       ' The flag is true only while the conversion dialog is open.
       InSourceConvertForm = True
 
-      ShowDialogForm(Of frmSourceConvert)(Me, True, True, DialogResult.Ignore)
+      ' The default instance is shown, since the note editor, the grid undo and the rich text menu reach it by name.
+      ImageViewerVisibleCheckBefore()
+      frmSourceConvert.ShowDialog(Me)
+      ImageViewerVisibleCheckAfter()
+      frmSourceConvert.Dispose()
 
       InSourceConvertForm = False
 

@@ -338,7 +338,7 @@ Partial Public Class frmMain
         Lanlevo_Sources_Functions.ShowDialogForm(Of frmAddressMerge)(Me, True, True, DialogResult.Ignore)
     End Sub
 
-    Private Sub frmMain_DpiChanged(sender As Object, e As DpiChangedEventArgs) Handles Me.DpiChanged
+    Private Sub frmMain_DpiChanged(sender As Object, e As DpiChangedEventArgs)
 
         ' PreviousMenuScalingApplied holds the DPI the menu fonts were last scaled for, so the
         ' font grows by the ratio of new to old DPI. For example, a 9 pt font moving from 96 to

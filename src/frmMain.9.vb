@@ -47,7 +47,7 @@ Partial Public Class frmMain
             Dim Info As String
             Dim Download As String
 
-            xmlUpdateDoc.Load("https://updates.example/version/update.xml")
+            xmlUpdateDoc.Load(Opt.GetStringValue("UpdateCheckAddress"))
             ' The timestamp is written only after Load succeeds. A failed download leaves the last
             ' good check date in place.
             Opt.SetStringValue("UpdateCheckDateTime", Date.UtcNow.ToString("s"))

@@ -38,7 +38,7 @@ Partial Public Class frmMain
     Private FitClicked As Boolean = False
     Private InLostFocusTxtCensusDate As Boolean = False
     Private RepositoryRetainAcrossSource As Long = -1L
-    Private PreviousMenuScalingApplied As Integer = Me.DeviceDpi
+    Private PreviousMenuScalingApplied As Integer = DeviceDpiOf(Me)
     Private ClosingFromReload As Boolean = False
     Private PrevDDLCountryIndex As Integer = -1
     Friend PrevDDLCensusYear As String = ""
@@ -93,6 +93,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub frmMain_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+        AddDpiHandler(Me, "frmMain_DpiChanged", "DpiChanged", Me)
         If Me.DesignMode = True Then Return
         ' The form is put back to Normal before it is centred, because a maximised window does not
         ' use Location.

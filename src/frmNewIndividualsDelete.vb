@@ -22,6 +22,7 @@ Public Class FrmNewIndividualsDelete
 
 #Region "Form Load"
     Private Sub FrmNewIndividualsDelete_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        AddDpiHandler(Me, "Panels_DpiChangedAfterParent", "DpiChangedAfterParent", PanMain, PanExtras, PanButtons)
         Call SetAllControlsVisibleAndRecord(Me)
         Call SetAllControlsInvisibleAgain(Me)
         SetColours()
@@ -383,7 +384,7 @@ Public Class FrmNewIndividualsDelete
     ''' <summary>
     ''' Panel sizes change when DPI changes, so the width is recomputed from them.
     ''' </summary>
-    Private Sub Panels_DpiChangedAfterParent(sender As Object, e As EventArgs) Handles PanMain.DpiChangedAfterParent, PanExtras.DpiChangedAfterParent, PanButtons.DpiChangedAfterParent
+    Private Sub Panels_DpiChangedAfterParent(sender As Object, e As EventArgs)
         Call SetFormSize()
     End Sub
 

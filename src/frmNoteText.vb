@@ -105,6 +105,8 @@ Public Class FrmNoteText
     End Function
 
     Private Sub FrmNoteText_Load(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles MyBase.Load
+        AddDpiHandler(Me, "CmdOK_DpiChangedAfterParent", "DpiChangedAfterParent", CmdOK)
+        AddDpiHandler(Me, "CmdOK_DpiChangedBeforeParent", "DpiChangedBeforeParent", CmdOK)
 
     End Sub
 
@@ -231,7 +233,7 @@ Public Class FrmNoteText
     ''' <summary>
     ''' Resize first, then restore the RTF saved before the DPI change; PrevSourceText starts empty.
     ''' </summary>
-    Private Sub CmdOK_DpiChangedAfterParent(sender As Object, e As EventArgs) Handles CmdOK.DpiChangedAfterParent
+    Private Sub CmdOK_DpiChangedAfterParent(sender As Object, e As EventArgs)
         ResizeControls()
         ' When we change monitors, the control contents reset. Reset the original text
         asRTF.TextRTF = PrevSourceText
@@ -241,7 +243,7 @@ Public Class FrmNoteText
     ''' Runs before the After handler; the RTF kept here is what that handler writes back, so the
     ''' two must stay paired.
     ''' </summary>
-    Private Sub CmdOK_DpiChangedBeforeParent(sender As Object, e As EventArgs) Handles CmdOK.DpiChangedBeforeParent
+    Private Sub CmdOK_DpiChangedBeforeParent(sender As Object, e As EventArgs)
         ' So that the display is not changed realtime, keep the original text in a variable
         PrevSourceText = asRTF.TextRTF
     End Sub

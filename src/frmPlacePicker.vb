@@ -58,6 +58,7 @@ Public Class frmPlacePicker
     End Sub
 
     Private Sub frmPlacePicker_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        AddDpiHandler(Me, "frmPlacePicker_Resize", "DpiChangedAfterParent", PanButtons)
         'Set all the controls to be visible to force them into the Instantiated list
         SetAllControlsVisibleAndRecord(Me)
         SetAllControlsInvisibleAgain(Me)
@@ -266,7 +267,7 @@ Public Class frmPlacePicker
     ''' <summary>
     ''' Also runs on a DPI change and from Load, to keep the buttons centred.
     ''' </summary>
-    Private Sub frmPlacePicker_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize, PanButtons.DpiChangedAfterParent
+    Private Sub frmPlacePicker_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
         'This can be called as an event
         'Resize all components on the form as necessary
         'Lower half

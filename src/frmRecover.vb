@@ -4,6 +4,7 @@ Public Class frmRecover
     Private RecoverZip As String
 
     Private Sub frmRecover_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        AddDpiHandler(Me, "frmRecover_Resize", "DpiChangedAfterParent", PanRecover)
         SetAllControlsVisibleAndRecord(Me)
         SetAllControlsInvisibleAgain(Me)
         SetColours()
@@ -190,7 +191,7 @@ Public Class frmRecover
         End If
     End Sub
 
-    Private Sub frmRecover_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize, PanRecover.DpiChangedAfterParent
+    Private Sub frmRecover_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
         SetControlLocationBottomAligned(PanControls, 5)
         SetControlSizeToRight(PanControls, 16)
         ' This centres both buttons with a 10px gap. For example, (414 - (76 + 76 + 10)) / 2 =

@@ -19,6 +19,7 @@ Public Class frmRetainData
 #Region "Form Code"
 
     Private Sub frmRetainData_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        AddDpiHandler(Me, "lvwRetain_SizeChanged", "DpiChangedAfterParent", lvwRetain)
         SetAllControlsVisibleAndRecord(Me)
         SetAllControlsInvisibleAgain(Me)
         DisplayData()
@@ -330,7 +331,7 @@ Public Class frmRetainData
     ''' The single column spans the whole list so each "Name: Value" line has the full width. It is
     ''' recomputed after a DPI change too.
     ''' </summary>
-    Private Sub lvwRetain_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvwRetain.SizeChanged, lvwRetain.DpiChangedAfterParent
+    Private Sub lvwRetain_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvwRetain.SizeChanged
         colData.Width = lvwRetain.Width
 
     End Sub

@@ -26,6 +26,7 @@ Partial Public Class frmSourceConvert
 
 #Region "Load"
     Private Sub frmSourceConvert_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        AddDpiHandler(Me, "frmSourceConvert_DpiChanged", "DpiChanged", Me)
 
         conFilter.ShowAllSourcesOption = False
         conFilter.ShowPlainTextOption = True

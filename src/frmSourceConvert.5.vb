@@ -530,7 +530,7 @@ Partial Public Class frmSourceConvert
 
     End Sub
 
-    Private Sub frmSourceConvert_DpiChanged(sender As Object, e As DpiChangedEventArgs) Handles Me.DpiChanged
+    Private Sub frmSourceConvert_DpiChanged(sender As Object, e As DpiChangedEventArgs)
         ' The grid font is scaled by the ratio to the last DPI applied. Example: 9pt moving from
         ' 96 to 144 gives 13.5pt.
         If PreviousScalingApplied <> DeviceDpi Then

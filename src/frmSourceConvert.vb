@@ -89,7 +89,7 @@ Partial Public Class frmSourceConvert
     ''' scaling and 144 at 150%, so moving from the first monitor to the second changes the ratio
     ''' from 1.0 to 1.5.
     ''' </summary>
-    Public PreviousScalingApplied As Integer = Me.DeviceDpi 'used to store the scaling previous applied before a change of screen, eg if rapidly shifting screens between primary and external monitor eg docking station
+    Public PreviousScalingApplied As Integer = DeviceDpiOf(Me) 'used to store the scaling previous applied before a change of screen, eg if rapidly shifting screens between primary and external monitor eg docking station
     Dim RTFTextManuallyEditedTime As DateTime
     Dim RTFTextManuallyEditedPreviousAutoStatus As Boolean
     Dim RTFTextManuallyEditedPreviousText As String

@@ -17,6 +17,7 @@ Public Class frmSourceTemplate
 
 
     Private Sub frmSourceTemplate_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        AddDpiHandler(Me, "frmSourceTemplate_Resize", "DpiChangedAfterParent", PafFields)
 
         'Set controls invisible for resizing
         SetAllControlsVisibleAndRecord(Me) 'this code section turns all controls to visible and records the original visibility in the Tag parameter
@@ -446,7 +447,7 @@ Public Class frmSourceTemplate
     ''' <summary>
     ''' Also called directly with Nothing arguments, so it must not rely on sender or e.
     ''' </summary>
-    Private Sub frmSourceTemplate_Resize(sender As Object, e As EventArgs) Handles Me.Resize, Me.FontChanged, PafFields.DpiChangedAfterParent
+    Private Sub frmSourceTemplate_Resize(sender As Object, e As EventArgs) Handles Me.Resize, Me.FontChanged
 
         'Resizes and aligns controls
         'Changes to standard size and location

@@ -16,7 +16,7 @@ Public Class frmSourceTemplateEditor
   ''' This holds the DPI the menu fonts were last scaled for. frm_DpiChanged scales by the ratio of
   ''' the new DPI to this one.
   ''' </summary>
-  Private PreviousScalingApplied As Integer = Me.DeviceDpi
+  Private PreviousScalingApplied As Integer = DeviceDpiOf(Me)
 
   ''' <summary>
   ''' The arguments are stored before MyBase.ShowDialog because the Load handler reads them while
@@ -35,6 +35,8 @@ Public Class frmSourceTemplateEditor
   End Sub
 
   Private Sub frmSourceTemplateEditor_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    AddDpiHandler(Me, "frmSourceTemplateEditor_Resize", "DpiChangedAfterParent", PafFields)
+    AddDpiHandler(Me, "frm_DpiChanged", "DpiChanged", Me)
     Call SetAllControlsVisibleAndRecord(Me)
     Call SetAllControlsInvisibleAgain(Me)
     SetColours()
@@ -745,7 +747,7 @@ Public Class frmSourceTemplateEditor
   ''' sized against it: cmdInsertFunction before PafFields, cmdClose before PanTop, cmdDelete before
   ''' ddlASTemplates.
   ''' </summary>
-  Private Sub frmSourceTemplateEditor_Resize(sender As Object, e As EventArgs) Handles Me.Resize, PafFields.DpiChangedAfterParent
+  Private Sub frmSourceTemplateEditor_Resize(sender As Object, e As EventArgs) Handles Me.Resize
     SetControlSizeToRight(PanMain, 2)
     SetControlSizeToBottom(PanMain, 2)
     SetControlSizeToBottom(PafFields, 22)
@@ -761,7 +763,7 @@ Public Class frmSourceTemplateEditor
     SetControlSizeToRightBeforeOtherControl(ddlASTemplates, cmdDelete, 2)
   End Sub
 
-  Private Sub frm_DpiChanged(sender As Object, e As DpiChangedEventArgs) Handles Me.DpiChanged
+  Private Sub frm_DpiChanged(sender As Object, e As DpiChangedEventArgs)
     If PreviousScalingApplied <> Me.DeviceDpi Then
       ' Example: moving from 96 to 144 DPI scales a 9-point font by 1.5, giving 13.5 points.
       Dim NewFont As Font = New Font(Me.Font.FontFamily, CSng(Me.Font.Size * (Me.DeviceDpi / PreviousScalingApplied)), Me.Font.Style, GraphicsUnit.Point, Me.Font.GdiCharSet)
