@@ -104,6 +104,9 @@ Public Class ASMarriageStatus
     ''' </summary>
     Public Sub ASMarriageStatus_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize, MyBase.FontChanged
         Dim HalfWidth As Integer = CInt((Me.Width - 15) / 2)
+        ' The captions do not size themselves, so they take the height of one line of their font.
+        LabMarriageStatus.Height = LabMarriageStatus.PreferredHeight
+        LabReligion.Height = LabReligion.PreferredHeight
         LabMarriageStatus.Left = 5
         LabMarriageStatus.Width = HalfWidth
         cmbMarriageStatus.Left = 5

@@ -58,6 +58,7 @@ Public Class ASOptionAssessment
     End Sub
 
     Private Sub ASOptionAssessment_Load(sender As Object, e As EventArgs) Handles Me.Load
+        AddDpiHandler(Me, "ASOptionAssessment_Resize", "DpiChangedAfterParent", Me)
         If ColourSchemeCurrent IsNot Nothing Then Me.BackColor = ColourSchemeCurrent.ColourSubPanel
         ASOptionAssessment_Resize(Nothing, Nothing)
     End Sub

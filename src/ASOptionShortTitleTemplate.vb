@@ -37,6 +37,7 @@ Public Class ASOptionShortTitleTemplate
     End Sub
 
     Private Sub ASOptionShortTitleTemplate_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        AddDpiHandler(Me, "ASOptionShortTitleTemplate_Resize", "DpiChangedAfterParent", Me)
         If ColourSchemeCurrent IsNot Nothing Then Me.BackColor = ColourSchemeCurrent.ColourSubPanel
         chkShortTitle_CheckedChanged(Nothing, Nothing)
         ASOptionShortTitleTemplate_Resize(Nothing, Nothing)

@@ -135,6 +135,7 @@ Public Class ASSourceField
     ''' The value box fills the width, leaving room for the repository button and the error icon.
     ''' </summary>
     Private Sub ASSourceField_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Resize, MyBase.FontChanged
+        lblFieldName.Height = lblFieldName.PreferredHeight
         txtFieldValue.Left = lblFieldName.Left + lblFieldName.Width + 3
         If _FieldDefinition IsNot Nothing AndAlso _FieldDefinition.Type = clsSourceTemplate.stFieldType.RP And Not _ReadOnlyField Then
             SetControlLocationRightAligned(cmdRepository, 20)

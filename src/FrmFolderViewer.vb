@@ -56,13 +56,16 @@ Public Class FrmFolderViewer
     End Sub
 
     ''' <summary>
-    ''' The folder path is kept in the Tag. An empty placeholder child shows the expand sign until
-    ''' the subfolders are read.
+    ''' The folder path is kept in the Tag. A folder with subfolders gets an empty placeholder child,
+    ''' which shows the expand sign until the subfolders are read.
     ''' </summary>
     Private Function AddFolderNode(ByVal Nodes As TreeNodeCollection, ByVal FolderPath As String) As TreeNode
         Dim NewNode As TreeNode = Nodes.Add(IO.Path.GetFileName(FolderPath))
         NewNode.Tag = FolderPath
-        NewNode.Nodes.Add("")
+        Try
+            If IO.Directory.EnumerateDirectories(FolderPath).Any Then NewNode.Nodes.Add("")
+        Catch ex As Exception
+        End Try
         Return NewNode
     End Function
 
@@ -116,14 +119,8 @@ Public Class FrmFolderViewer
     End Sub
 
     Private Sub FrmFolderViewer_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
-        'Load the form size from the option settings
-        Opt.LoadFormSize(Me, False)
+        MoveFormToCentre(Me, Me.Owner)
         FrmFolderViewer_Resize(Nothing, Nothing)
         tvFolders.Focus()
-    End Sub
-
-    Private Sub FrmFolderViewer_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
-        'Save the form size information
-        Opt.SaveFormSize(Me, False, True)
     End Sub
 End Class

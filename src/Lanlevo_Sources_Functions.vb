@@ -843,6 +843,18 @@ Public Module Lanlevo_Sources_Functions
         End If
     End Sub
     
+    ''' <summary>
+    ''' Opens a web or mailto address in the default program. Windows does this through the shell
+    ''' (Process.Start with the address); Mono on Linux does not, so there it goes to xdg-open.
+    ''' </summary>
+    Public Sub OpenAddress(ByVal Address As String)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            Process.Start("xdg-open", """" & Address & """")
+        Else
+            Process.Start(Address)
+        End If
+    End Sub
+
     Public Function ASMessageBox(ByVal text As String,
                                   Optional ByVal caption As String = "Ancestral Sources",
                                   Optional ByVal buttons As MessageBoxButtons = MessageBoxButtons.OK,

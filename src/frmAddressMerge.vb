@@ -194,10 +194,11 @@ Public Class frmAddressMerge
         ' Save does nothing until at least one merge has been made. The dialog stays open if
         ' SaveData returns False.
         If UndoList.Count > 0 AndAlso SaveData() Then
-            Me.DialogResult = DialogResult.OK
-            ' Saved must be set before Close so that FormClosing does not offer to undo changes
-            ' that were just written.
+            ' Saved must be set before DialogResult and Close (Mono starts closing when
+            ' DialogResult is set) so that FormClosing does not offer to undo changes that were
+            ' just written.
             Saved = True
+            Me.DialogResult = DialogResult.OK
             Me.Close()
         End If
     End Sub

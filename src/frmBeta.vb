@@ -53,7 +53,7 @@ Public Class frmBeta
 
     Private Sub lnkInfo_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkInfo.LinkClicked
         Try
-            Process.Start("https://www.fhug.org.uk/forum/viewforum.php?f=34")
+            OpenAddress("https://www.fhug.org.uk/forum/viewforum.php?f=34")
         Catch
             ' Any failure to start the browser is shown as a message instead of being thrown.
             ASMessageBox("An error occurred when trying to access the url: " & vbNewLine & _

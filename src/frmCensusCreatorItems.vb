@@ -28,7 +28,7 @@ Public Class frmCensusCreatorItems
         GenerateKeys(CensusColumn)
         DisplayCopyFrom(CensusColumn)
         CurrentCensusColumnType = CensusColumn
-        Return MyBase.ShowDialog()
+        Return MyBase.ShowDialog(Me.Owner)
 
     End Function
 

@@ -60,14 +60,6 @@ Public Class frmDebug
 
     Private Sub frmDebug_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
         MoveFormToCentre(Me, frmMain)
-        'Load the form size from the option settings
-        Opt.LoadFormSize(Me, False)
-        frmDebug_Resize(Nothing, Nothing)
         txtDebug.SelectionLength = 0
-    End Sub
-
-    Private Sub frmDebug_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
-        'Save the form size information
-        Opt.SaveFormSize(Me, False, True)
     End Sub
 End Class

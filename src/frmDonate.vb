@@ -29,7 +29,7 @@ Public Class frmDonate
 
     Private Sub lnkDonate_LinkClicked(ByVal sender As System.Object, ByVal e As LinkLabelLinkClickedEventArgs) Handles lnkDonate.LinkClicked
         Try
-            Process.Start(DonateURL)
+            OpenAddress(DonateURL)
         Catch
             ' Any failure to start the browser is shown as a message instead of being thrown.
             ASMessageBox("An error occurred when trying to access the url: " & vbNewLine & DonateURL, "Ancestral Sources", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, Nothing)

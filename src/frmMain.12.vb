@@ -684,7 +684,7 @@ Partial Public Class frmMain
   End Sub
 
   Private Sub menYouTube_Click(sender As Object, e As EventArgs) Handles menYouTube.Click
-    System.Diagnostics.Process.Start("https://videos.example/channel/tutorials")
+    OpenAddress("https://videos.example/channel/tutorials")
   End Sub
 
   Private Sub ChkFocusIndividual_Click(sender As Object, e As EventArgs) Handles ChkFocusIndividual.Click

@@ -128,13 +128,13 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub menSupportForum_Click(sender As Object, e As EventArgs) Handles menSupportForum.Click
-        ' On .NET Framework, Process.Start with a URL or mailto goes through the shell, so the
-        ' default browser or mail client opens it.
-        Process.Start("https://forum.example/viewforum.php?f=34")
+        ' OpenAddress hands a URL or mailto to the shell (xdg-open under Mono), so the default
+        ' browser or mail client opens it.
+        OpenAddress("https://forum.example/viewforum.php?f=34")
     End Sub
 
     Private Sub menSupportEmail_Click(sender As Object, e As EventArgs) Handles menSupportEmail.Click
-        Process.Start("mailto:support@helpdesk.example")
+        OpenAddress("mailto:support@helpdesk.example")
     End Sub
 
     Private Sub menWelcome_Click(sender As Object, e As EventArgs) Handles menWelcome.Click

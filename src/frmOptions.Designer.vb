@@ -41,7 +41,7 @@ Partial Class frmOptions
         Me.conAssessment = New AncestralSources.ASOptionAssessment()
         Me.conOccupationList = New AncestralSources.ASOptionOccupationList()
         Me.conType = New AncestralSources.ASOptType()
-        Me.panProbate = New System.Windows.Forms.Panel()
+        Me.panProbate = New System.Windows.Forms.TableLayoutPanel()
         Me.conAdmon = New AncestralSources.ASOptionAdmon()
         Me.conEstateValue = New AncestralSources.ASOptionEstateValue()
         Me.conPossessions = New AncestralSources.ASOptionPossessions()
@@ -251,42 +251,55 @@ Partial Class frmOptions
         '
         'panProbate
         '
-        Me.panProbate.Controls.Add(Me.conAdmon)
-        Me.panProbate.Controls.Add(Me.conEstateValue)
-        Me.panProbate.Controls.Add(Me.conPossessions)
-        Me.panProbate.Controls.Add(Me.conWillFact)
-        Me.panProbate.Controls.Add(Me.conProbateFact)
-        Me.panProbate.Controls.Add(Me.conAdmonFact)
+        Me.panProbate.AutoSize = True
+        Me.panProbate.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Me.panProbate.ColumnCount = 2
+        Me.panProbate.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle())
+        Me.panProbate.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle())
+        Me.panProbate.Controls.Add(Me.conAdmon, 0, 0)
+        Me.panProbate.Controls.Add(Me.conEstateValue, 0, 1)
+        Me.panProbate.Controls.Add(Me.conPossessions, 0, 2)
+        Me.panProbate.Controls.Add(Me.conWillFact, 1, 0)
+        Me.panProbate.Controls.Add(Me.conProbateFact, 1, 1)
+        Me.panProbate.Controls.Add(Me.conAdmonFact, 1, 2)
         Me.panProbate.Location = New System.Drawing.Point(0, 441)
         Me.panProbate.Name = "panProbate"
-        Me.panProbate.Size = New System.Drawing.Size(490, 545)
+        Me.panProbate.RowCount = 3
+        Me.panProbate.RowStyles.Add(New System.Windows.Forms.RowStyle())
+        Me.panProbate.RowStyles.Add(New System.Windows.Forms.RowStyle())
+        Me.panProbate.RowStyles.Add(New System.Windows.Forms.RowStyle())
+        Me.panProbate.Size = New System.Drawing.Size(490, 560)
         Me.panProbate.TabIndex = 6
         Me.panProbate.Visible = False
         '
         'conAdmon
         '
-        Me.conAdmon.Location = New System.Drawing.Point(0, 0)
+        Me.conAdmon.AutoSize = True
+        Me.conAdmon.Location = New System.Drawing.Point(3, 3)
         Me.conAdmon.Name = "conAdmon"
         Me.conAdmon.Size = New System.Drawing.Size(239, 112)
         Me.conAdmon.TabIndex = 0
         '
         'conEstateValue
         '
-        Me.conEstateValue.Location = New System.Drawing.Point(0, 116)
+        Me.conEstateValue.AutoSize = True
+        Me.conEstateValue.Location = New System.Drawing.Point(3, 186)
         Me.conEstateValue.Name = "conEstateValue"
         Me.conEstateValue.Size = New System.Drawing.Size(239, 112)
         Me.conEstateValue.TabIndex = 1
         '
         'conPossessions
         '
-        Me.conPossessions.Location = New System.Drawing.Point(0, 228)
+        Me.conPossessions.AutoSize = True
+        Me.conPossessions.Location = New System.Drawing.Point(3, 369)
         Me.conPossessions.Name = "conPossessions"
         Me.conPossessions.Size = New System.Drawing.Size(239, 317)
         Me.conPossessions.TabIndex = 2
         '
         'conWillFact
         '
-        Me.conWillFact.Location = New System.Drawing.Point(250, 0)
+        Me.conWillFact.AutoSize = True
+        Me.conWillFact.Location = New System.Drawing.Point(248, 3)
         Me.conWillFact.Mode = AncestralSources.ASOptionWillProbateFact.WillProbateFactMode.WillAssocatedRole
         Me.conWillFact.Name = "conWillFact"
         Me.conWillFact.Size = New System.Drawing.Size(239, 177)
@@ -294,7 +307,8 @@ Partial Class frmOptions
         '
         'conProbateFact
         '
-        Me.conProbateFact.Location = New System.Drawing.Point(250, 181)
+        Me.conProbateFact.AutoSize = True
+        Me.conProbateFact.Location = New System.Drawing.Point(248, 186)
         Me.conProbateFact.Mode = AncestralSources.ASOptionWillProbateFact.WillProbateFactMode.ProbateAssociatedRole
         Me.conProbateFact.Name = "conProbateFact"
         Me.conProbateFact.Size = New System.Drawing.Size(239, 177)
@@ -302,7 +316,8 @@ Partial Class frmOptions
         '
         'conAdmonFact
         '
-        Me.conAdmonFact.Location = New System.Drawing.Point(250, 362)
+        Me.conAdmonFact.AutoSize = True
+        Me.conAdmonFact.Location = New System.Drawing.Point(248, 369)
         Me.conAdmonFact.Mode = AncestralSources.ASOptionWillProbateFact.WillProbateFactMode.AdmonAssociatedRole
         Me.conAdmonFact.Name = "conAdmonFact"
         Me.conAdmonFact.Size = New System.Drawing.Size(239, 177)
@@ -353,7 +368,9 @@ Partial Class frmOptions
         Me.grpMethod.ResumeLayout(False)
         Me.grpMethod.PerformLayout()
         Me.panProbate.ResumeLayout(False)
+        Me.panProbate.PerformLayout()
         Me.panType.ResumeLayout(False)
+        Me.panType.PerformLayout()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
@@ -376,7 +393,7 @@ Partial Class frmOptions
     Friend WithEvents conAssessment As ASOptionAssessment
     Friend WithEvents conOccupationList As ASOptionOccupationList
     Friend WithEvents conType As ASOptType
-    Friend WithEvents panProbate As System.Windows.Forms.Panel
+    Friend WithEvents panProbate As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents conAdmon As ASOptionAdmon
     Friend WithEvents conEstateValue As ASOptionEstateValue
     Friend WithEvents conPossessions As ASOptionPossessions

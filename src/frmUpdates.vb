@@ -45,9 +45,9 @@ Public Class frmUpdates
     Private Sub lnkInfo_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkInfo.LinkClicked
 
         Try
-            ' With .NET Framework's shell execute, a URL opens in the default browser. A failure,
-            ' including an empty URL, shows the address instead of throwing.
-            System.Diagnostics.Process.Start(InfoURL)
+            ' OpenAddress opens the URL in the default browser. A failure, including an empty URL,
+            ' shows the address instead of throwing.
+            OpenAddress(InfoURL)
         Catch
             ASMessageBox("An error occurred when trying to access the url: " & vbCrLf & InfoURL, "Ancestral Sources", MessageBoxButtons.OK, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button1, Nothing)
         End Try
@@ -57,7 +57,7 @@ Public Class frmUpdates
     Private Sub lnkDownload_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkDownload.LinkClicked
 
         Try
-            System.Diagnostics.Process.Start(UpdateURL)
+            OpenAddress(UpdateURL)
         Catch
             ASMessageBox("An error occurred when trying to access the url: " & vbCrLf & UpdateURL, "Ancestral Sources", MessageBoxButtons.OK, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button1, Nothing)
         End Try

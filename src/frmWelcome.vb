@@ -41,7 +41,7 @@ Public Class frmWelcome
 
     Private Sub lnkForum_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkForumTitleFont.LinkClicked
 
-        Process.Start("http://www.fhug.org.uk/forum/viewforum.php?f=34")
+        OpenAddress("http://www.fhug.org.uk/forum/viewforum.php?f=34")
 
     End Sub
 

@@ -1,0 +1,31 @@
+''' <summary>
+''' The program keeps its settings under $HOME (the Documents folder and Mono's registry), which
+''' tests.runsettings points at a folder of the tests' own. Each test that starts the program's
+''' objects begins from an empty home, as on a first start.
+''' </summary>
+Public Module TestHome
+
+    Public Sub StartFresh()
+        ' Mono leaves the separator off the base folder of the test AppDomain, which the program
+        ' joins to its data file names as the program's own start does with it.
+        If Not AppDomain.CurrentDomain.BaseDirectory.EndsWith("/") Then
+            Dim Setup As AppDomainSetup = GetType(AppDomain).GetProperty("SetupInformationNoCopy", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(AppDomain.CurrentDomain, Nothing)
+            Setup.ApplicationBase = AppDomain.CurrentDomain.BaseDirectory & "/"
+        End If
+        Dim Home As String = Environment.GetEnvironmentVariable("HOME")
+        Assert.Contains("ancestralsources-tests-home", Home)
+        If Directory.Exists(Home) Then Directory.Delete(Home, True)
+        Directory.CreateDirectory(Home)
+    End Sub
+
+    ''' <summary>
+    ''' The start-up objects frmMain_Load creates, in its order.
+    ''' </summary>
+    Public Sub LoadStartUpObjects()
+        StartFresh()
+        Opt = New clsOptions
+        AutoTextFunctions = New clsAutoText(True)
+        CensusSettings = New clsCensusSettings(True)
+    End Sub
+
+End Module
