@@ -28,4 +28,26 @@ Public Module TestHome
         CensusSettings = New clsCensusSettings(True)
     End Sub
 
+    ''' <summary>
+    ''' Runs Action on this thread and answers each message box the program shows meanwhile with
+    ''' Answer, as a user pressing that button would. Returns the texts the boxes showed.
+    ''' </summary>
+    Public Function AnswerMessageBoxes(Action As Action, Optional Answer As DialogResult = DialogResult.OK) As List(Of String)
+        Dim Shown As New List(Of String)
+        Dim BoxText As Reflection.FieldInfo = GetType(MessageBox).GetNestedType("MessageBoxForm", Reflection.BindingFlags.NonPublic).GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        Using Ticker As New Timer With {.Interval = 100}
+            AddHandler Ticker.Tick, Sub()
+                                        For Each Box As Form In Application.OpenForms.Cast(Of Form).ToList
+                                            If Box.GetType Is BoxText.DeclaringType AndAlso Box.Visible Then
+                                                Shown.Add(CStr(BoxText.GetValue(Box)))
+                                                Box.DialogResult = Answer
+                                            End If
+                                        Next
+                                    End Sub
+            Ticker.Start()
+            Action()
+        End Using
+        Return Shown
+    End Function
+
 End Module
