@@ -61,8 +61,9 @@ Partial Public Class ASRichText
             ColFont.Color = rtfSource.SelectionBackColor
         End If
         ' VB's RGB returns red + green * 256 + blue * 65536, the blue-green-red order CustomColors
-        ' expects. For example, RGB(255, 0, 0) is 255.
-        ColFont.CustomColors = New Integer() {RGB(0, 0, 0), RGB(128, 0, 0), RGB(128, 0, 0), RGB(0, 128, 0), RGB(128, 128, 0), RGB(0, 0, 128), RGB(128, 0, 128), RGB(0, 128, 128), RGB(192, 192, 192), RGB(192, 208, 192), RGB(166, 202, 240), RGB(255, 251, 240), RGB(160, 160, 164), RGB(128, 128, 128), RGB(255, 0, 0), RGB(0, 255, 0), RGB(255, 255, 0), RGB(0, 0, 255), RGB(255, 0, 255), RGB(0, 255, 255), RGB(255, 255, 255)}
+        ' expects. For example, RGB(255, 0, 0) is 255. The dialog keeps 16: Windows drops the rest
+        ' and Mono throws on a longer array.
+        ColFont.CustomColors = New Integer() {RGB(0, 0, 0), RGB(128, 0, 0), RGB(128, 0, 0), RGB(0, 128, 0), RGB(128, 128, 0), RGB(0, 0, 128), RGB(128, 0, 128), RGB(0, 128, 128), RGB(192, 192, 192), RGB(192, 208, 192), RGB(166, 202, 240), RGB(255, 251, 240), RGB(160, 160, 164), RGB(128, 128, 128), RGB(255, 0, 0), RGB(0, 255, 0), RGB(255, 255, 0), RGB(0, 0, 255), RGB(255, 0, 255), RGB(0, 255, 255), RGB(255, 255, 255)}.Take(16).ToArray
         ColFont.FullOpen = True
         ' The dialog result is not checked. A cancelled dialog leaves Color as set above, so the
         ' comparisons below find no change.

@@ -71,8 +71,10 @@ Partial Public Class ASRichText
             With rtfControl
                 Dim temp As String = .Rtf
                 Undo = New UndoItem(temp, .SelectionStart, .SelectionLength, Description)
-                ' The control is reloaded from the exact string just stored.
-                .Rtf = temp
+                ' The control is reloaded from the exact string just stored. Mono's RichTextBox
+                ' writes a \par after the last paragraph and reads it back as one more line, so
+                ' there the reload would add a line (and move the caret to the end) on every key.
+                If Type.GetType("Mono.Runtime") Is Nothing Then .Rtf = temp
             End With
 
             Dim UndoDescriptionChanged As Boolean = False

@@ -60,6 +60,9 @@ Public Class clsASPictureBox : Inherits PictureBox
     ''' </summary>
     Public Sub New()
         MyBase.New()
+        ' Mono starts an asynchronous load as soon as ImageLocation is set, which later replaces
+        ' the image turned by LoadWithOrientationCheck: load at once instead.
+        Me.WaitOnLoad = True
     End Sub
 
 

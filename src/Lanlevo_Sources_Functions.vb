@@ -1885,7 +1885,8 @@ Public Module Lanlevo_Sources_Functions
             Dim UpperCase As Boolean = False
             If My.Computer.Keyboard.CapsLock Then UpperCase = True
             If e.Modifiers = Keys.Shift Then UpperCase = Not UpperCase
-            Dim KeyChar = LCase(Chr(e.KeyValue))
+            ' KeyCode, not KeyValue: Mono's KeyValue keeps the modifier bits (Shift gives 65601 for A).
+            Dim KeyChar = LCase(Chr(e.KeyCode))
             If UpperCase Then KeyChar = UCase(KeyChar)
             Return KeyChar
         End If

@@ -276,6 +276,10 @@ Public Class frmCustomise
 
 		If ChangeApplied Then
 			LoadColoursMainForm()
+			' Apply also saved its scheme and recoloured the text boxes and lists through SetFormFont, so both
+			' are put back the same way.
+			AncestralSourcesGlobals.ColourSchemeCurrent.SaveToSettings(AncestralSourcesGlobals.Opt)
+			SetFormFont(frmMain, AncestralSourcesGlobals.ASFont, True)
 			If ChangeAppliedFont = True Then
 				AncestralSourcesGlobals.ASFont = originalfont
 				AncestralSourcesGlobals.Opt.SetStringValue("FontName", AncestralSourcesGlobals.ASFont.Name, "00", True, True)

@@ -98,7 +98,8 @@ Partial Public Class frmMain
   ''' <summary>
   ''' The first selection happens while LstBoxDisplayOnly is True, so only the final one at index i
   ''' redisplays the person. For example, with 100 entries and i = 20, index 29 is selected first
-  ''' and then 20. With i = 95, 90 is not greater than 95, so index 99 is selected first.
+  ''' and then 20. With i = 95, 90 is not greater than 95, so index 99 is selected first. The last
+  ''' index itself is selected only once, as a repeat of the same index raises no change.
   ''' </summary>
   Public Sub SmoothSelectAllIndividuals(ByVal i As Long)
     'When a key is pressed we change the selected index. 
@@ -110,7 +111,7 @@ Partial Public Class frmMain
     LstBoxDisplayOnly = True
     If lstAllIndividuals.Items.Count - 10 > i Then
       lstAllIndividuals.SelectedIndex = i + 9
-    Else
+    ElseIf lstAllIndividuals.Items.Count - 1 > i Then
       lstAllIndividuals.SelectedIndex = lstAllIndividuals.Items.Count - 1
     End If
 

@@ -91,7 +91,7 @@ Public Class frmRTFWebLink
     Private Sub cmdChoose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdChoose.Click
         If txtURL.Text.Trim.Length > 5 Then
             Try
-                Process.Start(txtURL.Text.Trim)
+                OpenAddress(txtURL.Text.Trim)
             Catch ex As Exception
 
             End Try
