@@ -34,9 +34,10 @@ Public Class clsGedcomtoRTFHandler
 
         CallingObject.Clear()
         ' After Clear the control's Rtf is an empty document, so cutting at the last "\par" keeps
-        ' only its header. The generated body is appended after that header.
+        ' only its header. The generated body is appended after that header. Mono writes a space
+        ' before that "\par", which TrimEnd drops so the text does not start with one.
         positionFocus = CallingObject.Rtf.LastIndexOf("\par")
-        newRTF = (CallingObject.Rtf.Substring(0, positionFocus) & " ")
+        newRTF = (CallingObject.Rtf.Substring(0, positionFocus).TrimEnd & " ")
         ' The default size is passed in whole points; CInt rounds a fractional size.
         newRTF = Lanlevo_Sources_Functions.ReplaceFirstRTFFs(newRTF, CInt(DefaultFont.SizeInPoints))
 
@@ -79,8 +80,9 @@ Public Class clsGedcomtoRTFHandler
         ' An empty body still gets a closing paragraph and brace. TrimEnd drops the space appended
         ' after the header.
         If headerRTF = "" Then
-            ' End the rich-text and paragraph formatting, to be sure.  
-            headerRTF = newRTF.TrimEnd & "\par }"
+            ' End the rich-text and paragraph formatting, to be sure. Mono reads that last \par as
+            ' one more (empty) line, so there the document is closed without it.
+            headerRTF = newRTF.TrimEnd & If(Type.GetType("Mono.Runtime") Is Nothing, "\par }", "}")
         Else
             ' The final "}" closes the document group opened in the header.
             headerRTF = newRTF & headerRTF & "}"

@@ -1016,6 +1016,9 @@ Public Class clsRTFtoGedcomHandler
             '========================================================================================================================================================================
             'Start of Colour Table and bullet code
             '========================================================================================================================================================================
+                        ' Colour 0, the default that \cf0 closes, is empty in Windows' table (" ;")
+                        ' and written out in Mono's ("\red0\green0\blue0;"), so reading starts after it.
+                        CurrentPos = RTFText.IndexOf(";", CurrentPos)
                         ProcessColourTable(RTFText, CurrentPos, pi)
                     ' When ";" directly follows the word with no space, it is read as part of the
                     ' word.

@@ -45,7 +45,7 @@ Public Class frmCensusPicker
             ddlCensus.Items.Add(CensusItem)
 
             ' If several entries match, the last one in CensusSettings.items is selected.
-            If OriginalDate <> "" AndAlso CensusItem.CensusDate.ToLower = OriginalDate Then
+            If OriginalDate <> "" AndAlso CensusItem.CensusDate.ToLower = OriginalDate.ToLower Then
 
                 SelectedItem = CensusItem
 

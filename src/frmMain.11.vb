@@ -218,8 +218,9 @@ Partial Public Class frmMain
             If usableWidth < 5 Then usableWidth = TabParents.Width
         End If
         ' A bar value of 0 is SB_HORZ, so this hides the horizontal scroll bar that auto-scroll
-        ' could otherwise show.
-        ShowScrollBar(TabParents.Handle, 0, False)
+        ' could otherwise show. Only on a created handle: reading Handle from the designer's first
+        ' resize makes the page's window before the tab control's, and Mono never moves it back in.
+        If TabParents.IsHandleCreated Then ShowScrollBar(TabParents.Handle, 0, False)
 
         ' AutoScrollPosition.Y is zero or negative when the tab is scrolled. Starting from it
         ' keeps the controls in place if the layout is redone while scrolled.
@@ -414,7 +415,7 @@ Partial Public Class frmMain
             usableWidth = TabResidence.Width - (SystemInformation.VerticalScrollBarWidth + 2)
             If usableWidth < 5 Then usableWidth = TabResidence.Width
         End If
-        ShowScrollBar(TabResidence.Handle, 0, False)
+        If TabResidence.IsHandleCreated Then ShowScrollBar(TabResidence.Handle, 0, False)
 
         Dim top As Integer = TabResidence.AutoScrollPosition.Y + 3
         ' The tab is split into two columns. With a usable width of 808, the half width is 404:

@@ -892,6 +892,9 @@ Public Module modSourceCensusRoutines
             End Select
             selectcolumn += 1
         Next
+        ' Mono opens the editor on the new row's first cell and writes its stale text back when the
+        ' cell is left, so the editor is reloaded from the values set above.
+        frmMain.GrdCensus.RefreshEdit()
     End Sub
 
     ''' <summary>

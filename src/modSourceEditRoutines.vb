@@ -234,7 +234,7 @@ Module modSourceEditRoutines
     Public Function ReturnSelectedSourceID(ByVal thislist As ComboBox) As Long
         'returns the source id for the selectsource selected item in the ddlEditSourceList dropdown list
 
-        Dim Selecteditem As strucListbox = DirectCast(thislist.SelectedItem, strucListbox)
+        Dim Selecteditem As strucListbox = CType(thislist.SelectedItem, strucListbox)
 
         Return Selecteditem.Value
 

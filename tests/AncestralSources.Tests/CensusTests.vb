@@ -31,11 +31,31 @@ Public Class CensusTests
         Dim Yr As ComboBox = Member(F, "DDLCensusYear")
         Yr.SelectedItem = "1881"
         Lst.SelectedIndex = ListboxFindValue(Lst, 3)
-        CType(Member(F, "CmdSelectIndividual"), Button).PerformClick()
         Dim Grd As DataGridView = Member(F, "GrdCensus")
+        CensusGridNewRow(New CensusIndividual(3), CurrentCensus)
+        Console.WriteLine("direct name=" & CStr(Grd.Rows(0).Cells(0).Value) & " col0=" & CurrentCensus.Columns(0).Column.ToString & " fmt=" & CurrentCensus.Columns(0).Format)
+        Grd.Rows.Clear()
+        CensusIndividuals.Clear()
+        SelectIndividualCensus(3, CurrentCensus)
+        Console.WriteLine("sel name=" & CStr(Grd.Rows(0).Cells(0).Value) & " cur=" & Grd.CurrentCell.ColumnIndex & " inedit=" & Grd.IsCurrentCellInEditMode & " dirty=" & Grd.IsCurrentCellDirty)
+        Console.WriteLine("refresh=" & Grd.RefreshEdit())
+        Grd.CurrentCell = Grd.Rows(0).Cells(1)
+        Console.WriteLine("cur name=" & CStr(Grd.Rows(0).Cells(0).Value) & " editmode " & Grd.EditMode.ToString)
+        Grd.Focus()
+        Console.WriteLine("focus name=" & CStr(Grd.Rows(0).Cells(0).Value))
+        Application.DoEvents()
+        Console.WriteLine("events name=" & CStr(Grd.Rows(0).Cells(0).Value))
+        Grd.Rows.Clear()
+        CensusIndividuals.Clear()
+        CType(Member(F, "CmdSelectIndividual"), Button).PerformClick()
         Console.WriteLine("rows " & Grd.RowCount & " name=" & CStr(Grd.Rows(0).Cells(0).Value) & "| age=" & CStr(Grd.Rows(0).Cells(3).Value))
         Console.WriteLine("name formatted=" & CStr(Grd.Rows(0).Cells(0).FormattedValue) & " col type " & Grd.Columns(0).GetType.Name & " vis " & Grd.Columns(0).Visible & " fore " & Grd.Rows(0).Cells(0).InheritedStyle.ForeColor.ToString & " back " & Grd.Rows(0).Cells(0).InheritedStyle.BackColor.ToString)
-        F.Close()
+        Console.WriteLine("GL name=" & GL.NameForenamesSurname(3, False, ""))
+        Grd.Rows(0).Cells(0).Value = "X1"
+        Console.WriteLine("after set=" & CStr(Grd.Rows(0).Cells(0).Value))
+        Grd.Rows(0).Cells(0).ReadOnly = True
+        Console.WriteLine("after ro=" & CStr(Grd.Rows(0).Cells(0).Value))
+        F.Dispose()
     End Sub
 
 End Class
