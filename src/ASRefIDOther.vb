@@ -207,4 +207,12 @@ Public Class ASRefIDOther
         'raise the key even so we can link business rules and change the listbox contents
         RaiseEvent KeyPressed()
     End Sub
+
+    ''' <summary>
+    ''' Mono's ComboBox raises no TextChanged when an item of the drop-down list is chosen, only
+    ''' SelectedIndexChanged, so there the rules are run from here.
+    ''' </summary>
+    Private Sub cmbType_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbType.SelectedIndexChanged
+        If System.Type.GetType("Mono.Runtime") IsNot Nothing Then RaiseEvent KeyPressed()
+    End Sub
 End Class

@@ -7,7 +7,9 @@ Public Class ASTextBoxButtonCell
 
     Public Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As DataGridViewCellStyle)
 
-        MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+        ' Mono's text box cell swaps its own text box in as the grid's editor; its base for all
+        ' cells only checks that an editor exists, so there the text box step is skipped.
+        If Type.GetType("Mono.Runtime") Is Nothing Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
         Dim DGV As DataGridView = DataGridView
         ' The cast holds only because EditType names this control; any other editor type would
         ' throw here.

@@ -68,6 +68,9 @@ Public Class ASTextBoxButtonEditingControl
 
   Public Sub PrepareEditingControlForEdit(selectAll As Boolean) _
     Implements System.Windows.Forms.IDataGridViewEditingControl.PrepareEditingControlForEdit
+    ' Mono keeps the focus on the grid and passes typed keys to this control, not to its text
+    ' box, so the text box takes the focus (on Windows it gets it when the control is focused).
+    txtTextBox.Focus()
   End Sub
 
   Public ReadOnly Property RepositionEditingControlOnValueChange() As Boolean _
@@ -202,7 +205,9 @@ Public Class ASTextBoxButtonEditingControl
   End Sub
 
   Private Sub ASTextBoxButtonEditingControl_Resize(sender As Object, e As EventArgs) Handles Me.Resize
-    If Resizing Then renderControl()
+    ' Mono sizes the editor before it names the grid (Windows names it first); the layout then
+    ' follows from ApplyCellStyleToEditingControl.
+    If Resizing AndAlso EditingControlDataGridView IsNot Nothing Then renderControl()
     Me.Refresh()
   End Sub
 

@@ -1363,10 +1363,11 @@ Public Module Lanlevo_Sources_Functions
             SpouseCon = frmMain.ConSpouseMotherNameID
         End If
         ' Parent boxes are cleared only when the person belongs to at least one family. With none,
-        ' parents already entered stay.
+        ' parents already entered stay. Without cascading, since a parent cleared in a marriage
+        ' clears its child too, the person just set above.
         If ChooseParentsCollection.Count > 0 Then
-            ParentsCon.Clear()
-            SpouseCon.Clear()
+            ParentsCon.Clear(False)
+            SpouseCon.Clear(False)
         End If
         Dim FamilyChosen As strucListbox
         Dim ok As Boolean = False

@@ -324,12 +324,13 @@ Public Class frmBMDBirths
                     CurrentIndPos -= 1
                 End If
             Loop Until IndividualBurialCheck(CurrentIndPos) Or CurrentIndPos < 0 Or CurrentIndPos > MaxIndividuals
-            'Load the current option if moving from one individual to the next
-            If Not FirstTime Then DisplayBurialCheck()
             ' Each probate/MI individual has their own BurialCremationType, so the captions are
             ' redone for the person just reached. This also runs on the first call, replacing the
-            ' default "burial" wording.
+            ' default "burial" wording. It comes before DisplayBurialCheck, which then words the
+            ' update choice as "Create" when the person has no such fact.
             DisplayTitlesBurialCremation()
+            'Load the current option if moving from one individual to the next
+            If Not FirstTime Then DisplayBurialCheck()
         End If
     End Sub
 

@@ -148,6 +148,13 @@ Partial Public Class frmMain
         UpdateSourceTitleDecision()
     End Sub
 
+    Private Sub GrdCensus_KeyUp(sender As Object, e As KeyEventArgs) Handles GrdCensus.KeyUp
+        ' Mono keeps the focus on the grid while a cell is edited and passes key presses, but not
+        ' key releases, on to the editor (on Windows the editor has the focus), so they go on here.
+        Console.WriteLine("JDBG grid keyup " & e.KeyCode.ToString)
+        If GrdCensus.EditingControl IsNot Nothing Then GrdCensusOnKeyUp(GrdCensus.EditingControl, e)
+    End Sub
+
     Private Sub GrdCensus_CurrentCellChanged(sender As Object, e As EventArgs) Handles GrdCensus.CurrentCellChanged
         EnableDisableTSBCensusGridButtons()
     End Sub
@@ -279,6 +286,7 @@ ExitLoop:
     End Sub
 
     Protected Sub GrdCensusOnKeyDown(Sender As Object, e As KeyEventArgs)
+        Console.WriteLine("JDBG keydown " & e.KeyCode.ToString & " grid focused=" & GrdCensus.Focused & " editor focused=" & GrdCensus.EditingControl.Focused & " contains=" & GrdCensus.EditingControl.ContainsFocus & " active=" & If(ActiveControl Is Nothing, "", ActiveControl.Name) & " cur=" & GrdCensus.CurrentCell.ColumnIndex)
         If GrdCensusIgnoreKeyDown = True Then
             e.SuppressKeyPress = True
             e.Handled = True

@@ -31,7 +31,7 @@ Partial Public Class frmSourceConvert
         conFilter.ShowAllSourcesOption = False
         conFilter.ShowPlainTextOption = True
         conFilter.chkPlainText.Checked = True
-        conFilter.ddlSourceType.SelectedItem = "Census"
+        conFilter.SelectedRecordType = "01"
         conFilter.AllowSourceTypeChange = False
 
         SetColours()

@@ -118,8 +118,9 @@ NextGridListRow:
             Next
         Next
 
-        ' Linked rows now show names in their headers, so the header width is refit.
-        GrdCensus.AutoResizeRowHeadersWidth(DataGridViewRowHeadersWidthSizeMode.AutoSizeToAllHeaders)
+        ' Linked rows now show names in their headers, so the header width is refit. With no rows Mono
+        ' would fit it to zero, below the minimum of 4, and throw, so an empty grid keeps its width.
+        If GrdCensus.RowCount > 0 Then GrdCensus.AutoResizeRowHeadersWidth(DataGridViewRowHeadersWidthSizeMode.AutoSizeToAllHeaders)
 
     End Sub
     Private Function TagAlreadyAppliedLvwPeople(ByVal rn As Integer) As Boolean
