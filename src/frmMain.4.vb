@@ -236,6 +236,7 @@ ExitLoop:
     End Sub
     Private Sub GrdCensus_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles GrdCensus.DataError
         Static DisplayMessage As Boolean = True
+        Console.WriteLine("JDBG dataerror " & e.Exception.ToString & " ctx=" & e.Context.ToString & " col=" & e.ColumnIndex & " row=" & e.RowIndex)
         If DisplayMessage = False Then
             ASMessageBox("Error occurred: " & e.Exception.Message & ". Please inform the author of Ancestral Sources via the link in the Help menu. He had hoped this error was fixed! You should not see this error again during this session of Ancestral Sources.", "Ancestral Sources", MessageBoxButtons.OK, MessageBoxIcon.Hand, MessageBoxDefaultButton.Button1, Nothing)
             DisplayMessage = True

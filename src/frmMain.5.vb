@@ -44,6 +44,9 @@ Partial Public Class frmMain
                         Else
                             cb.Items(intOldIndex) = newItem
                         End If
+                        ' Mono refills the editor from the column's items below and looks up its selected
+                        ' item, which must not be empty, so the new item is selected first.
+                        cb.SelectedIndex = cb.Items.IndexOf(newItem)
 
                         Dim dgcb As DataGridViewComboBoxColumn = CType(cbCombobox.Columns(intColumn), DataGridViewComboBoxColumn)
                         If dgcb IsNot Nothing Then

@@ -283,9 +283,9 @@ NextGridListRow:
     Private Sub ConvertTextToStringList(ByVal t As String, ByRef tL As List(Of String))
         Dim b As String = ""
 
-        For Each c As Char In t
-            ' Lines break on CR only and LF is dropped, so text using LF alone becomes a single
-            ' line. Empty lines are kept here and removed by RemoveShortLines.
+        ' A lone LF (the line end of Mono's text boxes) breaks a line as CR and CRLF do.
+        For Each c As Char In t.Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
+            ' Empty lines are kept here and removed by RemoveShortLines.
             If c = vbCr Then
                 tL.Add(b)
                 b = ""

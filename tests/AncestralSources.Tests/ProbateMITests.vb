@@ -1,0 +1,215 @@
+Imports System.Reflection
+
+''' <summary>
+''' The Will/Probate ("07") and Monumental Inscription ("08") editors: the main window with probate
+''' switched on as Help > Beta testing does, people added with the list and the Select button, and
+''' the entry saved with the toolbar's save button.
+''' </summary>
+Public Class ProbateMITests
+
+    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+
+    Private Const Family As String =
+        "0 HEAD|1 SOUR FAMILY_HISTORIAN|2 VERS 7.0.15|1 GEDC|2 VERS 5.5.1|2 FORM LINEAGE-LINKED|1 CHAR UTF-8|" &
+        "0 @I1@ INDI|1 NAME Thomas /Brown/|1 SEX M|1 BIRT|2 DATE 1790|" &
+        "0 @I2@ INDI|1 NAME Ann /Brown/|1 SEX F|1 BIRT|2 DATE 1795|"
+
+    ''' <summary>
+    ''' A control or value of the program's reached by its (Friend) names, such as
+    ''' "conWillPlace.ConPlaceAddress.TxtPlace".
+    ''' </summary>
+    Private Shared Function Member(Owner As Object, Names As String) As Object
+        For Each Name As String In Names.Split("."c)
+            Dim OwnerType As Type = Owner.GetType
+            Do
+                Dim Prop As PropertyInfo = OwnerType.GetProperty(Name, Flags)
+                If Prop IsNot Nothing Then Owner = Prop.GetValue(Owner, Nothing) : Exit Do
+                Dim Field As FieldInfo = OwnerType.GetField(Name, Flags)
+                If Field IsNot Nothing Then Owner = Field.GetValue(Owner) : Exit Do
+                OwnerType = OwnerType.BaseType
+            Loop
+        Next
+        Return Owner
+    End Function
+
+    Private Shared Sub SetText(Owner As Object, Names As String, Text As String)
+        CType(Member(Owner, Names), Control).Text = Text
+    End Sub
+
+    Private Shared Sub Click(Owner As Object, Names As String)
+        Dim Item As Object = Member(Owner, Names)
+        If TypeOf Item Is ToolStripItem Then CType(Item, ToolStripItem).PerformClick() Else CType(Item, Button).PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' A fresh home whose default file is the family, opened by the real main window with probate
+    ''' enabled and the entry type chosen, as after a restart. The retain form and the birth pages
+    ''' are off, so a save shows only message boxes and the death or burial pages.
+    ''' </summary>
+    Private Shared Function OpenMainWindow(EntryType As String) As frmMain
+        LoadStartUpObjects()
+        Dim FileName As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "probate", "family.ged")
+        Directory.CreateDirectory(Path.GetDirectoryName(FileName))
+        File.WriteAllText(FileName, Family.Replace("|", vbCrLf) & "0 TRLR" & vbCrLf)
+        Opt.SetStringValue("Default File", FileName)
+        Opt.SetBooleanValue("Show Startup", False)
+        Opt.SetBooleanValue("BetaWillProbateSourceSupport", True)
+        Opt.SetStringValue("CurrentEntryType", EntryType)
+        Opt.SetBooleanValue("DisplayRetainForm", False, EntryType)
+        Opt.SetBooleanValue("BirthEvents", False, EntryType)
+        Opt.SaveOptions()
+        CommandLineArguments.Failed = False
+        Dim MyProject As Type = GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject")
+        Dim Main As frmMain = Member(MyProject.GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing), "frmMain")
+        Main.Show()
+        Application.DoEvents()
+        Assert.True(ProbateAvailable)
+        Return Main
+    End Function
+
+    Private Shared Function Editor(Main As frmMain) As ASProbateMI
+        Return Member(Main, "conProbateMI")
+    End Function
+
+    ''' <summary>
+    ''' Adds the person as the user does, with the list and the Select button, and returns the row.
+    ''' </summary>
+    Private Shared Function AddPerson(Main As frmMain, ID As Long) As ASProbateMIIndividual
+        Dim People As ListBox = Member(Main, "lstAllIndividuals")
+        People.SelectedIndex = ListboxFindValue(People, ID)
+        Click(Main, "CmdSelectIndividual")
+        Return Editor(Main).Individuals.Last.conInd
+    End Function
+
+    ''' <summary>
+    ''' Saves with the toolbar button. Message boxes are answered OK, and each death or burial page
+    ''' is passed through with its suggested choices by Next and Finish. Returns the messages.
+    ''' </summary>
+    Private Shared Function Save(Main As frmMain) As List(Of String)
+        Dim Answered As New List(Of Form)
+        Using Ticker As New Timer With {.Interval = 200}
+            AddHandler Ticker.Tick, Sub()
+                                        For Each Page As frmBMDBirths In Application.OpenForms.OfType(Of frmBMDBirths).ToList
+                                            If Page.Visible AndAlso Not Answered.Contains(Page) Then
+                                                Answered.Add(Page)
+                                                Do While CType(Member(Page, "cmdNext"), Button).Enabled
+                                                    Click(Page, "cmdNext")
+                                                Loop
+                                                Click(Page, "cmdFinish")
+                                            End If
+                                        Next
+                                    End Sub
+            Ticker.Start()
+            Return AnswerMessageBoxes(Sub() Click(Main, "tsbSaveFile"))
+        End Using
+    End Function
+
+    Private Shared Function Saved() As String
+        Return File.ReadAllText(Opt.GetStringValue("Default File", "00")).Replace(vbCr, "")
+    End Function
+
+    <Fact>
+    Public Sub AWillAndProbateOfTwoPeopleIsSavedWithFactsSourceAndCitations()
+        Dim Main As frmMain = OpenMainWindow("07")
+        Try
+            ' The chosen type decides what the entry holds.
+            CType(Member(Main, "ConRefIDOther"), ASRefIDOther).Type = "Will and Probate"
+            Assert.Equal(EnumWillProbate.WillAndProbate, Editor(Main).ProbateWillMode)
+
+            Dim Testator As ASProbateMIIndividual = AddPerson(Main, 1)
+            SetText(Testator, "conWillProbateDate.txtDate1", "12 Mar 1858")
+            SetText(Testator, "conWillProbateDate.txtDate2", "4 May 1860")
+            SetText(Testator, "conDeathDateCause.txtEventDate", "3 Jan 1860")
+            SetText(Testator, "conWillPlace.ConPlaceAddress.TxtPlace", "Preston, Lancashire")
+            SetText(Testator, "conProbatePlace.ConPlaceAddress.TxtPlace", "Lancaster, Lancashire")
+            SetText(Testator, "conOccupation.cmbOccupation", "Farmer")
+            Dim Widow As ASProbateMIIndividual = AddPerson(Main, 2)
+            SetText(Widow, "conWillProbateRole.cmbRole1", "Beneficiary")
+            SetText(Widow, "conWillProbateRole.cmbRole2", "Executor")
+            Assert.True(Testator.KeyPerson)
+            Assert.False(Widow.KeyPerson)
+
+            CType(Member(Main, "chkAuto"), CheckBox).Checked = True
+            Assert.Contains("Thomas Brown", Main.GetSourceText)
+
+            Save(Main)
+            Dim Gedcom As String = Saved()
+            Assert.Matches("0 @S1@ SOUR\n1 TITL .*Thomas Brown.*\n1 _TYPE Will and Probate\n1 TEXT .*Thomas Brown", Gedcom)
+            Assert.Matches("1 WILL\n2 DATE 12 MAR 1858\n2 PLAC Preston, Lancashire\n2 SOUR @S1@\n2 _SHAR @I2@\n3 ROLE Beneficiary\n3 SOUR @S1@\n", Gedcom)
+            Assert.Matches("1 PROB\n2 DATE 4 MAY 1860\n2 PLAC Lancaster, Lancashire\n2 SOUR @S1@\n2 _SHAR @I2@\n3 ROLE Executor\n3 SOUR @S1@\n", Gedcom)
+            Assert.Matches("1 OCCU Farmer\n2 DATE 12 MAR 1858\n2 SOUR @S1@\n", Gedcom)
+            ' The death page was passed with its suggestion, the date of death.
+            Assert.Matches("1 DEAT\n2 DATE 3 JAN 1860\n(2 .*\n)*2 SOUR @S1@\n", Gedcom)
+        Finally
+            Main.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AnInscriptionOfTwoPeopleIsSavedWithTheirDeathsAndBurials()
+        Dim Main As frmMain = OpenMainWindow("08")
+        Try
+            SetText(Main, "ConPlaceAddress.TxtPlace", "St Mary, Preston")
+            Dim Husband As ASProbateMIIndividual = AddPerson(Main, 1)
+            SetText(Husband, "conDeathDateCause.txtEventDate", "3 Jan 1860")
+            SetText(Husband, "conAgeBirthDay.txtAge", "69")
+            Dim Wife As ASProbateMIIndividual = AddPerson(Main, 2)
+            SetText(Wife, "conDeathDateCause.txtEventDate", "5 Jun 1870")
+            SetText(Wife, "conBurialDate.txtEventDate", "9 Jun 1870")
+            CType(Member(Wife, "radCremation"), RadioButton).Checked = True
+            CType(Member(Main, "chkAuto"), CheckBox).Checked = True
+            Assert.Contains("St Mary, Preston", Main.GetSourceText)
+
+            Save(Main)
+            Dim Gedcom As String = Saved()
+            Assert.Matches("0 @S1@ SOUR\n1 TITL Monumental Inscription St Mary, Preston.*\n1 _TYPE Monumental Inscription\n1 TEXT ", Gedcom)
+            Assert.Matches("0 @I1@ INDI\n(1 .*\n|2 .*\n)*1 DEAT\n2 DATE 3 JAN 1860\n2 PLAC St Mary, Preston\n2 AGE 69y\n2 SOUR @S1@\n", Gedcom)
+            Assert.Matches("0 @I2@ INDI\n(1 .*\n|2 .*\n)*1 DEAT\n2 DATE 5 JUN 1870\n(2 .*\n)*2 SOUR @S1@\n1 CREM\n2 DATE 9 JUN 1870\n(2 .*\n)*2 SOUR @S1@\n", Gedcom)
+        Finally
+            Main.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AnEntryWithNoPersonOrABadDateIsRefusedAndNothingIsWritten()
+        Dim Main As frmMain = OpenMainWindow("07")
+        Try
+            Dim Before As String = Saved()
+            Assert.Equal({"You have not specified any individuals for this will/probate entry!"}, Save(Main).ToArray)
+
+            SetText(AddPerson(Main, 1), "conWillProbateDate.txtDate1", "31 Feb 1858")
+            Assert.Equal({"A date entered for Thomas Brown is not valid. Please re-enter it or leave it blank."}, Save(Main).ToArray)
+            Assert.Equal(Before, Saved())
+        Finally
+            Main.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AWitnessWhoIsJustANameIsWrittenByNameAndTheKeyPersonCanMove()
+        Dim Main As frmMain = OpenMainWindow("07")
+        Try
+            CType(Member(Main, "ConRefIDOther"), ASRefIDOther).Type = "Will"
+            Dim Widow As ASProbateMIIndividual = AddPerson(Main, 2)
+            Dim Testator As ASProbateMIIndividual = AddPerson(Main, 1)
+            ' Ticking the second row makes it the testator and the first a witness.
+            CType(Member(Testator, "chkKeyPerson"), CheckBox).Checked = True
+            Assert.True(Testator.KeyPerson)
+            Assert.False(Widow.KeyPerson)
+            Assert.Equal(2, Editor(Main).GetKeyPersonIndex)
+            SetText(Testator, "conWillProbateDate.txtDate1", "12 Mar 1858")
+            SetText(Widow, "conWillProbateRole.cmbRole1", "Executor")
+
+            Click(Main, "tsbAddJustNameRow")
+            Dim Walker As ASProbateMIIndividual = Editor(Main).Individuals.Last.conInd
+            SetText(Walker, "conIndividual.TxtName", "John Walker")
+            SetText(Walker, "conWillProbateRole.cmbRole1", "Witness")
+
+            Save(Main)
+            Assert.Matches("0 @I1@ INDI\n(1 .*\n|2 .*\n)*1 WILL\n2 DATE 12 MAR 1858\n2 SOUR @S1@\n2 _SHAR @I2@\n3 ROLE Executor\n3 SOUR @S1@\n2 _SHAN John Walker\n3 ROLE Witness\n3 SOUR @S1@\n", Saved())
+        Finally
+            Main.Dispose()
+        End Try
+    End Sub
+
+End Class
