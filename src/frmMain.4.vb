@@ -151,7 +151,6 @@ Partial Public Class frmMain
     Private Sub GrdCensus_KeyUp(sender As Object, e As KeyEventArgs) Handles GrdCensus.KeyUp
         ' Mono keeps the focus on the grid while a cell is edited and passes key presses, but not
         ' key releases, on to the editor (on Windows the editor has the focus), so they go on here.
-        Console.WriteLine("JDBG grid keyup " & e.KeyCode.ToString)
         If GrdCensus.EditingControl IsNot Nothing Then GrdCensusOnKeyUp(GrdCensus.EditingControl, e)
     End Sub
 
@@ -236,10 +235,9 @@ ExitLoop:
     End Sub
     Private Sub GrdCensus_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles GrdCensus.DataError
         Static DisplayMessage As Boolean = True
-        Console.WriteLine("JDBG dataerror " & e.Exception.ToString & " ctx=" & e.Context.ToString & " col=" & e.ColumnIndex & " row=" & e.RowIndex)
-        If DisplayMessage = False Then
+        If DisplayMessage = True Then
             ASMessageBox("Error occurred: " & e.Exception.Message & ". Please inform the author of Ancestral Sources via the link in the Help menu. He had hoped this error was fixed! You should not see this error again during this session of Ancestral Sources.", "Ancestral Sources", MessageBoxButtons.OK, MessageBoxIcon.Hand, MessageBoxDefaultButton.Button1, Nothing)
-            DisplayMessage = True
+            DisplayMessage = False
         End If
         ' Stops the grid raising the data error as an exception.
         e.ThrowException = False
@@ -287,7 +285,6 @@ ExitLoop:
     End Sub
 
     Protected Sub GrdCensusOnKeyDown(Sender As Object, e As KeyEventArgs)
-        Console.WriteLine("JDBG keydown " & e.KeyCode.ToString & " grid focused=" & GrdCensus.Focused & " editor focused=" & GrdCensus.EditingControl.Focused & " contains=" & GrdCensus.EditingControl.ContainsFocus & " active=" & If(ActiveControl Is Nothing, "", ActiveControl.Name) & " cur=" & GrdCensus.CurrentCell.ColumnIndex)
         If GrdCensusIgnoreKeyDown = True Then
             e.SuppressKeyPress = True
             e.Handled = True

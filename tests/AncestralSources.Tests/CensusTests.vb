@@ -1,61 +1,295 @@
 Imports System.Reflection
 
+''' <summary>
+''' The census editor (entry type "01") and the main window's individual panel: the real main window
+''' opens a family file of the test's own, people are found with the find boxes and added with the
+''' list and the Select button, cells are typed through the grid's editors and the entry is saved
+''' with the toolbar's save button.
+''' </summary>
 Public Class CensusTests
 
-    Private Shared Function MainForm() As frmMain
-        Dim MyProject As Type = GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject")
-        Dim Forms As Object = MyProject.GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing)
-        Return Forms.GetType.GetProperty("frmMain", BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(Forms, Nothing)
+    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+
+    ' Grid columns of the UK 1881 census.
+    Private Const ColName As Integer = 0, ColRelation As Integer = 1, ColCondition As Integer = 2, ColAge As Integer = 3, ColOccupation As Integer = 5
+
+    Private Const Family As String =
+        "0 HEAD|1 SOUR TESTS|1 GEDC|2 VERS 5.5.1|2 FORM LINEAGE-LINKED|1 CHAR UTF-8|" &
+        "0 @I1@ INDI|1 NAME William /Hartley/|1 SEX M|1 BIRT|2 DATE 12 MAR 1820|2 PLAC Halifax, Yorkshire, England|1 DEAT|2 DATE 5 JUN 1890|2 PLAC Halifax, Yorkshire, England|1 FAMS @F1@|" &
+        "0 @I2@ INDI|1 NAME Mary /Sutcliffe/|1 SEX F|1 BIRT|2 DATE 3 JAN 1823|2 PLAC Heptonstall, Yorkshire, England|1 FAMS @F1@|" &
+        "0 @I3@ INDI|1 NAME John /Hartley/|1 SEX M|1 BIRT|2 DATE 14 JUL 1845|2 PLAC Halifax, Yorkshire, England|1 FAMC @F1@|1 FAMS @F2@|" &
+        "0 @I4@ INDI|1 NAME Ann /Greenwood/|1 SEX F|1 BIRT|2 DATE 22 FEB 1847|2 PLAC Todmorden, Yorkshire, England|1 FAMS @F2@|" &
+        "0 @F1@ FAM|1 HUSB @I1@|1 WIFE @I2@|1 MARR|2 DATE 10 OCT 1843|1 CHIL @I3@|" &
+        "0 @F2@ FAM|1 HUSB @I3@|1 WIFE @I4@|1 MARR|2 DATE 4 APR 1870|"
+
+    ''' <summary>
+    ''' A control or value of the program's reached by its (Friend) names, such as
+    ''' "ConPlaceAddress.TxtPlace".
+    ''' </summary>
+    Private Shared Function Member(Owner As Object, Names As String) As Object
+        For Each Name As String In Names.Split("."c)
+            Dim OwnerType As Type = Owner.GetType
+            Do
+                Dim Prop As PropertyInfo = OwnerType.GetProperty(Name, Flags)
+                If Prop IsNot Nothing Then Owner = Prop.GetValue(Owner, Nothing) : Exit Do
+                Dim Field As FieldInfo = OwnerType.GetField(Name, Flags)
+                If Field IsNot Nothing Then Owner = Field.GetValue(Owner) : Exit Do
+                OwnerType = OwnerType.BaseType
+            Loop
+        Next
+        Return Owner
     End Function
 
-    Private Shared Function Member(Form As frmMain, Name As String) As Object
-        Return GetType(frmMain).GetProperty(Name, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(Form, Nothing)
+    Private Shared Sub SetText(Owner As Object, Names As String, Text As String)
+        CType(Member(Owner, Names), Control).Text = Text
+    End Sub
+
+    Private Shared Function GetText(Owner As Object, Names As String) As String
+        Return CType(Member(Owner, Names), Control).Text
+    End Function
+
+    Private Shared Sub Click(Owner As Object, Names As String)
+        Dim Item As Object = Member(Owner, Names)
+        If TypeOf Item Is ToolStripItem Then CType(Item, ToolStripItem).PerformClick() Else CType(Item, Button).PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' Raises a control's event as the user's keys or focus would, through its protected On method.
+    ''' </summary>
+    Private Shared Sub Raise(Target As Control, OnMethod As String, Args As EventArgs)
+        GetType(Control).GetMethod(OnMethod, Flags).Invoke(Target, {Args})
+    End Sub
+
+    ''' <summary>
+    ''' A fresh home whose default file is the family, opened by the real main window on the census
+    ''' entry as after a restart, with UK 1881 chosen. The retain form and the birth pages are off,
+    ''' so a save shows only message boxes.
+    ''' </summary>
+    Private Shared Function OpenMainWindow() As frmMain
+        LoadStartUpObjects()
+        Dim FileName As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "census", "family.ged")
+        Directory.CreateDirectory(Path.GetDirectoryName(FileName))
+        File.WriteAllText(FileName, Family.Replace("|", vbCrLf) & "0 TRLR" & vbCrLf)
+        Opt.SetStringValue("Default File", FileName)
+        Opt.SetBooleanValue("Show Startup", False)
+        Opt.SetStringValue("CurrentEntryType", OptCensus)
+        Opt.SetBooleanValue("DisplayRetainForm", False, OptCensus)
+        Opt.SetBooleanValue("BirthEvents", False, OptCensus)
+        Opt.SaveOptions()
+        CommandLineArguments.Failed = False
+        Dim MyProject As Type = GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject")
+        Dim Main As frmMain = Member(MyProject.GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing), "frmMain")
+        Main.Show()
+        Application.DoEvents()
+        Return Main
+    End Function
+
+    Private Shared Function Grid(Main As frmMain) As DataGridView
+        Return Member(Main, "GrdCensus")
+    End Function
+
+    Private Shared Sub ChooseYear(Main As frmMain, Year As String)
+        CType(Member(Main, "DDLCensusYear"), ComboBox).SelectedItem = Year
+    End Sub
+
+    ''' <summary>
+    ''' Adds the person as the user does, with the list and the Select button.
+    ''' </summary>
+    Private Shared Sub AddPerson(Main As frmMain, ID As Long)
+        Dim People As ListBox = Member(Main, "lstAllIndividuals")
+        People.SelectedIndex = ListboxFindValue(People, ID)
+        Click(Main, "CmdSelectIndividual")
+    End Sub
+
+    ''' <summary>
+    ''' Types into a cell through the editor the grid opens on it, then leaves the cell for the row's
+    ''' name, which commits the text.
+    ''' </summary>
+    Private Shared Sub TypeInCell(Main As frmMain, Row As Integer, Column As Integer, Text As String)
+        Dim Census As DataGridView = Grid(Main)
+        Census.CurrentCell = Census(Column, Row)
+        If TypeOf Census.EditingControl Is ASTextBoxButtonEditingControl Then
+            CType(Census.EditingControl, IDataGridViewEditingControl).EditingControlFormattedValue = Text
+        Else
+            Census.EditingControl.Text = Text
+        End If
+        Census.CurrentCell = Census(ColName, Row)
+    End Sub
+
+    ''' <summary>
+    ''' Saves with the toolbar button, answering message boxes OK, and returns their messages.
+    ''' </summary>
+    Private Shared Function Save(Main As frmMain) As List(Of String)
+        Return AnswerMessageBoxes(Sub() Click(Main, "tsbSaveFile"))
+    End Function
+
+    Private Shared Function Saved() As String
+        Return File.ReadAllText(Opt.GetStringValue("Default File", "00")).Replace(vbCr, "")
+    End Function
+
+    Private Shared Function FolderFiles(FolderOption As String) As String()
+        Return Directory.GetFiles(Opt.GetStringValue(FolderOption, "00").Replace("\", "/"))
     End Function
 
     <Fact>
-    Public Sub Probe()
-        LoadStartUpObjects()
-        Dim Folder As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "census")
-        Directory.CreateDirectory(Folder)
-        Dim FileName As String = Path.Combine(Folder, "family.ged")
-        File.Copy("/tmp/j/family.orig.ged", FileName)
-        Opt.SetStringValue("Default File", FileName)
-        Opt.SetBooleanValue("Show Startup", False)
-        Opt.SaveOptions()
-        CommandLineArguments.Failed = False
-        Dim F As frmMain = MainForm()
-        F.Show()
-        Application.DoEvents()
-        Dim Lst As ListBox = Member(F, "lstAllIndividuals")
-        Console.WriteLine("items " & Lst.Items.Count)
-        Dim Yr As ComboBox = Member(F, "DDLCensusYear")
-        Yr.SelectedItem = "1881"
-        Lst.SelectedIndex = ListboxFindValue(Lst, 3)
-        Dim Grd As DataGridView = Member(F, "GrdCensus")
-        CensusGridNewRow(New CensusIndividual(3), CurrentCensus)
-        Console.WriteLine("direct name=" & CStr(Grd.Rows(0).Cells(0).Value) & " col0=" & CurrentCensus.Columns(0).Column.ToString & " fmt=" & CurrentCensus.Columns(0).Format)
-        Grd.Rows.Clear()
-        CensusIndividuals.Clear()
-        SelectIndividualCensus(3, CurrentCensus)
-        Console.WriteLine("sel name=" & CStr(Grd.Rows(0).Cells(0).Value) & " cur=" & Grd.CurrentCell.ColumnIndex & " inedit=" & Grd.IsCurrentCellInEditMode & " dirty=" & Grd.IsCurrentCellDirty)
-        Console.WriteLine("refresh=" & Grd.RefreshEdit())
-        Grd.CurrentCell = Grd.Rows(0).Cells(1)
-        Console.WriteLine("cur name=" & CStr(Grd.Rows(0).Cells(0).Value) & " editmode " & Grd.EditMode.ToString)
-        Grd.Focus()
-        Console.WriteLine("focus name=" & CStr(Grd.Rows(0).Cells(0).Value))
-        Application.DoEvents()
-        Console.WriteLine("events name=" & CStr(Grd.Rows(0).Cells(0).Value))
-        Grd.Rows.Clear()
-        CensusIndividuals.Clear()
-        CType(Member(F, "CmdSelectIndividual"), Button).PerformClick()
-        Console.WriteLine("rows " & Grd.RowCount & " name=" & CStr(Grd.Rows(0).Cells(0).Value) & "| age=" & CStr(Grd.Rows(0).Cells(3).Value))
-        Console.WriteLine("name formatted=" & CStr(Grd.Rows(0).Cells(0).FormattedValue) & " col type " & Grd.Columns(0).GetType.Name & " vis " & Grd.Columns(0).Visible & " fore " & Grd.Rows(0).Cells(0).InheritedStyle.ForeColor.ToString & " back " & Grd.Rows(0).Cells(0).InheritedStyle.BackColor.ToString)
-        Console.WriteLine("GL name=" & GL.NameForenamesSurname(3, False, ""))
-        Grd.Rows(0).Cells(0).Value = "X1"
-        Console.WriteLine("after set=" & CStr(Grd.Rows(0).Cells(0).Value))
-        Grd.Rows(0).Cells(0).ReadOnly = True
-        Console.WriteLine("after ro=" & CStr(Grd.Rows(0).Cells(0).Value))
-        F.Dispose()
+    Public Sub AHouseholdWithANewChildIsSavedWithSourceCensusAndOccupationFactsAndCitations()
+        Dim Main As frmMain = OpenMainWindow()
+        Try
+            ChooseYear(Main, "1881")
+            AddPerson(Main, 3)
+            AddPerson(Main, 4)
+            ' A daughter not in the file, made with Add Child while John is shown; the dialog adds
+            ' her to the entry.
+            Using Dialog As New Timer With {.Interval = 200}
+                AddHandler Dialog.Tick, Sub()
+                                            For Each NewPerson As FrmNewIndividual In Application.OpenForms.OfType(Of FrmNewIndividual).ToList
+                                                If NewPerson.Visible Then
+                                                    SetText(NewPerson, "txtname", "Ellen /Hartley/")
+                                                    CType(Member(NewPerson, "ComGender"), ComboBox).SelectedItem = "Female"
+                                                    Click(NewPerson, "cmdOK")
+                                                End If
+                                            Next
+                                        End Sub
+                Dialog.Start()
+                Click(Main, "menAddNewChild")
+            End Using
+            Dim Census As DataGridView = Grid(Main)
+            Assert.Equal(3, Census.RowCount)
+            ' The suggested relations, conditions and ages, and the names, still there once the
+            ' caret has moved on.
+            Assert.Equal({"John Hartley", "Ann Greenwood", "Ellen Hartley"}, Enumerable.Range(0, 3).Select(Function(Row) CStr(Census(ColName, Row).Value)).ToArray)
+            Assert.Equal({"Head", "Wife", "Daughter"}, Enumerable.Range(0, 3).Select(Function(Row) CStr(Census(ColRelation, Row).Value)).ToArray)
+            Assert.Equal({"Mar", "Mar", "Unm"}, Enumerable.Range(0, 3).Select(Function(Row) CStr(Census(ColCondition, Row).Value)).ToArray)
+            Assert.Equal("35", Census(ColAge, 0).Value)
+
+            TypeInCell(Main, 2, ColAge, "4")
+            TypeInCell(Main, 0, ColOccupation, "Wool Comber")
+            TypeInCell(Main, 2, ColOccupation, "Scholar")
+            Assert.Equal({"4", "Wool Comber"}, {CStr(Census(ColAge, 2).Value), CStr(Census(ColOccupation, 0).Value)})
+            SetText(Main, "ConPlaceAddress.TxtPlace", "Halifax, Yorkshire, England")
+            SetText(Main, "ConPlaceAddress.CombAddresses", "12 Mill Lane")
+            CType(Member(Main, "chkAuto"), CheckBox).Checked = True
+            Assert.Contains("John Hartley,Head,Mar,35,M,Wool Comber", Main.GetSourceText)
+
+            Save(Main)
+            Dim Gedcom As String = Saved()
+            Assert.Matches("0 @S1@ SOUR\n1 TITL Census 1881 Halifax, Yorkshire, England RG11 \(John Hartley\)\n1 _TYPE Census\n1 TEXT 1881 Census, UK\n", Gedcom)
+            Assert.Matches("0 @I3@ INDI\n(1 .*\n|2 .*\n)*1 CENS\n2 DATE 3 APR 1881\n2 PLAC Halifax, Yorkshire, England\n2 ADDR 12 Mill Lane\n2 AGE 35y\n2 SOUR @S1@\n1 OCCU Wool Comber\n2 DATE 3 APR 1881\n2 PLAC Halifax, Yorkshire, England\n2 SOUR @S1@\n", Gedcom)
+            Assert.Matches("0 @I4@ INDI\n(1 .*\n|2 .*\n)*1 CENS\n2 DATE 3 APR 1881\n2 PLAC Halifax, Yorkshire, England\n2 ADDR 12 Mill Lane\n2 AGE 34y\n2 SOUR @S1@\n", Gedcom)
+            ' The new daughter is a child of John and Ann's family, with her own census facts.
+            Assert.Matches("0 @I5@ INDI\n1 NAME Ellen /Hartley/\n2 SOUR @S1@\n1 SEX F\n1 FAMC @F2@\n(1 .*\n|2 .*\n|3 .*\n)*1 CENS\n2 DATE 3 APR 1881\n(2 .*\n)*2 AGE 4y\n2 SOUR @S1@\n1 OCCU Scholar\n", Gedcom)
+            Assert.Matches("0 @F2@ FAM\n(1 .*\n|2 .*\n)*1 CHIL @I5@\n", Gedcom)
+            ' A backup of the file came first and the save was logged.
+            Assert.Single(FolderFiles("Backup Folder"))
+            Assert.Contains("Census 1881", File.ReadAllText(FolderFiles("Logfile Folder").Single))
+        Finally
+            Main.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FindingByNameOrIDShowsThePersonAndTheirFamilyAndACountryBuildsItsGrid()
+        Dim Main As frmMain = OpenMainWindow()
+        Try
+            ' Part of the last surname in the list, in any case.
+            SetText(Main, "txtFindName", "sutc")
+            Assert.Equal("Mary SUTCLIFFE [2]", GetText(Main, "labIndNameTitleFont"))
+            Assert.Equal("3 Jan 1823 in Heptonstall, Yorkshire, England", GetText(Main, "labIndBirthDate"))
+            Assert.Equal({"Hartley, William (b. 12 Mar 1820) [1]"}, CType(Member(Main, "lstSpouses"), ListBox).Items.Cast(Of Object).Select(Function(Item) Item.ToString).ToArray)
+
+            ' The ID box takes digits only, and an ID typed there shows that person.
+            Dim FindID As TextBox = Member(Main, "txtFindID")
+            Dim Letter As New KeyPressEventArgs("x"c)
+            Raise(FindID, "OnKeyPress", Letter)
+            Assert.True(Letter.Handled)
+            FindID.Text = "1"
+            Raise(FindID, "OnKeyUp", New KeyEventArgs(Keys.D1))
+            Assert.Equal("William HARTLEY [1]", GetText(Main, "labIndNameTitleFont"))
+            Assert.Equal("5 Jun 1890 in Halifax, Yorkshire, England", GetText(Main, "LabIndDeathDate"))
+
+            ' Choosing his child moves to the child, with both parents and the spouse.
+            CType(Member(Main, "lstChildren"), ListBox).SelectedIndex = 0
+            Assert.Equal("John HARTLEY [3]", GetText(Main, "labIndNameTitleFont"))
+            Assert.Equal(2, CType(Member(Main, "lstParents"), ListBox).Items.Count)
+            Assert.Equal("Greenwood, Ann (b. 22 Feb 1847) [4]", CType(Member(Main, "lstSpouses"), ListBox).Items(0).ToString)
+
+            ' A country with a single census picks its year, date and reference and builds its grid.
+            CType(Member(Main, "DDLCensusCountries"), ComboBox).SelectedItem = "USA"
+            Assert.Equal("1880", CType(Member(Main, "DDLCensusYear"), ComboBox).SelectedItem)
+            Assert.Equal("1 JUN 1880", GetText(Main, "txtcensusdate"))
+            Assert.Equal({"Name", "Color", "Sex", "Age"}, Grid(Main).Columns.Cast(Of DataGridViewColumn).Take(4).Select(Function(Column) Column.HeaderText).ToArray)
+        Finally
+            Main.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ASaveWithNoPersonOrABadDateIsRefusedAndNothingIsWritten()
+        Dim Main As frmMain = OpenMainWindow()
+        Try
+            ChooseYear(Main, "1881")
+            Dim Before As String = Saved()
+            Assert.Equal({"Before saving you must first create your census entry"}, Save(Main).ToArray)
+
+            AddPerson(Main, 3)
+            Dim CensusDate As TextBox = Member(Main, "txtcensusdate")
+            CensusDate.Text = "31 Feb 1881"
+            Raise(CensusDate, "OnLostFocus", EventArgs.Empty)
+            Assert.Equal("Invalid date", CType(Member(Main, "ErrEntryDate"), ErrorProvider).GetError(CensusDate))
+            Assert.Equal({"You must enter a valid date for this census entry"}, Save(Main).ToArray)
+            Assert.Equal(Before, Saved())
+        Finally
+            Main.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub APersonIsAddedOnceAndAnotherYearClearsTheGridOnlyWhenTheUserAgrees()
+        Dim Main As frmMain = OpenMainWindow()
+        Try
+            ChooseYear(Main, "1881")
+            AddPerson(Main, 3)
+            Assert.Equal({"You have already selected this individual for this census"}, AnswerMessageBoxes(Sub() AddPerson(Main, 3)).ToArray)
+            Assert.Equal(1, Grid(Main).RowCount)
+
+            Dim Asked As List(Of String) = AnswerMessageBoxes(Sub() ChooseYear(Main, "1851"), DialogResult.Cancel)
+            Assert.Equal({"Are you sure you want to change the census year? Doing so will cause the individuals in the census table to be cleared"}, Asked.ToArray)
+            Assert.Equal("1881", CType(Member(Main, "DDLCensusYear"), ComboBox).SelectedItem)
+            Assert.Equal(1, Grid(Main).RowCount)
+
+            AnswerMessageBoxes(Sub() ChooseYear(Main, "1851"))
+            Assert.Equal(0, Grid(Main).RowCount)
+            Assert.Equal("30 MAR 1851", GetText(Main, "txtcensusdate"))
+        Finally
+            Main.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RowsMovedOrRemovedKeepTheirPeopleWhenSaved()
+        Dim Main As frmMain = OpenMainWindow()
+        Try
+            ChooseYear(Main, "1881")
+            AddPerson(Main, 1)
+            AddPerson(Main, 3)
+            AddPerson(Main, 4)
+            Dim Census As DataGridView = Grid(Main)
+            ' William goes down one row and is then removed.
+            Census.CurrentCell = Census(ColName, 0)
+            Click(Main, "menCensusGridMoveDown")
+            Assert.Equal("William Hartley", Census(ColName, 1).Value)
+            Click(Main, "menRemoveSelectedIndividualFromEntry")
+            Assert.Equal({"John Hartley", "Ann Greenwood"}, Enumerable.Range(0, 2).Select(Function(Row) CStr(Census(ColName, Row).Value)).ToArray)
+            SetText(Main, "ConPlaceAddress.TxtPlace", "Halifax, Yorkshire, England")
+
+            Save(Main)
+            Dim Gedcom As String = Saved()
+            Assert.Matches("0 @I3@ INDI\n(1 .*\n|2 .*\n)*1 CENS\n2 DATE 3 APR 1881\n2 PLAC Halifax, Yorkshire, England\n2 AGE 35y\n", Gedcom)
+            Assert.Matches("0 @I4@ INDI\n(1 .*\n|2 .*\n)*1 CENS\n2 DATE 3 APR 1881\n2 PLAC Halifax, Yorkshire, England\n2 AGE 34y\n", Gedcom)
+            Assert.DoesNotMatch("0 @I1@ INDI\n(1 .*\n|2 .*\n)*1 CENS\n", Gedcom)
+        Finally
+            Main.Dispose()
+        End Try
     End Sub
 
 End Class

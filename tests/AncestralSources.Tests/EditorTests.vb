@@ -1,0 +1,346 @@
+Imports System.Reflection
+
+''' <summary>
+''' The birth, baptism, marriage, death and burial editors: the real main window opens a family file
+''' of the test's own on the entry type, people are added with the list and the Select button (and
+''' its menu), new people with the Add links and the new individual dialog, and each entry is saved
+''' with the toolbar's save button, which validates and saves through BMDFunctions.
+''' </summary>
+Public Class EditorTests
+
+    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+
+    ' Two families over three generations: John and Mary Smith's son William married Robert and
+    ' Ann Jones's daughter Sarah; their son is Thomas.
+    Private Const Family As String =
+        "0 HEAD|1 SOUR TESTS|1 GEDC|2 VERS 5.5.1|2 FORM LINEAGE-LINKED|1 CHAR UTF-8|" &
+        "0 @I1@ INDI|1 NAME John /Smith/|1 SEX M|1 BIRT|2 DATE 3 MAR 1820|1 FAMS @F1@|" &
+        "0 @I2@ INDI|1 NAME Mary /Brown/|1 SEX F|1 BIRT|2 DATE 1822|1 FAMS @F1@|" &
+        "0 @I3@ INDI|1 NAME William /Smith/|1 SEX M|1 BIRT|2 DATE 12 JUN 1850|1 FAMC @F1@|1 FAMS @F3@|" &
+        "0 @I4@ INDI|1 NAME Robert /Jones/|1 SEX M|1 BIRT|2 DATE 1818|1 FAMS @F2@|" &
+        "0 @I5@ INDI|1 NAME Ann /Davies/|1 SEX F|1 FAMS @F2@|" &
+        "0 @I6@ INDI|1 NAME Sarah /Jones/|1 SEX F|1 BIRT|2 DATE 5 APR 1852|1 FAMC @F2@|1 FAMS @F3@|" &
+        "0 @I7@ INDI|1 NAME Edward /Jones/|1 SEX M|1 BIRT|2 DATE 1855|1 FAMC @F2@|" &
+        "0 @I8@ INDI|1 NAME Thomas /Smith/|1 SEX M|1 FAMC @F3@|" &
+        "0 @F1@ FAM|1 HUSB @I1@|1 WIFE @I2@|1 CHIL @I3@|1 MARR|2 DATE 1845|" &
+        "0 @F2@ FAM|1 HUSB @I4@|1 WIFE @I5@|1 CHIL @I6@|1 CHIL @I7@|" &
+        "0 @F3@ FAM|1 HUSB @I3@|1 WIFE @I6@|1 CHIL @I8@|"
+
+    ''' <summary>
+    ''' A control or value of the program's reached by its (Friend) names, such as
+    ''' "ConIndividualNameID.TxtName".
+    ''' </summary>
+    Private Shared Function Member(Owner As Object, Names As String) As Object
+        For Each Name As String In Names.Split("."c)
+            Dim OwnerType As Type = Owner.GetType
+            Do
+                Dim Prop As PropertyInfo = OwnerType.GetProperty(Name, Flags)
+                If Prop IsNot Nothing AndAlso Prop.GetIndexParameters.All(Function(Index) Index.IsOptional) Then
+                    Owner = Prop.GetValue(Owner, Prop.GetIndexParameters.Select(Function(Index) Index.DefaultValue).ToArray) : Exit Do
+                End If
+                Dim Field As FieldInfo = OwnerType.GetField(Name, Flags)
+                If Field IsNot Nothing Then Owner = Field.GetValue(Owner) : Exit Do
+                OwnerType = OwnerType.BaseType
+            Loop
+        Next
+        Return Owner
+    End Function
+
+    Private Shared Sub SetText(Owner As Object, Names As String, Text As String)
+        CType(Member(Owner, Names), Control).Text = Text
+    End Sub
+
+    Private Shared Sub Click(Owner As Object, Names As String)
+        Dim Item As Object = Member(Owner, Names)
+        If TypeOf Item Is ToolStripItem Then
+            CType(Item, ToolStripItem).PerformClick()
+        ElseIf TypeOf Item Is LinkLabel Then
+            GetType(LinkLabel).GetMethod("OnLinkClicked", Flags).Invoke(Item, {New LinkLabelLinkClickedEventArgs(Nothing)})
+        Else
+            CType(Item, Button).PerformClick()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Runs Action while each dialog of type T that the program shows is answered by Answer, as the
+    ''' user would fill and close it.
+    ''' </summary>
+    Private Shared Sub Answering(Of T As Form)(Answer As Action(Of T), Action As Action)
+        Using Ticker As New Timer With {.Interval = 200}
+            AddHandler Ticker.Tick, Sub()
+                                        For Each Dialog As T In Application.OpenForms.OfType(Of T).ToList
+                                            If Dialog.Visible Then Answer(Dialog)
+                                        Next
+                                    End Sub
+            Ticker.Start()
+            Action()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The new individual dialog filled in with a name and gender and closed with OK.
+    ''' </summary>
+    Private Shared Function NewPerson(Name As String, Gender As String) As Action(Of FrmNewIndividual)
+        Return Sub(Dialog)
+                   SetText(Dialog, "txtname", Name)
+                   CType(Member(Dialog, "ComGender"), ComboBox).SelectedItem = Gender
+                   Click(Dialog, "cmdOK")
+               End Sub
+    End Function
+
+    ''' <summary>
+    ''' The family or spouse chooser closed with its first item.
+    ''' </summary>
+    Private Shared Sub FirstChoice(Dialog As frmMainChooseFamily)
+        CType(Member(Dialog, "lstFamilies"), ListBox).SelectedIndex = 0
+        Click(Dialog, "cmdOK")
+    End Sub
+
+    ''' <summary>
+    ''' A fresh home whose default file is the family, opened by the real main window on the entry
+    ''' type as after a restart. The retain form and the birth and death pages are off, so a save
+    ''' shows only message boxes and the program's choosers.
+    ''' </summary>
+    Private Shared Function OpenMainWindow(EntryType As String) As frmMain
+        LoadStartUpObjects()
+        Dim FileName As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "editors", "family.ged")
+        Directory.CreateDirectory(Path.GetDirectoryName(FileName))
+        File.WriteAllText(FileName, Family.Replace("|", vbCrLf) & "0 TRLR" & vbCrLf)
+        Opt.SetStringValue("Default File", FileName)
+        Opt.SetBooleanValue("Show Startup", False)
+        Opt.SetStringValue("CurrentEntryType", EntryType)
+        Opt.SetBooleanValue("DisplayRetainForm", False, EntryType)
+        Opt.SetBooleanValue("BirthEvents", False, EntryType)
+        Opt.SetBooleanValue("DeathEvents", False, EntryType)
+        Opt.SaveOptions()
+        CommandLineArguments.Failed = False
+        Dim MyProject As Type = GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject")
+        Dim Main As frmMain = Member(MyProject.GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing), "frmMain")
+        Main.Show()
+        Application.DoEvents()
+        CType(Member(Main, "chkAuto"), CheckBox).Checked = True
+        Return Main
+    End Function
+
+    ''' <summary>
+    ''' Picks the person in the list and presses Select; where the program offers its menu of
+    ''' boxes, the named item of it is clicked.
+    ''' </summary>
+    Private Shared Sub AddPerson(Main As frmMain, ID As Long, Optional MenuItem As String = Nothing)
+        Dim People As ListBox = Member(Main, "lstAllIndividuals")
+        People.SelectedIndex = ListboxFindValue(People, ID)
+        Click(Main, "CmdSelectIndividual")
+        If MenuItem IsNot Nothing Then
+            Click(Main, MenuItem)
+            CType(Member(Main, "ContextMenuIndividualSelect"), ContextMenuStrip).Close()
+        End If
+    End Sub
+
+    Private Shared Function PersonIn(Main As frmMain, Box As String) As Long
+        Return CType(Member(Main, Box), ASIndividualNameID).IndividualID
+    End Function
+
+    Private Shared Sub EnterEvent(Main As frmMain, EventDate As String, Place As String)
+        SetText(Main, "ConEventDate.txtEventDate", EventDate)
+        SetText(Main, "ConPlaceAddress.TxtPlace", Place)
+    End Sub
+
+    ''' <summary>
+    ''' Saves with the toolbar button, answering message boxes with Answer, and returns their
+    ''' messages.
+    ''' </summary>
+    Private Shared Function Save(Main As frmMain, Optional Answer As DialogResult = DialogResult.OK) As List(Of String)
+        Return AnswerMessageBoxes(Sub() Click(Main, "tsbSaveFile"), Answer)
+    End Function
+
+    Private Shared Function Saved() As String
+        Return File.ReadAllText(Opt.GetStringValue("Default File", "00")).Replace(vbCr, "")
+    End Function
+
+    <Fact>
+    Public Sub ABirthOfAPersonRenamedInTheEditorAndOfANewChildAreSaved()
+        Dim Main As frmMain = OpenMainWindow(OptBirth)
+        Try
+            ' Thomas, whose parents come with him, renamed with Change Name.
+            AddPerson(Main, 8, "ContextMenuIndividualIndividual")
+            Assert.Equal({3L, 6L}, {PersonIn(Main, "ConFatherNameID"), PersonIn(Main, "ConMotherNameID")})
+            Answering(Of frmNameChange)(Sub(Dialog)
+                                            SetText(Dialog, "txtname", "Thomas Henry /Smith/")
+                                            Click(Dialog, "cmdOK")
+                                        End Sub, Sub() Click(Main, "lnkNameChange"))
+            Assert.Equal("Thomas Henry /Smith/", CType(Member(Main, "ConIndividualNameID.TxtName"), TextBox).Text)
+            EnterEvent(Main, "14 Feb 1881", "Leeds, Yorkshire, England")
+            Save(Main)
+            Dim Gedcom As String = Saved()
+            Assert.Matches("0 @I8@ INDI\n1 NAME Thomas Henry /Smith/\n2 SOUR @S1@\n(1 .*\n|2 .*\n|3 .*\n)*1 BIRT\n2 DATE 14 FEB 1881\n2 PLAC Leeds, Yorkshire, England\n2 SOUR @S1@\n", Gedcom)
+            Assert.Matches("0 @S1@ SOUR\n1 TITL Birth Leeds, Yorkshire, England 14 Feb 1881 Thomas Henry Smith\n1 _TYPE Birth\n1 TEXT Birth of Thomas Henry Smith, male, on 14 Feb 1881.*\n2 CONT Father: William Smith,\n2 CONT Mother: Sarah Jones\n", Gedcom)
+
+            ' A new daughter typed into the child's box; William as father brings his wife.
+            AddPerson(Main, 3, "ContextMenuIndividualFather")
+            Assert.Equal(6L, PersonIn(Main, "ConMotherNameID"))
+            SetText(Main, "ConIndividualNameID.TxtName", "Mary Ann /Smith/")
+            CType(Member(Main, "ConIndividualNameID.ddlGender"), ComboBox).SelectedIndex = 0
+            EnterEvent(Main, "2 Sep 1883", "Leeds, Yorkshire, England")
+            Assert.Contains("Do you want to add this Individual as a child of these parents William SMITH and Sarah JONES?", Save(Main, DialogResult.Yes))
+            Gedcom = Saved()
+            Assert.Matches("0 @I9@ INDI\n1 NAME Mary Ann /Smith/\n2 SOUR @S2@\n1 SEX F\n1 FAMC @F3@\n(1 .*\n|2 .*\n|3 .*\n)*1 BIRT\n2 DATE 2 SEP 1883\n2 PLAC Leeds, Yorkshire, England\n2 SOUR @S2@\n", Gedcom)
+            Assert.Matches("0 @F3@ FAM\n(1 .*\n|2 .*\n)*1 CHIL @I9@\n", Gedcom)
+        Finally
+            Main.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ABaptismOfAPersonAndOneWithANewFatherAreSaved()
+        Dim Main As frmMain = OpenMainWindow(OptBaptism)
+        Try
+            AddPerson(Main, 7, "ContextMenuIndividualIndividual")
+            EnterEvent(Main, "20 May 1855", "Wakefield, Yorkshire, England")
+            Save(Main)
+            Assert.Matches("0 @I7@ INDI\n(1 .*\n|2 .*\n)*1 BAPM\n2 DATE 20 MAY 1855\n2 PLAC Wakefield, Yorkshire, England\n2 SOUR @S1@\n", Saved())
+
+            ' Robert has no parents in the file: his father is typed in, his mother left out.
+            AddPerson(Main, 4, "ContextMenuIndividualIndividual")
+            SetText(Main, "ConFatherNameID.TxtName", "David /Jones/")
+            EnterEvent(Main, "10 May 1818", "Wakefield, Yorkshire, England")
+            Dim Asked As List(Of String) = Save(Main, DialogResult.Yes)
+            Assert.Contains("You haven't specified a mother for this individual. Are you sure this is what you intended?", Asked)
+            Dim Gedcom As String = Saved()
+            Assert.Matches("0 @I4@ INDI\n(1 .*\n|2 .*\n)*1 BAPM\n2 DATE 10 MAY 1818\n2 PLAC Wakefield, Yorkshire, England\n2 SOUR @S2@\n(1 .*\n|2 .*\n)*1 FAMC @F4@\n", Gedcom)
+            Assert.Matches("0 @I9@ INDI\n1 NAME David /Jones/\n2 SOUR @S2@\n1 SEX M\n1 FAMS @F4@\n", Gedcom)
+            Assert.Matches("0 @F4@ FAM\n1 HUSB @I9@\n1 CHIL @I4@\n", Gedcom)
+            Assert.Matches("0 @S2@ SOUR\n1 TITL Baptism .*Robert Jones\n1 _TYPE Baptism\n1 TEXT Baptism of Robert Jones on 10 May 1818.*\n(2 CONT .*\n)*2 CONT Father: David Jones,\n", Gedcom)
+        Finally
+            Main.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AMarriageWithStatusAndReligionAndOneToANewSpouseAreSaved()
+        Dim Main As frmMain = OpenMainWindow(OptMarriage)
+        Try
+            ' William goes in as the groom, with his parents, and his wife is offered as the spouse.
+            Answering(Of frmMainChooseFamily)(AddressOf FirstChoice, Sub() AddPerson(Main, 3))
+            Assert.Equal({3L, 6L, 1L, 4L}, {PersonIn(Main, "ConIndividualNameID"), PersonIn(Main, "ConSpouseNameID"), PersonIn(Main, "ConFatherNameID"), PersonIn(Main, "ConSpouseFatherNameID")})
+            SetText(Main, "ConIndividualMarriageStatus.cmbMarriageStatus", "Bachelor")
+            SetText(Main, "ConIndividualMarriageStatus.txtReligion", "Church of England")
+            SetText(Main, "ConSpouseMarriageStatus.cmbMarriageStatus", "Spinster")
+            SetText(Main, "ConSpouseMarriageStatus.txtReligion", "Methodist")
+            EnterEvent(Main, "15 Aug 1879", "Leeds, Yorkshire, England")
+            ' Their family already has a child, so the program asks which family to use.
+            Answering(Of frmMainChooseFamily)(AddressOf FirstChoice, Sub() Save(Main))
+            Dim Gedcom As String = Saved()
+            Assert.Matches("0 @F3@ FAM\n(1 .*\n|2 .*\n)*1 MARR\n2 DATE 15 AUG 1879\n2 PLAC Leeds, Yorkshire, England\n2 SOUR @S1@\n", Gedcom)
+            Assert.Matches("0 @I3@ INDI\n(1 .*\n|2 .*\n)*1 RELI Church of England\n2 DATE 15 AUG 1879\n2 SOUR @S1@\n", Gedcom)
+            Assert.Matches("0 @I6@ INDI\n(1 .*\n|2 .*\n)*1 RELI Methodist\n2 DATE 15 AUG 1879\n2 SOUR @S1@\n", Gedcom)
+            Assert.Matches("1 TEXT Marriage on 15 Aug 1879.*\n2 CONT William Smith, .*Bachelor.*\n2 CONT Sarah Jones, .*Spinster.*\n", Gedcom)
+
+            ' Edward with a new wife made by Add Spouse.
+            AddPerson(Main, 7)
+            Answering(Of FrmNewIndividual)(NewPerson("Elizabeth /Taylor/", "Female"), Sub() Click(Main, "LnkAddSpouse"))
+            Click(Main, "CmdSelectIndividual")
+            Assert.Equal({7L, 9L}, {PersonIn(Main, "ConIndividualNameID"), PersonIn(Main, "ConSpouseNameID")})
+            EnterEvent(Main, "3 Jun 1880", "Wakefield, Yorkshire, England")
+            Save(Main)
+            Gedcom = Saved()
+            Assert.Matches("0 @I9@ INDI\n1 NAME Elizabeth /Taylor/\n2 SOUR @S2@\n1 SEX F\n1 FAMS @F4@\n", Gedcom)
+            Assert.Matches("0 @F4@ FAM\n1 HUSB @I7@\n1 WIFE @I9@\n(1 .*\n|2 .*\n)*1 MARR\n2 DATE 3 JUN 1880\n2 PLAC Wakefield, Yorkshire, England\n2 SOUR @S2@\n", Gedcom)
+        Finally
+            Main.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ADeathWithItsCauseAndOneOfANewPersonAreSaved()
+        Dim Main As frmMain = OpenMainWindow(OptDeath)
+        Try
+            ' John's families are offered; the dialog's choice fills the spouse box.
+            Answering(Of frmChooseParentsOrSpouse)(Sub(Dialog) Click(Dialog, "cmdOK"), Sub() AddPerson(Main, 1))
+            Assert.Equal({1L, 2L, -1L}, {PersonIn(Main, "ConIndividualNameID"), PersonIn(Main, "ConSpouseNameID"), PersonIn(Main, "ConFatherNameID")})
+            EnterEvent(Main, "9 Nov 1890", "Leeds, Yorkshire, England")
+            SetText(Main, "ConIndividualAgeBirthDay.txtAge", "70")
+            SetText(Main, "ConCauseofDeath.txtCause", "Bronchitis")
+            Save(Main)
+            Dim Gedcom As String = Saved()
+            Assert.Matches("0 @I1@ INDI\n(1 .*\n|2 .*\n)*1 DEAT\n2 DATE 9 NOV 1890\n2 PLAC Leeds, Yorkshire, England\n2 AGE 70y\n2 CAUS Bronchitis\n2 SOUR @S1@\n", Gedcom)
+            Assert.Matches("1 TEXT Death of John Smith.*\n(2 CONT .*\n)*2 CONT Cause of death: Bronchitis\n", Gedcom)
+
+            ' Henry, made with Edit > New unrelated individual.
+            Answering(Of FrmNewIndividual)(NewPerson("Henry /Brown/", "Male"), Sub() Click(Main, "menAddNewUnrelatedIndividualToolStripMenuItem"))
+            Click(Main, "CmdSelectIndividual")
+            Assert.Equal(9L, PersonIn(Main, "ConIndividualNameID"))
+            EnterEvent(Main, "2 Feb 1895", "York, Yorkshire, England")
+            Save(Main)
+            Assert.Matches("0 @I9@ INDI\n1 NAME Henry /Brown/\n2 SOUR @S2@\n1 SEX M\n(1 .*\n|2 .*\n|3 .*\n)*1 DEAT\n2 DATE 2 FEB 1895\n2 PLAC York, Yorkshire, England\n2 SOUR @S2@\n", Saved())
+        Finally
+            Main.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ABurialAndTheCremationOfANewParentAreSavedWithTheirOwnCaptions()
+        Dim Main As frmMain = OpenMainWindow(OptBurial)
+        Try
+            Answering(Of frmChooseParentsOrSpouse)(Sub(Dialog) Click(Dialog, "cmdOK"), Sub() AddPerson(Main, 1))
+            EnterEvent(Main, "13 Nov 1890", "Leeds, Yorkshire, England")
+            Assert.Equal("Burial Date:", CType(Member(Main, "ConEventDate"), ASEventDate).Caption)
+            Save(Main)
+            Assert.Matches("0 @I1@ INDI\n(1 .*\n|2 .*\n)*1 BURI\n2 DATE 13 NOV 1890\n2 PLAC Leeds, Yorkshire, England\n2 SOUR @S1@\n", Saved())
+
+            ' George, made with Add Parent on Mary, is cremated.
+            Dim People As ListBox = Member(Main, "lstAllIndividuals")
+            People.SelectedIndex = ListboxFindValue(People, 2)
+            Answering(Of FrmNewIndividual)(NewPerson("George /Brown/", "Male"), Sub() Click(Main, "LnkAddParent"))
+            Answering(Of frmChooseParentsOrSpouse)(Sub(Dialog) Click(Dialog, "cmdOK"), Sub() Click(Main, "CmdSelectIndividual"))
+            Assert.Equal(9L, PersonIn(Main, "ConIndividualNameID"))
+            CType(Member(Main, "ConBurialCremation"), ASMainDoubleOption).Option1Selected = False
+            EnterEvent(Main, "20 Jan 1860", "York, Yorkshire, England")
+            Assert.Equal("Cremation Date:", CType(Member(Main, "ConEventDate"), ASEventDate).Caption)
+            Assert.StartsWith("Cremation York", CType(Member(Main, "TxtTitle"), TextBox).Text)
+            Save(Main)
+            Dim Gedcom As String = Saved()
+            Assert.Matches("0 @I9@ INDI\n1 NAME George /Brown/\n2 SOUR @S2@\n1 SEX M\n1 FAMS @F4@\n(1 .*\n|2 .*\n)*1 CREM\n2 DATE 20 JAN 1860\n2 PLAC York, Yorkshire, England\n2 SOUR @S2@\n", Gedcom)
+            Assert.Matches("0 @F4@ FAM\n1 CHIL @I2@\n1 HUSB @I9@\n", Gedcom)
+            Assert.Matches("1 _TYPE Cremation\n1 TEXT Cremation of George Brown", Gedcom)
+        Finally
+            Main.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AnEntryWithoutItsMainPersonIsRefusedAndNothingIsWritten()
+        For Each Refusal In {({OptMarriage, "You have not specified the individual for this marriage!"}),
+                             ({OptDeath, "You have not specified the individual for this death!"}),
+                             ({OptBurial, "You have not specified the individual for this burial!"})}
+            Dim Main As frmMain = OpenMainWindow(Refusal(0))
+            Try
+                Dim Before As String = Saved()
+                EnterEvent(Main, "1 Jan 1900", "York")
+                Assert.Equal(Refusal(1), Save(Main).Last)
+                Assert.Equal(Before, Saved())
+            Finally
+                Main.Dispose()
+            End Try
+        Next
+
+        ' A birth asks instead, and Cancel stops it.
+        Dim Birth As frmMain = OpenMainWindow(OptBirth)
+        Try
+            Dim Before As String = Saved()
+            EnterEvent(Birth, "1 Jan 1900", "York")
+            Assert.Contains("Are you sure you want to create a birth for a new individual without specifying a name?", Save(Birth, DialogResult.Cancel))
+            Assert.Equal(Before, Saved())
+        Finally
+            Birth.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ALetterTypedWithShiftIsReadAsItsCapital()
+        ' Place completion matches the typed key against the suggestion (Mono keeps Shift in
+        ' KeyValue).
+        Assert.Equal("Y"c, GetKeyCharFromKeyCode(New KeyEventArgs(Keys.Y Or Keys.Shift)))
+        Assert.Equal("y"c, GetKeyCharFromKeyCode(New KeyEventArgs(Keys.Y)))
+    End Sub
+
+End Class
