@@ -703,7 +703,7 @@ Public Class ASProbateMI
             Else
                 WitnessLogText = Role & " for " & Prefix & " with name: " & Row.conIndividual.IndividualFriendlyName
             End If
-            GL.AddWitnessNode(EventNode, ID <= -1, ID, Row.conIndividual.IndividualFriendlyName, Role, Note, SaveSourceID, SaveWhereInSource, SaveAssessment, ImageCount, ASImages,
+            GL.AddWitnessNode(EventNode, ID <= -1, ID, GL.NameForenamesSurname(-1, False, Row.conIndividual.TxtName.Text.Trim), Role, Note, SaveSourceID, SaveWhereInSource, SaveAssessment, ImageCount, ASImages,
                               SaveCitationDate, SaveCitationText, SaveNoteID, SaveSourceTemplate)
             ASLog.AddSubEntry(clsLog.EntryTypesEnum.asIndividual, KeyID.ToString.Trim, clsLog.EntryTypesEnum.asWitness, WitnessLogText)
         End If

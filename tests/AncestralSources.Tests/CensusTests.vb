@@ -77,12 +77,24 @@ Public Class CensusTests
         Opt.SetBooleanValue("BirthEvents", False, OptCensus)
         Opt.SaveOptions()
         CommandLineArguments.Failed = False
-        Dim MyProject As Type = GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject")
-        Dim Main As frmMain = Member(MyProject.GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing), "frmMain")
+        Dim Main As frmMain = Member(MyForms, "frmMain")
         Main.Show()
         Application.DoEvents()
         Return Main
     End Function
+
+    Private Shared Function MyForms() As Object
+        Return GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing)
+    End Function
+
+    ''' <summary>
+    ''' Disposes the main window and clears its default instance and entry type, as before the
+    ''' program's start: the next window's controls use both while that window is being made.
+    ''' </summary>
+    Private Shared Sub CloseMainWindow()
+        MyForms.GetType.GetProperty("frmMain", Flags).SetValue(MyForms, Nothing, Nothing)
+        CurrentEntryType = Nothing
+    End Sub
 
     Private Shared Function Grid(Main As frmMain) As DataGridView
         Return Member(Main, "GrdCensus")
@@ -168,7 +180,7 @@ Public Class CensusTests
             Assert.Equal({"4", "Wool Comber"}, {CStr(Census(ColAge, 2).Value), CStr(Census(ColOccupation, 0).Value)})
             SetText(Main, "ConPlaceAddress.TxtPlace", "Halifax, Yorkshire, England")
             SetText(Main, "ConPlaceAddress.CombAddresses", "12 Mill Lane")
-            CType(Member(Main, "chkAuto"), CheckBox).Checked = True
+            Click(Main, "CmdAutoText")
             Assert.Contains("John Hartley,Head,Mar,35,M,Wool Comber", Main.GetSourceText)
 
             Save(Main)
@@ -183,7 +195,7 @@ Public Class CensusTests
             Assert.Single(FolderFiles("Backup Folder"))
             Assert.Contains("Census 1881", File.ReadAllText(FolderFiles("Logfile Folder").Single))
         Finally
-            Main.Dispose()
+            CloseMainWindow()
         End Try
     End Sub
 
@@ -219,7 +231,7 @@ Public Class CensusTests
             Assert.Equal("1 JUN 1880", GetText(Main, "txtcensusdate"))
             Assert.Equal({"Name", "Color", "Sex", "Age"}, Grid(Main).Columns.Cast(Of DataGridViewColumn).Take(4).Select(Function(Column) Column.HeaderText).ToArray)
         Finally
-            Main.Dispose()
+            CloseMainWindow()
         End Try
     End Sub
 
@@ -239,7 +251,7 @@ Public Class CensusTests
             Assert.Equal({"You must enter a valid date for this census entry"}, Save(Main).ToArray)
             Assert.Equal(Before, Saved())
         Finally
-            Main.Dispose()
+            CloseMainWindow()
         End Try
     End Sub
 
@@ -261,7 +273,7 @@ Public Class CensusTests
             Assert.Equal(0, Grid(Main).RowCount)
             Assert.Equal("30 MAR 1851", GetText(Main, "txtcensusdate"))
         Finally
-            Main.Dispose()
+            CloseMainWindow()
         End Try
     End Sub
 
@@ -288,7 +300,7 @@ Public Class CensusTests
             Assert.Matches("0 @I4@ INDI\n(1 .*\n|2 .*\n)*1 CENS\n2 DATE 3 APR 1881\n2 PLAC Halifax, Yorkshire, England\n2 AGE 34y\n", Gedcom)
             Assert.DoesNotMatch("0 @I1@ INDI\n(1 .*\n|2 .*\n)*1 CENS\n", Gedcom)
         Finally
-            Main.Dispose()
+            CloseMainWindow()
         End Try
     End Sub
 

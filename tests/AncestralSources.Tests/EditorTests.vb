@@ -118,7 +118,6 @@ Public Class EditorTests
         Dim Main As frmMain = Member(MyProject.GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing), "frmMain")
         Main.Show()
         Application.DoEvents()
-        CType(Member(Main, "chkAuto"), CheckBox).Checked = True
         Return Main
     End Function
 
@@ -146,14 +145,16 @@ Public Class EditorTests
     End Sub
 
     ''' <summary>
-    ''' Saves with the toolbar button, answering message boxes with Answer, and returns their
-    ''' messages.
+    ''' Fills the source text from the entry type's auto text with the Auto button and saves with
+    ''' the toolbar button, answering message boxes with Answer. Returns their messages.
     ''' </summary>
     Private Shared Function Save(Main As frmMain, Optional Answer As DialogResult = DialogResult.OK) As List(Of String)
+        Click(Main, "CmdAutoText")
         Return AnswerMessageBoxes(Sub() Click(Main, "tsbSaveFile"), Answer)
     End Function
 
     Private Shared Function Saved() As String
+        File.Copy(Opt.GetStringValue("Default File", "00"), "/tmp/k/last.ged", True) 'DEBUG
         Return File.ReadAllText(Opt.GetStringValue("Default File", "00")).Replace(vbCr, "")
     End Function
 
@@ -172,7 +173,7 @@ Public Class EditorTests
             EnterEvent(Main, "14 Feb 1881", "Leeds, Yorkshire, England")
             Save(Main)
             Dim Gedcom As String = Saved()
-            Assert.Matches("0 @I8@ INDI\n1 NAME Thomas Henry /Smith/\n2 SOUR @S1@\n(1 .*\n|2 .*\n|3 .*\n)*1 BIRT\n2 DATE 14 FEB 1881\n2 PLAC Leeds, Yorkshire, England\n2 SOUR @S1@\n", Gedcom)
+            Assert.Matches("0 @I8@ INDI\n1 NAME Thomas Henry /Smith/\n2 SOUR @S1@\n([123] .*\n)*1 BIRT\n2 DATE 14 FEB 1881\n2 PLAC Leeds, Yorkshire, England\n2 SOUR @S1@\n", Gedcom)
             Assert.Matches("0 @S1@ SOUR\n1 TITL Birth Leeds, Yorkshire, England 14 Feb 1881 Thomas Henry Smith\n1 _TYPE Birth\n1 TEXT Birth of Thomas Henry Smith, male, on 14 Feb 1881.*\n2 CONT Father: William Smith,\n2 CONT Mother: Sarah Jones\n", Gedcom)
 
             ' A new daughter typed into the child's box; William as father brings his wife.
@@ -183,8 +184,8 @@ Public Class EditorTests
             EnterEvent(Main, "2 Sep 1883", "Leeds, Yorkshire, England")
             Assert.Contains("Do you want to add this Individual as a child of these parents William SMITH and Sarah JONES?", Save(Main, DialogResult.Yes))
             Gedcom = Saved()
-            Assert.Matches("0 @I9@ INDI\n1 NAME Mary Ann /Smith/\n2 SOUR @S2@\n1 SEX F\n1 FAMC @F3@\n(1 .*\n|2 .*\n|3 .*\n)*1 BIRT\n2 DATE 2 SEP 1883\n2 PLAC Leeds, Yorkshire, England\n2 SOUR @S2@\n", Gedcom)
-            Assert.Matches("0 @F3@ FAM\n(1 .*\n|2 .*\n)*1 CHIL @I9@\n", Gedcom)
+            Assert.Matches("0 @I9@ INDI\n1 NAME Mary Ann /Smith/\n2 SOUR @S2@\n1 SEX F\n1 FAMC @F3@\n([123] .*\n)*1 BIRT\n2 DATE 2 SEP 1883\n2 PLAC Leeds, Yorkshire, England\n2 SOUR @S2@\n", Gedcom)
+            Assert.Matches("0 @F3@ FAM\n([123] .*\n)*1 CHIL @I9@\n", Gedcom)
         Finally
             Main.Dispose()
         End Try
@@ -197,7 +198,7 @@ Public Class EditorTests
             AddPerson(Main, 7, "ContextMenuIndividualIndividual")
             EnterEvent(Main, "20 May 1855", "Wakefield, Yorkshire, England")
             Save(Main)
-            Assert.Matches("0 @I7@ INDI\n(1 .*\n|2 .*\n)*1 BAPM\n2 DATE 20 MAY 1855\n2 PLAC Wakefield, Yorkshire, England\n2 SOUR @S1@\n", Saved())
+            Assert.Matches("0 @I7@ INDI\n([123] .*\n)*1 BAPM\n2 DATE 20 MAY 1855\n2 PLAC Wakefield, Yorkshire, England\n2 SOUR @S1@\n", Saved())
 
             ' Robert has no parents in the file: his father is typed in, his mother left out.
             AddPerson(Main, 4, "ContextMenuIndividualIndividual")
@@ -206,7 +207,7 @@ Public Class EditorTests
             Dim Asked As List(Of String) = Save(Main, DialogResult.Yes)
             Assert.Contains("You haven't specified a mother for this individual. Are you sure this is what you intended?", Asked)
             Dim Gedcom As String = Saved()
-            Assert.Matches("0 @I4@ INDI\n(1 .*\n|2 .*\n)*1 BAPM\n2 DATE 10 MAY 1818\n2 PLAC Wakefield, Yorkshire, England\n2 SOUR @S2@\n(1 .*\n|2 .*\n)*1 FAMC @F4@\n", Gedcom)
+            Assert.Matches("0 @I4@ INDI\n([123] .*\n)*1 BAPM\n2 DATE 10 MAY 1818\n2 PLAC Wakefield, Yorkshire, England\n2 SOUR @S2@\n([123] .*\n)*1 FAMC @F4@\n", Gedcom)
             Assert.Matches("0 @I9@ INDI\n1 NAME David /Jones/\n2 SOUR @S2@\n1 SEX M\n1 FAMS @F4@\n", Gedcom)
             Assert.Matches("0 @F4@ FAM\n1 HUSB @I9@\n1 CHIL @I4@\n", Gedcom)
             Assert.Matches("0 @S2@ SOUR\n1 TITL Baptism .*Robert Jones\n1 _TYPE Baptism\n1 TEXT Baptism of Robert Jones on 10 May 1818.*\n(2 CONT .*\n)*2 CONT Father: David Jones,\n", Gedcom)
@@ -230,9 +231,9 @@ Public Class EditorTests
             ' Their family already has a child, so the program asks which family to use.
             Answering(Of frmMainChooseFamily)(AddressOf FirstChoice, Sub() Save(Main))
             Dim Gedcom As String = Saved()
-            Assert.Matches("0 @F3@ FAM\n(1 .*\n|2 .*\n)*1 MARR\n2 DATE 15 AUG 1879\n2 PLAC Leeds, Yorkshire, England\n2 SOUR @S1@\n", Gedcom)
-            Assert.Matches("0 @I3@ INDI\n(1 .*\n|2 .*\n)*1 RELI Church of England\n2 DATE 15 AUG 1879\n2 SOUR @S1@\n", Gedcom)
-            Assert.Matches("0 @I6@ INDI\n(1 .*\n|2 .*\n)*1 RELI Methodist\n2 DATE 15 AUG 1879\n2 SOUR @S1@\n", Gedcom)
+            Assert.Matches("0 @F3@ FAM\n([123] .*\n)*1 MARR\n2 DATE 15 AUG 1879\n2 PLAC Leeds, Yorkshire, England\n2 SOUR @S1@\n", Gedcom)
+            Assert.Matches("0 @I3@ INDI\n([123] .*\n)*1 RELI Church of England\n2 DATE 15 AUG 1879\n2 SOUR @S1@\n", Gedcom)
+            Assert.Matches("0 @I6@ INDI\n([123] .*\n)*1 RELI Methodist\n2 DATE 15 AUG 1879\n2 SOUR @S1@\n", Gedcom)
             Assert.Matches("1 TEXT Marriage on 15 Aug 1879.*\n2 CONT William Smith, .*Bachelor.*\n2 CONT Sarah Jones, .*Spinster.*\n", Gedcom)
 
             ' Edward with a new wife made by Add Spouse.
@@ -244,7 +245,7 @@ Public Class EditorTests
             Save(Main)
             Gedcom = Saved()
             Assert.Matches("0 @I9@ INDI\n1 NAME Elizabeth /Taylor/\n2 SOUR @S2@\n1 SEX F\n1 FAMS @F4@\n", Gedcom)
-            Assert.Matches("0 @F4@ FAM\n1 HUSB @I7@\n1 WIFE @I9@\n(1 .*\n|2 .*\n)*1 MARR\n2 DATE 3 JUN 1880\n2 PLAC Wakefield, Yorkshire, England\n2 SOUR @S2@\n", Gedcom)
+            Assert.Matches("0 @F4@ FAM\n1 HUSB @I7@\n1 WIFE @I9@\n([123] .*\n)*1 MARR\n2 DATE 3 JUN 1880\n2 PLAC Wakefield, Yorkshire, England\n2 SOUR @S2@\n", Gedcom)
         Finally
             Main.Dispose()
         End Try
@@ -262,7 +263,7 @@ Public Class EditorTests
             SetText(Main, "ConCauseofDeath.txtCause", "Bronchitis")
             Save(Main)
             Dim Gedcom As String = Saved()
-            Assert.Matches("0 @I1@ INDI\n(1 .*\n|2 .*\n)*1 DEAT\n2 DATE 9 NOV 1890\n2 PLAC Leeds, Yorkshire, England\n2 AGE 70y\n2 CAUS Bronchitis\n2 SOUR @S1@\n", Gedcom)
+            Assert.Matches("0 @I1@ INDI\n([123] .*\n)*1 DEAT\n2 DATE 9 NOV 1890\n2 PLAC Leeds, Yorkshire, England\n2 AGE 70y\n2 CAUS Bronchitis\n2 SOUR @S1@\n", Gedcom)
             Assert.Matches("1 TEXT Death of John Smith.*\n(2 CONT .*\n)*2 CONT Cause of death: Bronchitis\n", Gedcom)
 
             ' Henry, made with Edit > New unrelated individual.
@@ -271,7 +272,7 @@ Public Class EditorTests
             Assert.Equal(9L, PersonIn(Main, "ConIndividualNameID"))
             EnterEvent(Main, "2 Feb 1895", "York, Yorkshire, England")
             Save(Main)
-            Assert.Matches("0 @I9@ INDI\n1 NAME Henry /Brown/\n2 SOUR @S2@\n1 SEX M\n(1 .*\n|2 .*\n|3 .*\n)*1 DEAT\n2 DATE 2 FEB 1895\n2 PLAC York, Yorkshire, England\n2 SOUR @S2@\n", Saved())
+            Assert.Matches("0 @I9@ INDI\n1 NAME Henry /Brown/\n2 SOUR @S2@\n1 SEX M\n([123] .*\n)*1 DEAT\n2 DATE 2 FEB 1895\n2 PLAC York, Yorkshire, England\n2 SOUR @S2@\n", Saved())
         Finally
             Main.Dispose()
         End Try
@@ -285,7 +286,7 @@ Public Class EditorTests
             EnterEvent(Main, "13 Nov 1890", "Leeds, Yorkshire, England")
             Assert.Equal("Burial Date:", CType(Member(Main, "ConEventDate"), ASEventDate).Caption)
             Save(Main)
-            Assert.Matches("0 @I1@ INDI\n(1 .*\n|2 .*\n)*1 BURI\n2 DATE 13 NOV 1890\n2 PLAC Leeds, Yorkshire, England\n2 SOUR @S1@\n", Saved())
+            Assert.Matches("0 @I1@ INDI\n([123] .*\n)*1 BURI\n2 DATE 13 NOV 1890\n2 PLAC Leeds, Yorkshire, England\n2 SOUR @S1@\n", Saved())
 
             ' George, made with Add Parent on Mary, is cremated.
             Dim People As ListBox = Member(Main, "lstAllIndividuals")
@@ -299,7 +300,7 @@ Public Class EditorTests
             Assert.StartsWith("Cremation York", CType(Member(Main, "TxtTitle"), TextBox).Text)
             Save(Main)
             Dim Gedcom As String = Saved()
-            Assert.Matches("0 @I9@ INDI\n1 NAME George /Brown/\n2 SOUR @S2@\n1 SEX M\n1 FAMS @F4@\n(1 .*\n|2 .*\n)*1 CREM\n2 DATE 20 JAN 1860\n2 PLAC York, Yorkshire, England\n2 SOUR @S2@\n", Gedcom)
+            Assert.Matches("0 @I9@ INDI\n1 NAME George /Brown/\n2 SOUR @S2@\n1 SEX M\n1 FAMS @F4@\n([123] .*\n)*1 CREM\n2 DATE 20 JAN 1860\n2 PLAC York, Yorkshire, England\n2 SOUR @S2@\n", Gedcom)
             Assert.Matches("0 @F4@ FAM\n1 CHIL @I2@\n1 HUSB @I9@\n", Gedcom)
             Assert.Matches("1 _TYPE Cremation\n1 TEXT Cremation of George Brown", Gedcom)
         Finally

@@ -5,10 +5,19 @@ Imports System.Text
 
 Public Class FileTests
 
+    ''' <summary>
+    ''' A new frmMain default instance, made as at the program's start: with no entry type yet and
+    ''' no earlier instance (setting My.Forms.frmMain to Nothing clears one closed by an earlier
+    ''' test). Otherwise the name controls made in frmMain's constructor reach for the default
+    ''' instance while it is being made.
+    ''' </summary>
     Private Shared Function MainForm() As frmMain
         Dim MyProject As Type = GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject")
         Dim Forms As Object = MyProject.GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing)
-        Return Forms.GetType.GetProperty("frmMain", BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(Forms, Nothing)
+        Dim DefaultInstance As PropertyInfo = Forms.GetType.GetProperty("frmMain", BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic)
+        DefaultInstance.SetValue(Forms, Nothing, Nothing)
+        CurrentEntryType = Nothing
+        Return DefaultInstance.GetValue(Forms, Nothing)
     End Function
 
     ''' <summary>
@@ -20,19 +29,28 @@ Public Class FileTests
     End Sub
 
     ''' <summary>
-    ''' Shows the main window as the program starts it, without the welcome window.
+    ''' Shows the main window as the program starts it, without the welcome window. The message
+    ''' boxes of the start are answered and added to Shown; with no Shown there must be none.
     ''' </summary>
-    Private Shared Function StartMainForm() As frmMain
+    Private Shared Function StartMainForm(Optional Shown As List(Of String) = Nothing) As frmMain
         Opt.SetBooleanValue("Show Startup", False)
+        ' frmMain_Load reads the options again from what was saved.
+        Opt.SaveOptions()
         Dim F As frmMain = MainForm()
-        F.Show()
+        Dim Boxes As List(Of String) = AnswerMessageBoxes(Sub() F.Show())
         Application.DoEvents()
+        If Shown Is Nothing Then Assert.Empty(Boxes) Else Shown.AddRange(Boxes)
         Return F
     End Function
 
+    ''' <summary>
+    ''' File > Close GEDCOM file, then the window, leaving no file open for the next test.
+    ''' </summary>
     Private Shared Sub CloseMainForm(F As frmMain)
-        AnswerMessageBoxes(Sub() F.Close(), DialogResult.No)
-        CurrentGEDCOMFilePath = ""
+        AnswerMessageBoxes(Sub()
+                               Click(F, "CloseFileToolStripMenuItem_Click")
+                               F.Close()
+                           End Sub, DialogResult.No)
     End Sub
 
     Private Shared Function GedcomLines(CharSet As String) As String()
@@ -49,11 +67,13 @@ Public Class FileTests
         Dim Folder As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "files")
         Directory.CreateDirectory(Folder)
 
-        ' UTF-8 with a byte order mark and Unix line ends; ANSI (Windows-1252) with Windows ones.
-        For Each Kind As Tuple(Of String, Encoding, String) In {Tuple.Create("UTF-8", CType(New UTF8Encoding(True), Encoding), vbLf), Tuple.Create("ANSI", Encoding.GetEncoding(1252), vbCrLf)}
+        ' UTF-8 with and without a byte order mark, and ANSI (Windows-1252); Unix or Windows line ends.
+        For Each Kind As Tuple(Of String, String, Encoding, String) In {Tuple.Create("utf8 bom", "UTF-8", CType(New UTF8Encoding(True), Encoding), vbLf),
+                                                                          Tuple.Create("utf8", "UTF-8", CType(New UTF8Encoding(False), Encoding), vbCrLf),
+                                                                          Tuple.Create("ansi", "ANSI", Encoding.GetEncoding(1252), vbLf)}
             Dim FileName As String = Path.Combine(Folder, Kind.Item1 & ".ged")
-            Dim Lines() As String = GedcomLines(Kind.Item1)
-            File.WriteAllBytes(FileName, Kind.Item2.GetPreamble.Concat(Kind.Item2.GetBytes(String.Join(Kind.Item3, Lines) & Kind.Item3)).ToArray)
+            Dim Lines() As String = GedcomLines(Kind.Item2)
+            File.WriteAllBytes(FileName, Kind.Item3.GetPreamble.Concat(Kind.Item3.GetBytes(String.Join(Kind.Item4, Lines) & Kind.Item4)).ToArray)
 
             ' Opened from File > Recent Files.
             Opt.SetStringValue("Recent1", FileName)
@@ -65,7 +85,7 @@ Public Class FileTests
             ' The save every entry ends with, with nothing entered: the same text in the same
             ' encoding (and byte order mark), written with Windows line ends and without the blank line.
             Assert.True(GL.WriteFile(CurrentGEDCOMFilePath, F))
-            Dim Expected() As Byte = Kind.Item2.GetPreamble.Concat(Kind.Item2.GetBytes(String.Join(vbCrLf, Lines.Where(Function(L) L <> "")) & vbCrLf)).ToArray
+            Dim Expected() As Byte = Kind.Item3.GetPreamble.Concat(Kind.Item3.GetBytes(String.Join(vbCrLf, Lines.Where(Function(L) L <> "")) & vbCrLf)).ToArray
             Assert.Equal(Expected, File.ReadAllBytes(FileName))
         Next
         CloseMainForm(F)
@@ -105,15 +125,18 @@ Public Class FileTests
         Assert.Equal(Named, CurrentGEDCOMFilePath)
         Assert.True(CommandLineArguments.CloseAfterSave)
         CloseMainForm(F)
+        ' A file opened with the program (its path the only argument).
+        Assert.Equal(Named, ParseCommandLine(Named).OpenFile())
 
         ' A missing file is reported, and then not even the default file is opened.
         CommandLineArguments = ParseCommandLine("-FILE", Path.Combine(Folder, "missing.ged"))
         Opt.SetStringValue("Default File", DefaultFile)
-        Dim Shown As List(Of String) = AnswerMessageBoxes(Sub() F = StartMainForm())
+        Dim Shown As New List(Of String)
+        F = StartMainForm(Shown)
         Assert.Equal({"The file specified '" & Path.Combine(Folder, "missing.ged") & "' does not exist and therefore can not be loaded"}, Shown)
         Assert.Equal("", CurrentGEDCOMFilePath)
         CloseMainForm(F)
-        CommandLineArguments = New CommandLineArgumentClass
+        CommandLineArguments = ParseCommandLine() ' as a start with no arguments
     End Sub
 
     ''' <summary>
@@ -165,11 +188,15 @@ Public Class FileTests
 
             Dim Ours() As String = GetApplicationProductVersion().Split("."c)
             Served = (CInt(Ours(0)) + 1) & ".0.0"
-            Assert.Equal({"Ancestral Sources v" & Served & " is now available to download."}, CloseUpdateForms(Sub() Click(F, "menUpdates_Click")))
+            Dim Titles As List(Of String) = Nothing
+            Assert.Empty(AnswerMessageBoxes(Sub() Titles = CloseUpdateForms(Sub() Click(F, "menUpdates_Click"))))
+            Assert.Equal({"Ancestral Sources v" & Served & " is now available to download."}, Titles)
 
             Served = String.Join(".", Ours)
             Assert.Equal({"You already have the latest version of Ancestral Sources."}, AnswerMessageBoxes(Sub() Click(F, "menUpdates_Click")))
         End Using
+        ' With the server gone the manual check reports the error.
+        Assert.StartsWith("Error checking for update: ", AnswerMessageBoxes(Sub() Click(F, "menUpdates_Click")).Single)
         CloseMainForm(F)
     End Sub
 

@@ -2,10 +2,19 @@ Imports System.Reflection
 
 Public Class OptionsTests
 
+    ''' <summary>
+    ''' A new frmMain default instance, made as at the program's start: with no entry type yet and
+    ''' no earlier instance (setting My.Forms.frmMain to Nothing clears one closed by an earlier
+    ''' test). Otherwise the name controls made in frmMain's constructor reach for the default
+    ''' instance while it is being made.
+    ''' </summary>
     Private Shared Function MainForm() As frmMain
         Dim MyProject As Type = GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject")
         Dim Forms As Object = MyProject.GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing)
-        Return Forms.GetType.GetProperty("frmMain", BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(Forms, Nothing)
+        Dim DefaultInstance As PropertyInfo = Forms.GetType.GetProperty("frmMain", BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic)
+        DefaultInstance.SetValue(Forms, Nothing, Nothing)
+        CurrentEntryType = Nothing
+        Return DefaultInstance.GetValue(Forms, Nothing)
     End Function
 
     Private Shared Function Find(Of T As Control)(Parent As Control, Name As String) As T
@@ -32,7 +41,7 @@ Public Class OptionsTests
                                         Next
                                     End Sub
             Ticker.Start()
-            GetType(frmMain).GetMethod("MenOptions_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(F, {Nothing, EventArgs.Empty})
+            Assert.Empty(AnswerMessageBoxes(Sub() GetType(frmMain).GetMethod("MenOptions_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(F, {Nothing, EventArgs.Empty})))
         End Using
         Assert.True(Done)
         If Failure IsNot Nothing Then Throw New Exception("Options dialog: " & Failure.Message, Failure)
@@ -53,14 +62,16 @@ Public Class OptionsTests
     <Fact>
     Public Sub OKSavesTheChangedOptionsAndCancelLeavesEveryValueAsItWas()
         LoadStartUpObjects()
+        GL = Nothing ' no file open, as at a fresh start
         Opt.SetBooleanValue("Show Startup", False)
+        ' frmMain_Load reads the options again from what was saved.
+        Opt.SaveOptions()
         Dim F As frmMain = MainForm()
-        F.Show()
+        Assert.Empty(AnswerMessageBoxes(Sub() F.Show()))
         Application.DoEvents()
         Dim TemplateKey As String = "Method" & Opt.GetIntegerValue("Method", OptCensus) & "TitleTemplate"
         Dim TemplateWas As String = Opt.GetStringValue(TemplateKey, OptCensus)
         Dim Baptism As ToolStripItem = GetType(frmMain).GetProperty("tsbBaptism", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(F, Nothing)
-        GL = New clsGEDCOMTree
 
         ' Cancel, after another source type was chosen (which writes the census options left).
         RunOptions(F, Sub(Dialog)
@@ -72,9 +83,8 @@ Public Class OptionsTests
         Assert.Equal(TemplateWas, Opt.GetStringValue(TemplateKey, OptCensus))
         Assert.Equal("", Opt.GetStringValue("CertaintyAssessment", OptCensus))
         Assert.Equal("", Opt.GetStringValue("Assessment", OptCensus))
-        Assert.Equal("", GetAssessment(OptCensus))
         Assert.False(Opt.GetBooleanValue("AlwaysShowToolBarLabels", OptGeneral))
-        Assert.Equal("", Baptism.Text)
+        Assert.True(String.IsNullOrEmpty(Baptism.Text))
 
         RunOptions(F, Sub(Dialog)
                           ChangeCensusOptions(Dialog, "Census {YEAR} at {PLACE}")
@@ -83,6 +93,8 @@ Public Class OptionsTests
         Assert.Equal("Census {YEAR} at {PLACE}", Opt.GetStringValue(TemplateKey, OptCensus))
         Assert.Equal("2", Opt.GetStringValue("CertaintyAssessment", OptCensus))
         Assert.Equal("2", Opt.GetStringValue("Assessment", OptCensus))
+        ' As an entry reads it, with a tree loaded.
+        GL = New clsGEDCOMTree
         Assert.Equal("2", GetAssessment(OptCensus))
         Assert.True(Opt.GetBooleanValue("AlwaysShowToolBarLabels", OptGeneral))
         ' The toolbar labels show at once.

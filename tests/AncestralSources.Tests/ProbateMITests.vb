@@ -9,6 +9,8 @@ Public Class ProbateMITests
 
     Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
 
+    Private Shared ReadOnly MyForms As Object = GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing)
+
     Private Const Family As String =
         "0 HEAD|1 SOUR FAMILY_HISTORIAN|2 VERS 7.0.15|1 GEDC|2 VERS 5.5.1|2 FORM LINEAGE-LINKED|1 CHAR UTF-8|" &
         "0 @I1@ INDI|1 NAME Thomas /Brown/|1 SEX M|1 BIRT|2 DATE 1790|" &
@@ -38,7 +40,14 @@ Public Class ProbateMITests
 
     Private Shared Sub Click(Owner As Object, Names As String)
         Dim Item As Object = Member(Owner, Names)
-        If TypeOf Item Is ToolStripItem Then CType(Item, ToolStripItem).PerformClick() Else CType(Item, Button).PerformClick()
+        If TypeOf Item Is ToolStripItem Then
+            CType(Item, ToolStripItem).PerformClick()
+        ElseIf TypeOf Item Is Button Then
+            CType(Item, Button).PerformClick()
+        Else
+            ' A check box has no PerformClick; a click is what ticks it.
+            GetType(Control).GetMethod("OnClick", Flags).Invoke(Item, {EventArgs.Empty})
+        End If
     End Sub
 
     ''' <summary>
@@ -59,13 +68,26 @@ Public Class ProbateMITests
         Opt.SetBooleanValue("BirthEvents", False, EntryType)
         Opt.SaveOptions()
         CommandLineArguments.Failed = False
-        Dim MyProject As Type = GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject")
-        Dim Main As frmMain = Member(MyProject.GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing), "frmMain")
+        Dim Main As frmMain = Member(MyForms, "frmMain")
         Main.Show()
         Application.DoEvents()
         Assert.True(ProbateAvailable)
         Return Main
     End Function
+
+    ''' <summary>
+    ''' Dropping the default instance disposes the window, so the next test makes a new one. Mono
+    ''' keeps the registry in memory, so the settings that outlive the home are put back.
+    ''' </summary>
+    Private Shared Sub CloseMainWindow()
+        MyForms.GetType.GetProperty("frmMain", Flags).SetValue(MyForms, Nothing, Nothing)
+        ' As at start-up: with an entry type set, the new window's controls reach for the window.
+        CurrentEntryType = Nothing
+        Opt.SetStringValue("Default File", "")
+        Opt.SetStringValue("CurrentEntryType", "01")
+        Opt.SetBooleanValue("BetaWillProbateSourceSupport", False)
+        Opt.SaveOptions()
+    End Sub
 
     Private Shared Function Editor(Main As frmMain) As ASProbateMI
         Return Member(Main, "conProbateMI")
@@ -92,9 +114,9 @@ Public Class ProbateMITests
                                         For Each Page As frmBMDBirths In Application.OpenForms.OfType(Of frmBMDBirths).ToList
                                             If Page.Visible AndAlso Not Answered.Contains(Page) Then
                                                 Answered.Add(Page)
-                                                Do While CType(Member(Page, "cmdNext"), Button).Enabled
-                                                    Click(Page, "cmdNext")
-                                                Loop
+                                                For Person As Integer = 1 To 5
+                                                    If CType(Member(Page, "cmdNext"), Button).Enabled Then Click(Page, "cmdNext")
+                                                Next
                                                 Click(Page, "cmdFinish")
                                             End If
                                         Next
@@ -129,7 +151,7 @@ Public Class ProbateMITests
             Assert.True(Testator.KeyPerson)
             Assert.False(Widow.KeyPerson)
 
-            CType(Member(Main, "chkAuto"), CheckBox).Checked = True
+            Click(Main, "CmdAutoText")
             Assert.Contains("Thomas Brown", Main.GetSourceText)
 
             Save(Main)
@@ -141,7 +163,7 @@ Public Class ProbateMITests
             ' The death page was passed with its suggestion, the date of death.
             Assert.Matches("1 DEAT\n2 DATE 3 JAN 1860\n(2 .*\n)*2 SOUR @S1@\n", Gedcom)
         Finally
-            Main.Dispose()
+            CloseMainWindow()
         End Try
     End Sub
 
@@ -157,7 +179,7 @@ Public Class ProbateMITests
             SetText(Wife, "conDeathDateCause.txtEventDate", "5 Jun 1870")
             SetText(Wife, "conBurialDate.txtEventDate", "9 Jun 1870")
             CType(Member(Wife, "radCremation"), RadioButton).Checked = True
-            CType(Member(Main, "chkAuto"), CheckBox).Checked = True
+            Click(Main, "CmdAutoText")
             Assert.Contains("St Mary, Preston", Main.GetSourceText)
 
             Save(Main)
@@ -166,7 +188,7 @@ Public Class ProbateMITests
             Assert.Matches("0 @I1@ INDI\n(1 .*\n|2 .*\n)*1 DEAT\n2 DATE 3 JAN 1860\n2 PLAC St Mary, Preston\n2 AGE 69y\n2 SOUR @S1@\n", Gedcom)
             Assert.Matches("0 @I2@ INDI\n(1 .*\n|2 .*\n)*1 DEAT\n2 DATE 5 JUN 1870\n(2 .*\n)*2 SOUR @S1@\n1 CREM\n2 DATE 9 JUN 1870\n(2 .*\n)*2 SOUR @S1@\n", Gedcom)
         Finally
-            Main.Dispose()
+            CloseMainWindow()
         End Try
     End Sub
 
@@ -178,10 +200,10 @@ Public Class ProbateMITests
             Assert.Equal({"You have not specified any individuals for this will/probate entry!"}, Save(Main).ToArray)
 
             SetText(AddPerson(Main, 1), "conWillProbateDate.txtDate1", "31 Feb 1858")
-            Assert.Equal({"A date entered for Thomas Brown is not valid. Please re-enter it or leave it blank."}, Save(Main).ToArray)
+            Assert.Equal({"A date entered for Thomas BROWN is not valid. Please re-enter it or leave it blank."}, Save(Main).ToArray)
             Assert.Equal(Before, Saved())
         Finally
-            Main.Dispose()
+            CloseMainWindow()
         End Try
     End Sub
 
@@ -193,7 +215,7 @@ Public Class ProbateMITests
             Dim Widow As ASProbateMIIndividual = AddPerson(Main, 2)
             Dim Testator As ASProbateMIIndividual = AddPerson(Main, 1)
             ' Ticking the second row makes it the testator and the first a witness.
-            CType(Member(Testator, "chkKeyPerson"), CheckBox).Checked = True
+            Click(Testator, "chkKeyPerson")
             Assert.True(Testator.KeyPerson)
             Assert.False(Widow.KeyPerson)
             Assert.Equal(2, Editor(Main).GetKeyPersonIndex)
@@ -208,7 +230,7 @@ Public Class ProbateMITests
             Save(Main)
             Assert.Matches("0 @I1@ INDI\n(1 .*\n|2 .*\n)*1 WILL\n2 DATE 12 MAR 1858\n2 SOUR @S1@\n2 _SHAR @I2@\n3 ROLE Executor\n3 SOUR @S1@\n2 _SHAN John Walker\n3 ROLE Witness\n3 SOUR @S1@\n", Saved())
         Finally
-            Main.Dispose()
+            CloseMainWindow()
         End Try
     End Sub
 

@@ -41,6 +41,8 @@ Public Class SourcePartsTests
     ''' </summary>
     Private Shared ReadOnly SourceEdit As Type = GetType(frmMain).Assembly.GetType("AncestralSources.modSourceEditRoutines")
 
+    Private Shared ReadOnly MyForms As Object = GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing)
+
     Private Shared Function SaveSourceEditDataToTree() As Boolean
         Return SourceEdit.GetMethod("SaveSourceEditDataToTree").Invoke(Nothing, Nothing)
     End Function
@@ -65,12 +67,11 @@ Public Class SourcePartsTests
         Opt.SetStringValue("Default File", GedcomFile(Lines))
         Opt.SetBooleanValue("Show Startup", False)
         Opt.SetBooleanValue("BirthEvents", False, "01")
+        Opt.SetStringValue("CurrentEntryType", "01")
         If Settings IsNot Nothing Then Settings()
         Opt.SaveOptions()
         CommandLineArguments.Failed = False
-        Dim MyProject As Type = GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject")
-        Dim Forms As Object = MyProject.GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing)
-        Dim Main As frmMain = Member(Forms, "frmMain")
+        Dim Main As frmMain = Member(MyForms, "frmMain")
         Main.Show()
         Application.DoEvents()
         Return Main
@@ -78,7 +79,15 @@ Public Class SourcePartsTests
 
     Private Shared Sub CloseMainWindow(Main As frmMain)
         If ImageForm IsNot Nothing Then ImageForm.Dispose() : ImageForm = Nothing
-        Main.Dispose()
+        ' The window's own close of the file clears the entry's globals (the census and its grid).
+        Main.ClearAndDisableMainScreenAndEntryVariables(True)
+        ' Setting the default instance to Nothing disposes it, so the next test makes a new one.
+        MyForms.GetType.GetProperty("frmMain", Flags).SetValue(MyForms, Nothing, Nothing)
+        ' As at start-up, no entry type while the next main window is made.
+        CurrentEntryType = Nothing
+        ' Mono keeps the registry in memory: the next fresh home must not look for this file.
+        Opt.SetStringValue("Default File", "")
+        Opt.SaveOptions()
     End Sub
 
     ''' <summary>
@@ -120,6 +129,7 @@ Public Class SourcePartsTests
     ''' </summary>
     Private Shared Function ImageFile(Name As String, Optional Orientation As Byte = 0) As String
         Dim FileName As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "parts", Name)
+        Directory.CreateDirectory(Path.GetDirectoryName(FileName))
         Using Picture As New Drawing.Bitmap(40, 20), Stream As New MemoryStream
             Picture.Save(Stream, If(Orientation = 0, Drawing.Imaging.ImageFormat.Png, Drawing.Imaging.ImageFormat.Jpeg))
             Dim Bytes As New List(Of Byte)(Stream.ToArray)

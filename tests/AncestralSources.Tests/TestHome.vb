@@ -14,6 +14,8 @@ Public Module TestHome
         End If
         Dim Home As String = Environment.GetEnvironmentVariable("HOME")
         Assert.Contains("ancestralsources-tests-home", Home)
+        ' Mono keeps the registry it has read in memory: the program's keys go through its API.
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Ancestral Sources", False)
         If Directory.Exists(Home) Then Directory.Delete(Home, True)
         Directory.CreateDirectory(Home)
     End Sub

@@ -1,0 +1,156 @@
+Imports System.Drawing
+Imports System.Reflection
+
+''' <summary>
+''' The rich text source editor (ASRichText, as frmNoteText shows it with its toolbar) and its
+''' conversion to the GEDCOM markup of rich source text and back.
+''' </summary>
+Public Class RichTextTests
+
+    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+
+    Private Shared Function Member(Owner As Object, Name As String) As Object
+        Dim OwnerType As Type = Owner.GetType
+        Do
+            Dim Prop As PropertyInfo = OwnerType.GetProperty(Name, Flags)
+            If Prop IsNot Nothing Then Return Prop.GetValue(Owner, Nothing)
+            Dim Field As FieldInfo = OwnerType.GetField(Name, Flags)
+            If Field IsNot Nothing Then Return Field.GetValue(Owner)
+            OwnerType = OwnerType.BaseType
+        Loop
+    End Function
+
+    ''' <summary>
+    ''' The editor with its toolbar on a window of its own, set up as frmNoteText sets it up, with
+    ''' the font families loaded as frmMain_Load loads them.
+    ''' </summary>
+    Private Shared Function ShowEditor(Host As Form) As ASRichText
+        LoadStartUpObjects()
+        LoadFonts()
+        Dim Editor As New ASRichText With {.FontRTF = New Font("Tahoma", 10, GraphicsUnit.Point), .ShowToolbar = True, .Dock = DockStyle.Fill}
+        Host.Controls.Add(Editor)
+        Host.Show()
+        Application.DoEvents()
+        Return Editor
+    End Function
+
+    Private Shared Function Box(Editor As ASRichText) As RichTextBox
+        Return Member(Editor, "rtfSource")
+    End Function
+
+    Private Shared Sub SelectWord(Editor As ASRichText, Word As String)
+        Box(Editor).Select(Box(Editor).Text.IndexOf(Word), Word.Length)
+    End Sub
+
+    <Fact>
+    Public Sub BoldItalicAFontAndAColourBecomeTheMarkupAndComeBack()
+        Using Host As New Form
+            Dim Editor As ASRichText = ShowEditor(Host)
+            Editor.TextPlain = "Will of John bold and italic end"
+            Assert.Equal("Will of John bold and italic end", Box(Editor).Text.TrimEnd)
+
+            SelectWord(Editor, "bold")
+            CType(Member(Editor, "tsbBold"), ToolStripButton).PerformClick()
+            SelectWord(Editor, "italic")
+            CType(Member(Editor, "tsbItalics"), ToolStripButton).PerformClick()
+            SelectWord(Editor, "end")
+            Dim Fonts As ComboBox = Member(Editor, "cmbFontList")
+            Dim Serif As String = Fonts.Items.Cast(Of String).First(Function(Name) Name.ToLower.Contains("serif"))
+            Fonts.SelectedItem = Serif
+            ' Red is chosen in the colour dialog.
+            SelectWord(Editor, "end")
+            Using Ticker As New Timer With {.Interval = 100}
+                AddHandler Ticker.Tick, Sub()
+                                            For Each Dialog As Form In Application.OpenForms.Cast(Of Form).Where(Function(F) F IsNot Host AndAlso F.Visible).ToList
+                                                CType(Member(Editor, "ColFont"), ColorDialog).Color = Color.Red
+                                                Dialog.Close()
+                                            Next
+                                        End Sub
+                Ticker.Start()
+                CType(Member(Editor, "tsbTextColour"), ToolStripButton).PerformClick()
+            End Using
+
+            Dim Markup As String = Editor.GetGedcomText.TrimEnd
+            Assert.Equal("Will of John <b>bold</b> and <i>italic</i> <font=""" & Serif & """,""roman"",0><clr=""FF0000"">end</clr></font>", Markup)
+
+            ' Reopened, the markup gives the same formatting back.
+            Editor.TextPlain = ""
+            Editor.TextPlain = Markup
+            Assert.Equal("Will of John bold and italic end", Box(Editor).Text.TrimEnd)
+            Assert.Equal(Markup, Editor.GetGedcomText.TrimEnd)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Runs one table command on the table in Markup whose cell holds the caret marker, the way the
+    ''' table menu does: a TableEditInfo reads the table, then the command rewrites it. Mono's
+    ''' RichTextBox keeps no table (it drops \trowd, \cell and \row when it reads RTF), so the table
+    ''' markup that the converter makes from a Windows box is put in front of what the (empty) box
+    ''' holds. Returns the text as the command left it.
+    ''' </summary>
+    Private Shared Function TableCommand(Editor As ASRichText, Markup As String, Command As String, ParamArray Args() As Object) As String
+        Box(Editor).Clear()
+        Dim InfoType As Type = GetType(ASRichText).GetNestedType("TableEditInfo", BindingFlags.NonPublic)
+        Dim Info As Object = Runtime.Serialization.FormatterServices.GetUninitializedObject(InfoType)
+        For Each Name As String In {"rowlist", "rowendlist"}
+            InfoType.GetField(Name, Flags).SetValue(Info, Activator.CreateInstance(InfoType.GetField(Name, Flags).FieldType))
+        Next
+        InfoType.GetField("DefaultFontVal", Flags).SetValue(Info, Editor.FontRTF)
+        InfoType.GetField("RTFNormalcontrol", Flags).SetValue(Info, Box(Editor))
+        InfoType.GetField("RTFHiddencontrol", Flags).SetValue(Info, Member(Editor, "rtfHidden"))
+        InfoType.GetField("_FontHashTable", Flags).SetValue(Info, FontHashTable)
+        InfoType.GetField("FHOut", Flags).SetValue(Info, Markup)
+        InfoType.GetMethod("TableRowColumn", Flags).Invoke(Info, Nothing)
+        InfoType.GetMethod(Command, Flags).Invoke(Info, Args)
+        Dim Result As String = InfoType.GetField("FHOut", Flags).GetValue(Info)
+        ' The empty box adds only the marker that TableRowColumn types into it.
+        Return Result.Substring(0, Result.LastIndexOf(InfoType.GetField("SpecialMarker").GetValue(Nothing)))
+    End Function
+
+    <Fact>
+    Public Sub AColumnIsInsertedMovedAndDeletedInEveryRow()
+        Using Host As New Form
+            Dim Editor As ASRichText = ShowEditor(Host)
+            Dim Marker As String = "##xxx#G#xxx##"
+            Dim Table As String = "Will<table=""1000|2000""><row>a|b" & Marker & "</row>" & vbCrLf & "<row>c|d</row>" & vbCrLf & "<row>e|f</row>" & vbCrLf & "</table>"
+
+            ' A new column right of "b", then "b" moved one column left and deleted.
+            Table = TableCommand(Editor, Table, "Insertcolumn", True, 1)
+            Assert.Equal("Will<table=""1000|2000|2000""><row>a|b" & Marker & "| </row>" & vbCrLf & "<row>c|d| </row>" & vbCrLf & "<row>e|f| </row>" & vbCrLf & "</table>", Table)
+            Table = TableCommand(Editor, Table, "MoveColumn", False)
+            Assert.Equal("Will<table=""2000|1000|2000""><row>b" & Marker & "|a| </row>" & vbCrLf & "<row>d|c| </row>" & vbCrLf & "<row>f|e| </row>" & vbCrLf & "</table>", Table)
+            Table = TableCommand(Editor, Table, "DeleteColumn")
+            Assert.Equal("Will<table=""1000|2000""><row>a| </row>" & vbCrLf & "<row>c| </row>" & vbCrLf & "<row>e| </row>" & vbCrLf & "</table>", Table.Replace(Marker, ""))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeletingTheOnlyColumnRemovesTheTableAndMovedCellsKeepTheirFormatting()
+        Using Host As New Form
+            Dim Editor As ASRichText = ShowEditor(Host)
+            Dim Marker As String = "##xxx#G#xxx##"
+            Dim Result As String = TableCommand(Editor, "Will<table=""1000""><row>a" & Marker & "</row>" & vbCrLf & "<row>b</row></table>End", "DeleteColumn")
+            Assert.Equal("Will" & Marker & "End", Result)
+
+            ' The bold that starts in "a" is still open when "b" moves in front of it.
+            Result = TableCommand(Editor, "<table=""1000|1000""><row><b>a|b" & Marker & "</row></table>", "MoveColumn", False)
+            Assert.Equal("<table=""1000|1000""><row><b>b" & Marker & "|<b>a</row></table>", Result)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnEmptyTextStartsOnTheFirstLineAndColoursKeepTheirNumbers()
+        Using Host As New Form
+            Dim Editor As ASRichText = ShowEditor(Host)
+            ' Mono writes colour 0 into its colour table and reads a closing \par as a new line.
+            Editor.TextPlain = ""
+            Box(Editor).SelectedText = "x"
+            Assert.Equal("x", Editor.GetGedcomText.TrimEnd)
+
+            Dim Markup As String = "<clr=""00FF00"">green</clr> <clr=""0000FF"">blue</clr>"
+            Editor.TextPlain = Markup
+            Assert.Equal(Markup, Editor.GetGedcomText.TrimEnd)
+        End Using
+    End Sub
+
+End Class
