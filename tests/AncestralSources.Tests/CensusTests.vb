@@ -61,11 +61,12 @@ Public Class CensusTests
     End Sub
 
     ''' <summary>
-    ''' A fresh home whose default file is the family, opened by the real main window on the census
-    ''' entry as after a restart, with UK 1881 chosen. The retain form and the birth pages are off,
+    ''' A fresh home whose default file is the family, opened by a new main window on the census
+    ''' entry as after a restart. The retain form and the birth pages are off,
     ''' so a save shows only message boxes.
     ''' </summary>
     Private Shared Function OpenMainWindow() As frmMain
+        CloseMainWindow()
         LoadStartUpObjects()
         Dim FileName As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "census", "family.ged")
         Directory.CreateDirectory(Path.GetDirectoryName(FileName))
@@ -88,12 +89,14 @@ Public Class CensusTests
     End Function
 
     ''' <summary>
-    ''' Disposes the main window and clears its default instance and entry type, as before the
-    ''' program's start: the next window's controls use both while that window is being made.
+    ''' Disposes the main window and clears its default instance and the entry's globals, as before
+    ''' the program's start: the next window uses them while it is being made and loaded.
     ''' </summary>
     Private Shared Sub CloseMainWindow()
         MyForms.GetType.GetProperty("frmMain", Flags).SetValue(MyForms, Nothing, Nothing)
         CurrentEntryType = Nothing
+        CurrentCensus = Nothing
+        CensusIndividuals.Clear()
     End Sub
 
     Private Shared Function Grid(Main As frmMain) As DataGridView
@@ -174,9 +177,12 @@ Public Class CensusTests
             Assert.Equal({"Mar", "Mar", "Unm"}, Enumerable.Range(0, 3).Select(Function(Row) CStr(Census(ColCondition, Row).Value)).ToArray)
             Assert.Equal("35", Census(ColAge, 0).Value)
 
-            TypeInCell(Main, 2, ColAge, "4")
-            TypeInCell(Main, 0, ColOccupation, "Wool Comber")
-            TypeInCell(Main, 2, ColOccupation, "Scholar")
+            ' A new occupation is taken into the list without the grid's error message.
+            Assert.Empty(AnswerMessageBoxes(Sub()
+                                                 TypeInCell(Main, 2, ColAge, "4")
+                                                 TypeInCell(Main, 0, ColOccupation, "Wool Comber")
+                                                 TypeInCell(Main, 2, ColOccupation, "Scholar")
+                                             End Sub))
             Assert.Equal({"4", "Wool Comber"}, {CStr(Census(ColAge, 2).Value), CStr(Census(ColOccupation, 0).Value)})
             SetText(Main, "ConPlaceAddress.TxtPlace", "Halifax, Yorkshire, England")
             SetText(Main, "ConPlaceAddress.CombAddresses", "12 Mill Lane")

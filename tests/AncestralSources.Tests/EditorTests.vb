@@ -148,8 +148,16 @@ Public Class EditorTests
     ''' Fills the source text from the entry type's auto text with the Auto button and saves with
     ''' the toolbar button, answering message boxes with Answer. Returns their messages.
     ''' </summary>
+    Private Shared LastSave As Date
+
     Private Shared Function Save(Main As frmMain, Optional Answer As DialogResult = DialogResult.OK) As List(Of String)
         Click(Main, "CmdAutoText")
+        ' The backup made before each save is named to the second and is never overwritten, so
+        ' saves come a second apart, as a user's do.
+        Do While Now.ToString("HH:mm:ss") = LastSave.ToString("HH:mm:ss")
+            Threading.Thread.Sleep(50)
+        Loop
+        LastSave = Now
         Return AnswerMessageBoxes(Sub() Click(Main, "tsbSaveFile"), Answer)
     End Function
 

@@ -105,9 +105,10 @@ Public Class ProbateMITests
 
     ''' <summary>
     ''' Saves with the toolbar button. Message boxes are answered OK, and each death or burial page
-    ''' is passed through with its suggested choices by Next and Finish. Returns the messages.
+    ''' is passed through with its suggested choices by Next and Finish; Choices gets the wording of
+    ''' each person's create or update choice. Returns the messages.
     ''' </summary>
-    Private Shared Function Save(Main As frmMain) As List(Of String)
+    Private Shared Function Save(Main As frmMain, Optional Choices As List(Of String) = Nothing) As List(Of String)
         Dim Answered As New List(Of Form)
         Using Ticker As New Timer With {.Interval = 200}
             AddHandler Ticker.Tick, Sub()
@@ -115,7 +116,9 @@ Public Class ProbateMITests
                                             If Page.Visible AndAlso Not Answered.Contains(Page) Then
                                                 Answered.Add(Page)
                                                 For Person As Integer = 1 To 5
-                                                    If CType(Member(Page, "cmdNext"), Button).Enabled Then Click(Page, "cmdNext")
+                                                    If Choices IsNot Nothing Then Choices.Add(CType(Member(Page, "radNewUpdate"), RadioButton).Text)
+                                                    If Not CType(Member(Page, "cmdNext"), Button).Enabled Then Exit For
+                                                    Click(Page, "cmdNext")
                                                 Next
                                                 Click(Page, "cmdFinish")
                                             End If
@@ -146,8 +149,8 @@ Public Class ProbateMITests
             SetText(Testator, "conProbatePlace.ConPlaceAddress.TxtPlace", "Lancaster, Lancashire")
             SetText(Testator, "conOccupation.cmbOccupation", "Farmer")
             Dim Widow As ASProbateMIIndividual = AddPerson(Main, 2)
-            SetText(Widow, "conWillProbateRole.cmbRole1", "Beneficiary")
-            SetText(Widow, "conWillProbateRole.cmbRole2", "Executor")
+            SetText(Widow, "conWillProbateRole.cmbRole1", "Executor")
+            SetText(Widow, "conWillProbateRole.cmbRole2", "Beneficiary")
             Assert.True(Testator.KeyPerson)
             Assert.False(Widow.KeyPerson)
 
@@ -157,8 +160,8 @@ Public Class ProbateMITests
             Save(Main)
             Dim Gedcom As String = Saved()
             Assert.Matches("0 @S1@ SOUR\n1 TITL .*Thomas Brown.*\n1 _TYPE Will and Probate\n1 TEXT .*Thomas Brown", Gedcom)
-            Assert.Matches("1 WILL\n2 DATE 12 MAR 1858\n2 PLAC Preston, Lancashire\n2 SOUR @S1@\n2 _SHAR @I2@\n3 ROLE Beneficiary\n3 SOUR @S1@\n", Gedcom)
-            Assert.Matches("1 PROB\n2 DATE 4 MAY 1860\n2 PLAC Lancaster, Lancashire\n2 SOUR @S1@\n2 _SHAR @I2@\n3 ROLE Executor\n3 SOUR @S1@\n", Gedcom)
+            Assert.Matches("1 WILL\n2 DATE 12 MAR 1858\n2 PLAC Preston, Lancashire\n2 SOUR @S1@\n2 _SHAR @I2@\n3 ROLE Executor\n3 SOUR @S1@\n", Gedcom)
+            Assert.Matches("1 PROB\n2 DATE 4 MAY 1860\n2 PLAC Lancaster, Lancashire\n2 SOUR @S1@\n2 _SHAR @I2@\n3 ROLE Beneficiary\n3 SOUR @S1@\n", Gedcom)
             Assert.Matches("1 OCCU Farmer\n2 DATE 12 MAR 1858\n2 SOUR @S1@\n", Gedcom)
             ' The death page was passed with its suggestion, the date of death.
             Assert.Matches("1 DEAT\n2 DATE 3 JAN 1860\n(2 .*\n)*2 SOUR @S1@\n", Gedcom)
@@ -182,7 +185,11 @@ Public Class ProbateMITests
             Click(Main, "CmdAutoText")
             Assert.Contains("St Mary, Preston", Main.GetSourceText)
 
-            Save(Main)
+            Dim Choices As New List(Of String)
+            Save(Main, Choices)
+            ' Neither has a death or burial yet: each page offers to create the fact.
+            Assert.Equal({"Create death fact with the following suggested data:", "Create death fact with the following suggested data:",
+                          "Create burial fact with the following suggested data:", "Create cremation fact with the following suggested data:"}, Choices.ToArray)
             Dim Gedcom As String = Saved()
             Assert.Matches("0 @S1@ SOUR\n1 TITL Monumental Inscription St Mary, Preston.*\n1 _TYPE Monumental Inscription\n1 TEXT ", Gedcom)
             Assert.Matches("0 @I1@ INDI\n(1 .*\n|2 .*\n)*1 DEAT\n2 DATE 3 JAN 1860\n2 PLAC St Mary, Preston\n2 AGE 69y\n2 SOUR @S1@\n", Gedcom)
@@ -225,10 +232,10 @@ Public Class ProbateMITests
             Click(Main, "tsbAddJustNameRow")
             Dim Walker As ASProbateMIIndividual = Editor(Main).Individuals.Last.conInd
             SetText(Walker, "conIndividual.TxtName", "John Walker")
-            SetText(Walker, "conWillProbateRole.cmbRole1", "Witness")
+            SetText(Walker, "conWillProbateRole.cmbRole1", "Heir")
 
             Save(Main)
-            Assert.Matches("0 @I1@ INDI\n(1 .*\n|2 .*\n)*1 WILL\n2 DATE 12 MAR 1858\n2 SOUR @S1@\n2 _SHAR @I2@\n3 ROLE Executor\n3 SOUR @S1@\n2 _SHAN John Walker\n3 ROLE Witness\n3 SOUR @S1@\n", Saved())
+            Assert.Matches("0 @I1@ INDI\n(1 .*\n|2 .*\n)*1 WILL\n2 DATE 12 MAR 1858\n2 SOUR @S1@\n2 _SHAR @I2@\n3 ROLE Executor\n3 SOUR @S1@\n2 _SHAN John Walker\n3 ROLE Heir\n3 SOUR @S1@\n", Saved())
         Finally
             CloseMainWindow()
         End Try

@@ -46,8 +46,8 @@ Public Class RichTextTests
     Public Sub BoldItalicAFontAndAColourBecomeTheMarkupAndComeBack()
         Using Host As New Form
             Dim Editor As ASRichText = ShowEditor(Host)
-            Editor.TextPlain = "Will of John bold and italic end"
-            Assert.Equal("Will of John bold and italic end", Box(Editor).Text.TrimEnd)
+            Editor.TextPlain = "Will of John bold and italic of Preston end"
+            Assert.Equal("Will of John bold and italic of Preston end", Box(Editor).Text.TrimEnd)
 
             SelectWord(Editor, "bold")
             CType(Member(Editor, "tsbBold"), ToolStripButton).PerformClick()
@@ -71,12 +71,14 @@ Public Class RichTextTests
             End Using
 
             Dim Markup As String = Editor.GetGedcomText.TrimEnd
-            Assert.Equal("Will of John <b>bold</b> and <i>italic</i> <font=""" & Serif & """,""roman"",0><clr=""FF0000"">end</clr></font>", Markup)
+            ' Formatting still on at the end of the text is not closed.
+            Assert.Equal("Will of John <b>bold</b> and <i>italic</i> of Preston <font=""" & Serif & """,""roman"",0><clr=""FF0000"">end", Markup)
 
-            ' Reopened, the markup gives the same formatting back.
+            ' Reopened, the markup gives the same formatting back. (Mono's RichTextBox reads a run of
+            ' one character without its formatting, so the text keeps longer runs.)
             Editor.TextPlain = ""
             Editor.TextPlain = Markup
-            Assert.Equal("Will of John bold and italic end", Box(Editor).Text.TrimEnd)
+            Assert.Equal("Will of John bold and italic of Preston end", Box(Editor).Text.TrimEnd)
             Assert.Equal(Markup, Editor.GetGedcomText.TrimEnd)
         End Using
     End Sub
@@ -139,17 +141,18 @@ Public Class RichTextTests
     End Sub
 
     <Fact>
-    Public Sub AnEmptyTextStartsOnTheFirstLineAndColoursKeepTheirNumbers()
+    Public Sub AnEmptyTextStartsOnTheFirstLineAndAColourKeepsItsNumber()
         Using Host As New Form
             Dim Editor As ASRichText = ShowEditor(Host)
-            ' Mono writes colour 0 into its colour table and reads a closing \par as a new line.
+            ' Mono reads the \par that closes an empty text as a line of its own.
             Editor.TextPlain = ""
             Box(Editor).SelectedText = "x"
             Assert.Equal("x", Editor.GetGedcomText.TrimEnd)
 
-            Dim Markup As String = "<clr=""00FF00"">green</clr> <clr=""0000FF"">blue</clr>"
-            Editor.TextPlain = Markup
-            Assert.Equal(Markup, Editor.GetGedcomText.TrimEnd)
+            ' Mono writes colour 0 out in its colour table, where Windows leaves it empty.
+            Editor.TextPlain = "plain <clr=""00FF00"">green"
+            Assert.Contains("{\colortbl \red0\green0\blue0;\red0\green255\blue0;}", Editor.TextRTF)
+            Assert.Equal("plain <clr=""00FF00"">green", Editor.GetGedcomText.TrimEnd)
         End Using
     End Sub
 

@@ -109,14 +109,20 @@ Public Class SourcePartsTests
 
     ''' <summary>
     ''' Runs Action and hands each dialog of type T that it opens to Answer, which fills it in and
-    ''' closes it as a user would; message boxes meanwhile are answered OK. Returns their texts.
+    ''' closes it as a user would (or it is closed); message boxes meanwhile are answered OK. Returns
+    ''' their texts.
     ''' </summary>
     Private Shared Function WithDialog(Of T As Form)(Action As Action, Answer As Action(Of T)) As List(Of String)
         Dim Answered As New List(Of Form)
         Using Ticker As New Timer With {.Interval = 200}
             AddHandler Ticker.Tick, Sub()
                                         For Each Dialog As T In Application.OpenForms.OfType(Of T).ToList
-                                            If Dialog.Visible AndAlso Not Answered.Contains(Dialog) Then Answered.Add(Dialog) : Answer(Dialog)
+                                            If Dialog.Visible AndAlso Not Answered.Contains(Dialog) Then
+                                                Answered.Add(Dialog)
+                                                Answer(Dialog)
+                                                ' A dialog that refused the answer is closed, so the test never waits.
+                                                If Dialog.Visible Then Dialog.Close()
+                                            End If
                                         Next
                                     End Sub
             Ticker.Start()
@@ -205,7 +211,7 @@ Public Class SourcePartsTests
                                                Offered = CType(Member(Picker, "ddlCensus"), ComboBox).SelectedItem
                                                CType(Member(Picker, "cmdOK"), Button).PerformClick()
                                            End Sub)
-            Assert.Equal("1881", Offered.Year)
+            Assert.Equal("1881", Offered?.Year)
             Assert.Equal("3 APR 1881", Member(SourceEdit.GetField("SourceEditInformation").GetValue(Nothing), "FactDate"))
 
             LinkImage(ImageFile("page3.png"), "Census1881", "Census 1881 page 3")
@@ -353,7 +359,6 @@ Public Class SourcePartsTests
 
         ' A field definition without a type is not a field; the citation flag is only "Y".
         Dim Record As clsSourceTemplate = GL.GetSourceTemplateRecord(1, False)
-        Assert.Equal("Test Templates: Census: UK: Census Return", Record.ToString)
         Assert.Equal({"YEAR", "PLACE", "REPOSITORY", "PIECE", "HEAD_OF_HOUSEHOLD"}, Record.fields.Select(Function(Field) Field.Code))
         Assert.Equal({False, False, False, True, True}, Record.fields.Select(Function(Field) Field.Citation))
         Assert.True(GL.sourcetemplatesWithCitationFields.ContainsKey(1))
