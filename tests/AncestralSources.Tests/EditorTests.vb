@@ -157,8 +157,9 @@ Public Class EditorTests
         Do While Now.ToString("HH:mm:ss") = LastSave.ToString("HH:mm:ss")
             Threading.Thread.Sleep(50)
         Loop
+        Dim Asked As List(Of String) = AnswerMessageBoxes(Sub() Click(Main, "tsbSaveFile"), Answer)
         LastSave = Now
-        Return AnswerMessageBoxes(Sub() Click(Main, "tsbSaveFile"), Answer)
+        Return Asked
     End Function
 
     Private Shared Function Saved() As String

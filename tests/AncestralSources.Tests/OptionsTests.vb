@@ -2,19 +2,29 @@ Imports System.Reflection
 
 Public Class OptionsTests
 
+    Private Shared Function MyForms() As Object
+        Return GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing)
+    End Function
+
     ''' <summary>
-    ''' A new frmMain default instance, made as at the program's start: with no entry type yet and
-    ''' no earlier instance (setting My.Forms.frmMain to Nothing clears one closed by an earlier
-    ''' test). Otherwise the name controls made in frmMain's constructor reach for the default
-    ''' instance while it is being made.
+    ''' Puts the main window back as before the program's start: no default instance (setting
+    ''' My.Forms.frmMain to Nothing, which disposes one left open) and no entry type or census yet.
+    ''' The next frmMain uses them while it is made and loaded: its name controls would reach for
+    ''' the default instance being made, and its Load would shade the columns of a census it has not.
+    ''' </summary>
+    Private Shared Sub ClearMainForm()
+        MyForms.GetType.GetProperty("frmMain").SetValue(MyForms, Nothing, Nothing)
+        CurrentEntryType = Nothing
+        CurrentCensus = Nothing
+        CensusIndividuals.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' A new frmMain default instance, made as at the program's start.
     ''' </summary>
     Private Shared Function MainForm() As frmMain
-        Dim MyProject As Type = GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject")
-        Dim Forms As Object = MyProject.GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing)
-        Dim DefaultInstance As PropertyInfo = Forms.GetType.GetProperty("frmMain", BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic)
-        DefaultInstance.SetValue(Forms, Nothing, Nothing)
-        CurrentEntryType = Nothing
-        Return DefaultInstance.GetValue(Forms, Nothing)
+        ClearMainForm()
+        Return MyForms.GetType.GetProperty("frmMain").GetValue(MyForms, Nothing)
     End Function
 
     Private Shared Function Find(Of T As Control)(Parent As Control, Name As String) As T
@@ -101,6 +111,7 @@ Public Class OptionsTests
         Assert.Equal("Baptism", Baptism.Text)
 
         AnswerMessageBoxes(Sub() F.Close(), DialogResult.No)
+        ClearMainForm()
         GL = Nothing
     End Sub
 
