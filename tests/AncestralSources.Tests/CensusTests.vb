@@ -62,8 +62,8 @@ Public Class CensusTests
 
     ''' <summary>
     ''' A fresh home whose default file is the family, opened by a new main window on the census
-    ''' entry as after a restart. The retain form and the birth pages are off,
-    ''' so a save shows only message boxes.
+    ''' entry as after a restart. The retain form and the birth pages are off, so a save shows only
+    ''' message boxes.
     ''' </summary>
     Private Shared Function OpenMainWindow() As frmMain
         CloseMainWindow()
