@@ -122,6 +122,16 @@ Public Class EditorTests
     End Function
 
     ''' <summary>
+    ''' Disposes the main window and clears its default instance and the entry type, as before the
+    ''' program's start: the next window's controls use them while it is being made.
+    ''' </summary>
+    Private Shared Sub CloseMainWindow()
+        Dim MyForms As Object = GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing)
+        MyForms.GetType.GetProperty("frmMain", Flags).SetValue(MyForms, Nothing, Nothing)
+        CurrentEntryType = Nothing
+    End Sub
+
+    ''' <summary>
     ''' Picks the person in the list and presses Select; where the program offers its menu of
     ''' boxes, the named item of it is clicked.
     ''' </summary>
@@ -163,7 +173,6 @@ Public Class EditorTests
     End Function
 
     Private Shared Function Saved() As String
-        File.Copy(Opt.GetStringValue("Default File", "00"), "/tmp/k/last.ged", True) 'DEBUG
         Return File.ReadAllText(Opt.GetStringValue("Default File", "00")).Replace(vbCr, "")
     End Function
 
@@ -196,7 +205,7 @@ Public Class EditorTests
             Assert.Matches("0 @I9@ INDI\n1 NAME Mary Ann /Smith/\n2 SOUR @S2@\n1 SEX F\n1 FAMC @F3@\n([123] .*\n)*1 BIRT\n2 DATE 2 SEP 1883\n2 PLAC Leeds, Yorkshire, England\n2 SOUR @S2@\n", Gedcom)
             Assert.Matches("0 @F3@ FAM\n([123] .*\n)*1 CHIL @I9@\n", Gedcom)
         Finally
-            Main.Dispose()
+            CloseMainWindow()
         End Try
     End Sub
 
@@ -221,7 +230,7 @@ Public Class EditorTests
             Assert.Matches("0 @F4@ FAM\n1 HUSB @I9@\n1 CHIL @I4@\n", Gedcom)
             Assert.Matches("0 @S2@ SOUR\n1 TITL Baptism .*Robert Jones\n1 _TYPE Baptism\n1 TEXT Baptism of Robert Jones on 10 May 1818.*\n(2 CONT .*\n)*2 CONT Father: David Jones,\n", Gedcom)
         Finally
-            Main.Dispose()
+            CloseMainWindow()
         End Try
     End Sub
 
@@ -256,7 +265,7 @@ Public Class EditorTests
             Assert.Matches("0 @I9@ INDI\n1 NAME Elizabeth /Taylor/\n2 SOUR @S2@\n1 SEX F\n1 FAMS @F4@\n", Gedcom)
             Assert.Matches("0 @F4@ FAM\n1 HUSB @I7@\n1 WIFE @I9@\n([123] .*\n)*1 MARR\n2 DATE 3 JUN 1880\n2 PLAC Wakefield, Yorkshire, England\n2 SOUR @S2@\n", Gedcom)
         Finally
-            Main.Dispose()
+            CloseMainWindow()
         End Try
     End Sub
 
@@ -283,7 +292,7 @@ Public Class EditorTests
             Save(Main)
             Assert.Matches("0 @I9@ INDI\n1 NAME Henry /Brown/\n2 SOUR @S2@\n1 SEX M\n([123] .*\n)*1 DEAT\n2 DATE 2 FEB 1895\n2 PLAC York, Yorkshire, England\n2 SOUR @S2@\n", Saved())
         Finally
-            Main.Dispose()
+            CloseMainWindow()
         End Try
     End Sub
 
@@ -313,7 +322,7 @@ Public Class EditorTests
             Assert.Matches("0 @F4@ FAM\n1 CHIL @I2@\n1 HUSB @I9@\n", Gedcom)
             Assert.Matches("1 _TYPE Cremation\n1 TEXT Cremation of George Brown", Gedcom)
         Finally
-            Main.Dispose()
+            CloseMainWindow()
         End Try
     End Sub
 
@@ -329,19 +338,22 @@ Public Class EditorTests
                 Assert.Equal(Refusal(1), Save(Main).Last)
                 Assert.Equal(Before, Saved())
             Finally
-                Main.Dispose()
+                CloseMainWindow()
             End Try
         Next
 
         ' A birth asks instead, and Cancel stops it.
         Dim Birth As frmMain = OpenMainWindow(OptBirth)
         Try
+            For Each Warning As String In {"WarnIfNoRefID", "WarnIfNoImages", "WarnIfNoRegistrationDate"}
+                Opt.SetBooleanValue(Warning, False, OptBirth)
+            Next
             Dim Before As String = Saved()
             EnterEvent(Birth, "1 Jan 1900", "York")
-            Assert.Contains("Are you sure you want to create a birth for a new individual without specifying a name?", Save(Birth, DialogResult.Cancel))
+            Assert.Equal({"Are you sure you want to create a birth for a new individual without specifying a name?"}, Save(Birth, DialogResult.Cancel).ToArray)
             Assert.Equal(Before, Saved())
         Finally
-            Birth.Dispose()
+            CloseMainWindow()
         End Try
     End Sub
 

@@ -12,6 +12,13 @@ Public Module TestHome
             Dim Setup As AppDomainSetup = GetType(AppDomain).GetProperty("SetupInformationNoCopy", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(AppDomain.CurrentDomain, Nothing)
             Setup.ApplicationBase = AppDomain.CurrentDomain.BaseDirectory & "/"
         End If
+        ' The main window of an earlier test goes, with the entry's globals, as before the program's
+        ' start: the next window uses them while it is being made and loaded.
+        Dim MyForms As Object = GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject").GetProperty("Forms", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing, Nothing)
+        MyForms.GetType.GetProperty("frmMain").SetValue(MyForms, Nothing, Nothing)
+        CurrentEntryType = Nothing
+        CurrentCensus = Nothing
+        CensusIndividuals.Clear()
         Dim Home As String = Environment.GetEnvironmentVariable("HOME")
         Assert.Contains("ancestralsources-tests-home", Home)
         ' Mono keeps the registry it has read in memory: the program's keys go through its API.
