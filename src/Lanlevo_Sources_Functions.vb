@@ -1366,8 +1366,8 @@ Public Module Lanlevo_Sources_Functions
         ' parents already entered stay. Without cascading, since a parent cleared in a marriage
         ' clears its child too, the person just set above.
         If ChooseParentsCollection.Count > 0 Then
-            ParentsCon.Clear()
-            SpouseCon.Clear()
+            ParentsCon.Clear(False)
+            SpouseCon.Clear(False)
         End If
         Dim FamilyChosen As strucListbox
         Dim ok As Boolean = False

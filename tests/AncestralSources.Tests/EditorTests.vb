@@ -9,6 +9,7 @@ Imports System.Reflection
 Public Class EditorTests
 
     Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+    Private Shared ReadOnly MyForms As Object = GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing)
 
     ' Two families over three generations: John and Mary Smith's son William married Robert and
     ' Ann Jones's daughter Sarah; their son is Thomas.
@@ -89,12 +90,17 @@ Public Class EditorTests
     End Function
 
     ''' <summary>
-    ''' The family or spouse chooser closed with its first item.
+    ''' The family or spouse chooser closed with its first item. A chooser shown again is cancelled,
+    ''' so one offered over and over cannot hold the test.
     ''' </summary>
-    Private Shared Sub FirstChoice(Dialog As frmMainChooseFamily)
-        CType(Member(Dialog, "lstFamilies"), ListBox).SelectedIndex = 0
-        Click(Dialog, "cmdOK")
-    End Sub
+    Private Shared Function FirstChoice() As Action(Of frmMainChooseFamily)
+        Dim Answered As Boolean = False
+        Return Sub(Dialog)
+                   If Not Answered Then CType(Member(Dialog, "lstFamilies"), ListBox).SelectedIndex = 0
+                   Click(Dialog, If(Answered, "cmdCancel", "cmdOK"))
+                   Answered = True
+               End Sub
+    End Function
 
     ''' <summary>
     ''' A fresh home whose default file is the family, opened by the real main window on the entry
@@ -114,8 +120,7 @@ Public Class EditorTests
         Opt.SetBooleanValue("DeathEvents", False, EntryType)
         Opt.SaveOptions()
         CommandLineArguments.Failed = False
-        Dim MyProject As Type = GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject")
-        Dim Main As frmMain = Member(MyProject.GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing), "frmMain")
+        Dim Main As frmMain = Member(MyForms, "frmMain")
         Main.Show()
         Application.DoEvents()
         Return Main
@@ -126,7 +131,6 @@ Public Class EditorTests
     ''' program's start: the next window's controls use them while it is being made.
     ''' </summary>
     Private Shared Sub CloseMainWindow()
-        Dim MyForms As Object = GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing)
         MyForms.GetType.GetProperty("frmMain", Flags).SetValue(MyForms, Nothing, Nothing)
         CurrentEntryType = Nothing
     End Sub
@@ -154,12 +158,12 @@ Public Class EditorTests
         SetText(Main, "ConPlaceAddress.TxtPlace", Place)
     End Sub
 
+    Private Shared LastSave As Date
+
     ''' <summary>
     ''' Fills the source text from the entry type's auto text with the Auto button and saves with
     ''' the toolbar button, answering message boxes with Answer. Returns their messages.
     ''' </summary>
-    Private Shared LastSave As Date
-
     Private Shared Function Save(Main As frmMain, Optional Answer As DialogResult = DialogResult.OK) As List(Of String)
         Click(Main, "CmdAutoText")
         ' The backup made before each save is named to the second and is never overwritten, so
@@ -239,7 +243,7 @@ Public Class EditorTests
         Dim Main As frmMain = OpenMainWindow(OptMarriage)
         Try
             ' William goes in as the groom, with his parents, and his wife is offered as the spouse.
-            Answering(Of frmMainChooseFamily)(AddressOf FirstChoice, Sub() AddPerson(Main, 3))
+            Answering(Of frmMainChooseFamily)(FirstChoice(), Sub() AddPerson(Main, 3))
             Assert.Equal({3L, 6L, 1L, 4L}, {PersonIn(Main, "ConIndividualNameID"), PersonIn(Main, "ConSpouseNameID"), PersonIn(Main, "ConFatherNameID"), PersonIn(Main, "ConSpouseFatherNameID")})
             SetText(Main, "ConIndividualMarriageStatus.cmbMarriageStatus", "Bachelor")
             SetText(Main, "ConIndividualMarriageStatus.txtReligion", "Church of England")
@@ -247,7 +251,7 @@ Public Class EditorTests
             SetText(Main, "ConSpouseMarriageStatus.txtReligion", "Methodist")
             EnterEvent(Main, "15 Aug 1879", "Leeds, Yorkshire, England")
             ' Their family already has a child, so the program asks which family to use.
-            Answering(Of frmMainChooseFamily)(AddressOf FirstChoice, Sub() Save(Main))
+            Answering(Of frmMainChooseFamily)(FirstChoice(), Sub() Save(Main))
             Dim Gedcom As String = Saved()
             Assert.Matches("0 @F3@ FAM\n([123] .*\n)*1 MARR\n2 DATE 15 AUG 1879\n2 PLAC Leeds, Yorkshire, England\n2 SOUR @S1@\n", Gedcom)
             Assert.Matches("0 @I3@ INDI\n([123] .*\n)*1 RELI Church of England\n2 DATE 15 AUG 1879\n2 SOUR @S1@\n", Gedcom)
