@@ -890,7 +890,9 @@ Public Class frmAutoTextTemplate
             SelLen = rtfTemplate.SelectionLength
             VScroll = rtfTemplate.VScrollPos
             HScroll = rtfTemplate.HScrollPos
-            rtfTemplate.Rtf = rtfCopy.Rtf
+            ' Mono's rich text box adds a line and drops an unescaped brace each time its RTF is
+            ' copied, which would change the template: there the text keeps its plain colours.
+            If Type.GetType("Mono.Runtime") Is Nothing Then rtfTemplate.Rtf = rtfCopy.Rtf
 
             rtfTemplate.Select(CaretPos, SelLen)
             rtfTemplate.VScrollPos = VScroll
