@@ -1,0 +1,169 @@
+Imports System.Reflection
+
+''' <summary>
+''' Tools dialogs reached from the main window's menus (issue 12): Flag Batch Add, Address merge and
+''' Census Source Convert, each run from its menu on a family file of the test's own.
+''' </summary>
+Public Class ToolsDialogTests
+
+    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+
+    Private Const Family As String =
+        "0 HEAD|1 SOUR TESTS|1 GEDC|2 VERS 5.5.1|2 FORM LINEAGE-LINKED|1 CHAR UTF-8|" &
+        "0 @I1@ INDI|1 NAME William /Hartley/|1 SEX M|1 CENS|2 DATE 3 APR 1881|2 PLAC Halifax, Yorkshire, England|2 ADDR High St|2 SOUR @S1@|1 FAMS @F1@|" &
+        "0 @I2@ INDI|1 NAME Mary /Sutcliffe/|1 SEX F|1 CENS|2 DATE 3 APR 1881|2 PLAC Halifax, Yorkshire, England|2 ADDR High Street|2 SOUR @S1@|1 FAMS @F1@|" &
+        "0 @I3@ INDI|1 NAME Ann /Greenwood/|1 SEX F|1 _FLGS|2 __CENSUS1881 In 1881 census|" &
+        "0 @F1@ FAM|1 HUSB @I1@|1 WIFE @I2@|" &
+        "0 @S1@ SOUR|1 TITL 1881 Census Halifax|"
+
+    Private Shared Function Member(Owner As Object, Names As String) As Object
+        For Each Name As String In Names.Split("."c)
+            Dim OwnerType As Type = Owner.GetType
+            Do
+                Dim Prop As PropertyInfo = OwnerType.GetProperty(Name, Flags)
+                If Prop IsNot Nothing Then Owner = Prop.GetValue(Owner, Nothing) : Exit Do
+                Dim Field As FieldInfo = OwnerType.GetField(Name, Flags)
+                If Field IsNot Nothing Then Owner = Field.GetValue(Owner) : Exit Do
+                OwnerType = OwnerType.BaseType
+            Loop
+        Next
+        Return Owner
+    End Function
+
+    Private Shared Function MyForms() As Object
+        Return GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing)
+    End Function
+
+    Private Shared Sub CloseMainWindow()
+        MyForms.GetType.GetProperty("frmMain", Flags).SetValue(MyForms, Nothing, Nothing)
+        CurrentEntryType = Nothing
+        CurrentCensus = Nothing
+        CensusIndividuals.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' A fresh home whose default file is the family, opened by a new main window on the census entry.
+    ''' </summary>
+    Private Shared Function OpenMainWindow(ByRef FileName As String) As frmMain
+        CloseMainWindow()
+        LoadStartUpObjects()
+        FileName = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "tools", "family.ged")
+        Directory.CreateDirectory(Path.GetDirectoryName(FileName))
+        File.WriteAllText(FileName, Family.Replace("|", vbCrLf) & "0 TRLR" & vbCrLf)
+        Opt.SetStringValue("Default File", FileName)
+        Opt.SetBooleanValue("Show Startup", False)
+        Opt.SetStringValue("CurrentEntryType", OptCensus)
+        Opt.SetBooleanValue("DisplayRetainForm", False, OptCensus)
+        Opt.SetBooleanValue("BirthEvents", False, OptCensus)
+        Opt.SaveOptions()
+        CommandLineArguments.Failed = False
+        Dim Main As frmMain = Member(MyForms, "frmMain")
+        Main.Show()
+        Application.DoEvents()
+        Return Main
+    End Function
+
+    ''' <summary>
+    ''' Runs the main window's menu handler and, once a dialog of type T shows, Work on it. The
+    ''' dialog is closed in any case (its questions answered OK), so a failing Work cannot block.
+    ''' </summary>
+    Private Shared Function RunMenu(Of T As Form)(Main As frmMain, Handler As String, Work As Action(Of T)) As List(Of String)
+        Dim Done As Boolean = False
+        Dim Failure As Exception = Nothing
+        Dim Shown As List(Of String)
+        Using Ticker As New Timer With {.Interval = 100}
+            AddHandler Ticker.Tick, Sub()
+                                        For Each Dialog As T In Application.OpenForms.OfType(Of T).Where(Function(D) D.Visible And Not Done).ToList
+                                            Done = True
+                                            Try
+                                                Work(Dialog)
+                                            Catch ex As Exception
+                                                Failure = ex
+                                            End Try
+                                            If Dialog.Visible Then Dialog.Close()
+                                        Next
+                                    End Sub
+            Ticker.Start()
+            Shown = AnswerMessageBoxes(Sub() GetType(frmMain).GetMethod(Handler, Flags).Invoke(Main, {Nothing, EventArgs.Empty}))
+        End Using
+        Assert.True(Done)
+        If Failure IsNot Nothing Then Throw New Exception(GetType(T).Name & ": " & Failure.ToString, Failure)
+        Return Shown
+    End Function
+
+    Private Shared Sub Finish(Main As frmMain)
+        AnswerMessageBoxes(Sub() Main.Close(), DialogResult.No)
+        CloseMainWindow()
+        GL = Nothing
+    End Sub
+
+    <Fact>
+    Public Sub FlagBatchAddWritesTheFlagToEveryPersonOfTheSource()
+        Dim FileName As String = Nothing
+        Dim Main As frmMain = OpenMainWindow(FileName)
+        Dim Shown = RunMenu(Of frmFlagBatch)(Main, "menFlagBatchAdd_Click",
+            Sub(Dialog)
+                Dim Sources As ComboBox = Member(Dialog, "PanSourcePicker.ddlSources")
+                Sources.SelectedItem = Sources.Items.Cast(Of strucListbox).First(Function(I) I.Data.Contains("1881 Census Halifax"))
+                Dim FlagList As ComboBox = Member(Dialog, "cmbFlag")
+                ' The flag another person of the file has.
+                FlagList.SelectedItem = FlagList.Items.Cast(Of clsGEDCOMTree.strucFlags).Single(Function(F) F.FlagTag = "__CENSUS1881")
+                Assert.Equal("2", CType(Member(Dialog, "lblWithoutFlag"), Label).Text)
+                CType(Member(Dialog, "cmdAddFlags"), Button).PerformClick()
+                Assert.Equal("2", CType(Member(Dialog, "lblWithFlag"), Label).Text)
+                CType(Member(Dialog, "cmdSave"), Button).PerformClick()
+            End Sub)
+        Assert.Contains("The flag changes have been saved to your file", Shown)
+        Dim Lines As String() = File.ReadAllLines(FileName)
+        Assert.Equal(3, Lines.Count(Function(L) L = "1 _FLGS"))
+        Assert.Equal(3, Lines.Count(Function(L) L = "2 __CENSUS1881 In 1881 census"))
+        Finish(Main)
+    End Sub
+
+    <Fact>
+    Public Sub AddressMergeWritesTheMergedAddressUnderThePlace()
+        Dim FileName As String = Nothing
+        Dim Main As frmMain = OpenMainWindow(FileName)
+        Dim Shown = RunMenu(Of frmAddressMerge)(Main, "menAddressMerge_Click",
+            Sub(Dialog)
+                Dim Places As ListBox = Member(Dialog, "lstPlace")
+                Places.SelectedItem = Places.Items.Cast(Of clsGEDCOMTree.GEDCOMPlaces).Single(Function(P) P.place = "Halifax, Yorkshire, England")
+                Dim Addresses As ListBox = Member(Dialog, "lstAddress")
+                Assert.Equal({"High St", "High Street"}, Addresses.Items.Cast(Of String).ToArray)
+                For Each Address As String In {"High St", "High Street"}
+                    Addresses.SelectedItem = Address
+                    CType(Member(Dialog, "cmdAdd"), Button).PerformClick()
+                Next
+                CType(Member(Dialog, "txtMergeAddress"), TextBox).Text = "High Street"
+                CType(Member(Dialog, "cmdMerge"), Button).PerformClick()
+                Assert.Equal({"High Street"}, Addresses.Items.Cast(Of String).ToArray)
+                CType(Member(Dialog, "cmdOK"), Button).PerformClick()
+            End Sub)
+        Assert.Contains("Are you sure you want to rename these 2 addresses to 'High Street'?", Shown)
+        Dim Lines As String() = File.ReadAllLines(FileName)
+        Assert.Equal(2, Lines.Count(Function(L) L = "2 ADDR High Street"))
+        Assert.DoesNotContain("2 ADDR High St", Lines)
+        Finish(Main)
+    End Sub
+
+    <Fact>
+    Public Sub SourceConvertSplitsLineFeedOnlyCensusTextIntoGridRows()
+        Dim FileName As String = Nothing
+        Dim Main As frmMain = OpenMainWindow(FileName)
+        Dim Rows As List(Of String) = Nothing
+        RunMenu(Of frmSourceConvert)(Main, "menSourceConvert_Click",
+            Sub(Dialog)
+                ' The menu shows the default instance, which the note editor and grid undo reach.
+                Assert.Same(Dialog, Member(MyForms, "frmSourceConvert"))
+                Dim Text As String = String.Join(vbLf, {"William Hartley  Head  Mar  61  Wool Comber  Halifax",
+                                                        "Mary Hartley  Wife  Mar  58  Weaver  Heptonstall",
+                                                        "John Hartley  Son  Unm  35  Weaver  Halifax"})
+                GetType(frmSourceConvert).GetMethod("ConvertCensusSourceToTable", Flags).Invoke(Dialog, {Text, True})
+                Dim Grid As DataGridView = Member(Dialog, "GrdCensus")
+                Rows = Grid.Rows.Cast(Of DataGridViewRow).Where(Function(R) Not R.IsNewRow).Select(Function(R) CStr(R.Cells(0).Value)).ToList
+            End Sub)
+        Assert.Equal({"William Hartley", "Mary Hartley", "John Hartley"}, Rows.ToArray)
+        Finish(Main)
+    End Sub
+
+End Class

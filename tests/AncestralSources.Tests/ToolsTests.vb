@@ -1,0 +1,154 @@
+Imports System.Reflection
+
+''' <summary>
+''' The tools dialogs of issue 12, each opened from its menu on the real main window and driven
+''' through its own controls: the autotext template editor, Edit Lists, and the options backup
+''' (through the routine its menu calls once a file name is chosen).
+''' </summary>
+Public Class ToolsTests
+
+    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+
+    Private Shared Function Member(Owner As Object, Name As String) As Object
+        Dim OwnerType As Type = Owner.GetType
+        Do
+            Dim Prop As PropertyInfo = OwnerType.GetProperty(Name, Flags)
+            If Prop IsNot Nothing Then Return Prop.GetValue(Owner, Nothing)
+            Dim Field As FieldInfo = OwnerType.GetField(Name, Flags)
+            If Field IsNot Nothing Then Return Field.GetValue(Owner)
+            OwnerType = OwnerType.BaseType
+        Loop
+    End Function
+
+    Private Shared Sub Click(Owner As Form, Name As String)
+        Dim Target As Object = Member(Owner, Name)
+        Target.GetType.GetMethod("PerformClick", Type.EmptyTypes).Invoke(Target, Nothing)
+    End Sub
+
+    Private Shared Function MyForms() As Object
+        Return GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing)
+    End Function
+
+    ''' <summary>
+    ''' A fresh start with no file open and the census as the entry type, and the main window shown.
+    ''' </summary>
+    Private Shared Function OpenMainWindow() As frmMain
+        LoadStartUpObjects()
+        GL = Nothing
+        Opt.SetBooleanValue("Show Startup", False)
+        Opt.SetStringValue("CurrentEntryType", OptCensus)
+        Opt.SaveOptions()
+        Dim F As frmMain = MyForms.GetType.GetProperty("frmMain").GetValue(MyForms, Nothing)
+        Assert.Empty(AnswerMessageBoxes(Sub() F.Show()))
+        Application.DoEvents()
+        Return F
+    End Function
+
+    Private Shared Sub CloseMainWindow(F As frmMain)
+        AnswerMessageBoxes(Sub() F.Close(), DialogResult.No)
+        MyForms.GetType.GetProperty("frmMain").SetValue(MyForms, Nothing, Nothing)
+        CurrentEntryType = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Runs the main window's menu handler and, once its dialog of type T shows, Change on it. The
+    ''' dialog is closed in any case (its own questions answered OK), so a failing Change cannot block.
+    ''' Returns the texts of the message boxes shown meanwhile.
+    ''' </summary>
+    Private Shared Function RunDialog(Of T As Form)(F As frmMain, Handler As String, Change As Action(Of T)) As List(Of String)
+        Dim Done As Boolean = False
+        Dim Failure As Exception = Nothing
+        Dim Shown As List(Of String)
+        Using Ticker As New Timer With {.Interval = 100}
+            AddHandler Ticker.Tick, Sub()
+                                        For Each Dialog As T In Application.OpenForms.OfType(Of T).Where(Function(D) D.Visible And Not Done).ToList
+                                            Done = True
+                                            Try
+                                                Change(Dialog)
+                                            Catch ex As Exception
+                                                Failure = ex
+                                            End Try
+                                            If Dialog.Visible Then Dialog.Close()
+                                        Next
+                                    End Sub
+            Ticker.Start()
+            Shown = AnswerMessageBoxes(Sub() GetType(frmMain).GetMethod(Handler, Flags).Invoke(F, {Nothing, EventArgs.Empty}))
+        End Using
+        Assert.True(Done)
+        If Failure IsNot Nothing Then Throw New Exception(GetType(T).Name & ": " & Failure.Message, Failure)
+        Return Shown
+    End Function
+
+    <Fact>
+    Public Sub AutoTextTemplateSavedIsInTheFileAndOfferedToTheNextCensusEntry()
+        Dim F As frmMain = OpenMainWindow()
+        Dim Template As String = "{YEAR} census at {ADDRESS}" & vbCrLf & "Second line"
+        Dim Shown As List(Of String) = RunDialog(Of frmAutoTextTemplate)(F, "menAutoTextTemplateEditor_Click",
+            Sub(Dialog)
+                Assert.Equal("Census", CType(CType(Member(Dialog, "ddlSourceType"), ComboBox).SelectedItem, strucListbox).Data)
+                CType(Member(Dialog, "txtTitle"), Control).Text = "Tests template"
+                CType(Member(Dialog, "rtfTemplate"), Control).Text = Template
+                Click(Dialog, "cmdSave")
+                Click(Dialog, "cmdClose")
+            End Sub)
+        Assert.Empty(Shown)
+        CloseMainWindow(F)
+        Dim Saved As String = File.ReadAllText(Path.Combine(Opt.GetStringValue("Settings Folder", "00"), "AutoText.xml"))
+        Assert.Contains("Tests template", Saved)
+        ' The next census entry's autotext, read again from the file.
+        AutoTextFunctions = New clsAutoText(True)
+        Dim Found = AutoTextFunctions.AutoTextTemplates.Single(Function(A) A.Title = "Tests template")
+        Assert.Equal("01", Found.SourceType)
+        Assert.Equal(Template.Replace(vbCrLf, vbLf), Found.Template.Replace(vbCrLf, vbLf))
+    End Sub
+
+    <Fact>
+    Public Sub EditListsSavesAnAddedItemAndRefusesADuplicate()
+        Dim F As frmMain = OpenMainWindow()
+        Dim Duplicate As List(Of String) = Nothing
+        Dim Shown As List(Of String) = RunDialog(Of frmLists)(F, "EditListsMenuItem_Click",
+            Sub(Dialog)
+                Dim Lists As ComboBox = Member(Dialog, "cmbList")
+                Lists.SelectedItem = Lists.Items.Cast(Of clsOptions.ASListRecord).First(Function(L) L.Title = "Occupation")
+                Dim Item As TextBox = Member(Dialog, "txtItem")
+                Click(Dialog, "cmdAddFlatButton")
+                Item.Text = "Handloom Weaver"
+                Click(Dialog, "cmdSave")
+                ' The same item a second time.
+                Click(Dialog, "cmdAddFlatButton")
+                Item.Text = "Handloom Weaver"
+                Click(Dialog, "cmdSave")
+            End Sub)
+        CloseMainWindow(F)
+        Assert.Contains("You can't have two identical items in the list.", Shown)
+        Dim Occupations As List(Of String) = Opt.ASList.First(Function(L) L.Title = "Occupation").Item
+        Assert.Equal(1, Occupations.Where(Function(I) I = "Handloom Weaver").Count)
+        ' Offered by the editors' occupation lists.
+        Dim Offered As New ComboBox
+        Opt.ASListAddToControl("Occupation", Offered)
+        Assert.Contains("Handloom Weaver", Offered.Items.Cast(Of Object).Select(Function(I) I.ToString))
+    End Sub
+
+    <Fact>
+    Public Sub OptionsBackupBeforeAnyFileIsOpenedIsRestored()
+        LoadStartUpObjects()
+        GL = Nothing ' no file opened yet
+        Dim FileName As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "family.ged")
+        ' A local option (kept per computer, in LocalOptions).
+        Opt.SetStringValue("Default File", FileName, "00", True, False)
+        Opt.SaveOptions()
+        Dim Backup As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "backup.zip")
+        ' The routine BackupASOptions calls once the file name is chosen.
+        Assert.Empty(AnswerMessageBoxes(Sub() GetType(clsOptions).GetMethod("SaveSettingsToZIP", Flags).Invoke(Opt, {Backup})))
+        Dim Unzipped As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "unzipped")
+        Type.GetType("System.IO.Compression.ZipFile, System.IO.Compression.FileSystem, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089", True).GetMethod("ExtractToDirectory", {GetType(String), GetType(String)}).Invoke(Nothing, {Backup, Unzipped})
+        Dim Xml As String = Path.Combine(Unzipped, "RegSettings.xml")
+        Assert.Equal(Environment.MachineName, XDocument.Load(Xml).Root.Element("LocalOptions").Attribute("Computer").Value)
+        ' The restore (as frmRecover's OK reads it) accepts it without a message and puts the local
+        ' option back.
+        Opt.SetStringValue("Default File", "", "00", True, False)
+        Assert.Empty(AnswerMessageBoxes(Sub() Opt.SaveOrLoadOptionsXML(False, Xml)))
+        Assert.Equal(FileName, Opt.GetStringValue("Default File", "00"))
+    End Sub
+
+End Class
