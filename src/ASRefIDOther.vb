@@ -213,6 +213,6 @@ Public Class ASRefIDOther
     ''' SelectedIndexChanged, so there the rules are run from here.
     ''' </summary>
     Private Sub cmbType_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbType.SelectedIndexChanged
-        If System.Type.GetType("Mono.Runtime") IsNot Nothing Then RaiseEvent KeyPressed()
+        If RunningOnMono Then RaiseEvent KeyPressed()
     End Sub
 End Class

@@ -303,7 +303,7 @@ Partial Public Class ASRichText
         ' Mono's RichTextBox writes each character changed on its own as a separate run and reads
         ' one-character runs back without their formatting, so there the whole selection is
         ' changed at once below.
-        If rtfSource.SelectedText.Length > 0 And Type.GetType("Mono.Runtime") Is Nothing Then
+        If rtfSource.SelectedText.Length > 0 And Not RunningOnMono Then
             Dim StartRTF As String = rtfSource.SelectedText
             Dim RTFHolder As String = rtfSource.Rtf
             ' Formatting is applied to a hidden copy of the whole document, so the visible box is

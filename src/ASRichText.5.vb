@@ -74,7 +74,7 @@ Partial Public Class ASRichText
                 ' The control is reloaded from the exact string just stored. Mono's RichTextBox
                 ' writes a \par after the last paragraph and reads it back as one more line, so
                 ' there the reload would add a line (and move the caret to the end) on every key.
-                If Type.GetType("Mono.Runtime") Is Nothing Then .Rtf = temp
+                If Not RunningOnMono Then .Rtf = temp
             End With
 
             Dim UndoDescriptionChanged As Boolean = False

@@ -9,7 +9,7 @@ Public Class ASTextBoxButtonCell
 
         ' Mono's text box cell swaps its own text box in as the grid's editor; its base for all
         ' cells only checks that an editor exists, so there the text box step is skipped.
-        If Type.GetType("Mono.Runtime") Is Nothing Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+        If Not RunningOnMono Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
         Dim DGV As DataGridView = DataGridView
         ' The cast holds only because EditType names this control; any other editor type would
         ' throw here.

@@ -2001,6 +2001,12 @@ Public Module Lanlevo_Sources_Functions
 #Region "Scaling"
 
     ''' <summary>
+    ''' True under Mono, whose Windows Forms differs from Windows' in the places that read this.
+    ''' Looked up once, since a combo box reads it on every paint message.
+    ''' </summary>
+    Public ReadOnly RunningOnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+
+    ''' <summary>
     ''' Joins the method MethodName of Handler to the DPI event EventName of each target. Mono's
     ''' Windows Forms has neither the DPI events nor DeviceDpi, and a Handles clause on a missing
     ''' event stops the form from loading, so these are reached by name where the framework has them.

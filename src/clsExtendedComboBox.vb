@@ -298,7 +298,7 @@ Public Class clsExtendedComboBox
         End If
 
         ' Mono hands no Windows device context to a paint message, so there the base control paints.
-        If m.Msg = WM_PAINT AndAlso Me.DropDownStyle <> ComboBoxStyle.Simple AndAlso Type.GetType("Mono.Runtime") Is Nothing Then
+        If m.Msg = WM_PAINT AndAlso Me.DropDownStyle <> ComboBoxStyle.Simple AndAlso Not RunningOnMono Then
 
             Dim rect = Me.ClientRectangle
             Dim btnWidth = ButtonWidth

@@ -82,7 +82,7 @@ Public Class clsGedcomtoRTFHandler
         If headerRTF = "" Then
             ' End the rich-text and paragraph formatting, to be sure. Mono reads that last \par as
             ' one more (empty) line, so there the document is closed without it.
-            headerRTF = newRTF.TrimEnd & If(Type.GetType("Mono.Runtime") Is Nothing, "\par }", "}")
+            headerRTF = newRTF.TrimEnd & If(RunningOnMono, "}", "\par }")
         Else
             ' The final "}" closes the document group opened in the header.
             headerRTF = newRTF & headerRTF & "}"

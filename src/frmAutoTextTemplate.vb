@@ -892,7 +892,7 @@ Public Class frmAutoTextTemplate
             HScroll = rtfTemplate.HScrollPos
             ' Mono's rich text box adds a line and drops an unescaped brace each time its RTF is
             ' copied, which would change the template: there the text keeps its plain colours.
-            If Type.GetType("Mono.Runtime") Is Nothing Then rtfTemplate.Rtf = rtfCopy.Rtf
+            If Not RunningOnMono Then rtfTemplate.Rtf = rtfCopy.Rtf
 
             rtfTemplate.Select(CaretPos, SelLen)
             rtfTemplate.VScrollPos = VScroll
