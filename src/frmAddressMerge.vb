@@ -224,6 +224,7 @@ Public Class frmAddressMerge
                 ASLog.SetMainLogInfo("19", CurrentGEDCOMFilePath)
                 ' The log is saved only after the file has been written.
                 ASLog.SaveToXML()
+                ASLog.Clear()
             End If
         End If
 

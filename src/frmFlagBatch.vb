@@ -119,6 +119,7 @@ Public Class frmFlagBatch
                 ResetNewRecordsToAdd()
                 ASLog.SetMainLogInfo(CurrentEntryType, CurrentGEDCOMFilePath)
                 ASLog.SaveToXML()
+                ASLog.Clear()
                 ASMessageBox("The flag changes have been saved to your file", "Ancestral Sources", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, Nothing)
                 ' Cleared before Close so the Closing handler does not ask about unsaved changes
                 ' that were just written.

@@ -114,6 +114,8 @@ Public Class ToolsDialogTests
                 CType(Member(Dialog, "cmdSave"), Button).PerformClick()
             End Sub)
         Assert.Contains("The flag changes have been saved to your file", Shown)
+        ' The saved flag lines are not left in the log for the next entry.
+        Assert.Empty(CType(Member(ASLog, "TopLevelEntries"), IList))
         Dim Lines As String() = File.ReadAllLines(FileName)
         Assert.Equal(3, Lines.Count(Function(L) L = "1 _FLGS"))
         Assert.Equal(3, Lines.Count(Function(L) L = "2 __CENSUS1881 In 1881 census"))
