@@ -54,6 +54,13 @@ Public Class frmAssociatedIndividuals
         Call SetColours()
 
         Call SetFormFont(Me, ASFont, False)
+        ' Mono scales the width of the auto-sized option buttons with the font as well, so each
+        ' grows over the next; Windows keeps an auto-sized control at its preferred size.
+        If RunningOnMono Then
+            For Each Rad As RadioButton In Panel1.Controls
+                Rad.Size = Rad.PreferredSize
+            Next
+        End If
 
         'Set the icons for the form
         Call SetIcon(Me)
@@ -858,6 +865,12 @@ Public Class frmAssociatedIndividuals
 
     Private Sub txtNoteJustName_TextChanged(sender As Object, e As EventArgs) Handles txtNoteJustName.TextChanged
         Call OriginalValueCheck()
+    End Sub
+
+    Private Sub txtFields_MouseDown(sender As Object, e As MouseEventArgs) Handles txtDescriptionJustName.MouseDown, txtDescription2.MouseDown, txtDescription.MouseDown, txtNoteJustName.MouseDown, txtNote.MouseDown
+        ' Mono takes a click on a box at the same spot as a click just before on another box for a
+        ' double click, which does not give the box the focus as a click does.
+        CType(sender, Control).Focus()
     End Sub
 
     Private Sub frmAssociatedIndividuals_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
