@@ -339,6 +339,14 @@ Public Class ASTreeView
 
 #Region "MenuClicks"
     Private Sub ASTreeView_Load(sender As Object, e As System.EventArgs) Handles Me.Load
+        ' Mono's OwnerDrawAll, even with DrawDefault, draws only the text on a white fill: no check
+        ' boxes, lines, node BackColor or selection, and the selected text in white. Its Normal
+        ' mode draws what Windows' DrawDefault does. Without root lines Mono puts the root's check
+        ' box an indent left of the view, out of reach.
+        If RunningOnMono Then
+            TreChart.DrawMode = TreeViewDrawMode.Normal
+            TreChart.ShowRootLines = True
+        End If
         SetColours()
         Dim Tmp As New TreeNode()
         ' A blank, untagged node. DisplayIndividualTree replaces it through ClearTree once an
