@@ -72,6 +72,13 @@ Public Class frmMessageBoxGeneric
 		SetColours()
 		SetFormFont(Me, ASFont, False)
 		SetIcon(Me)
+		' Mono sizes an AutoSize label to its text on one line and then cuts that to MaximumSize, so
+		' text that Windows wraps within MaximumSize shows only its first line. The label is sized
+		' here for its text wrapped at the maximum width instead.
+		If RunningOnMono Then
+			LabCaption.AutoSize = False
+			LabCaption.Size = LabCaption.GetPreferredSize(New Size(LabCaption.MaximumSize.Width, 0))
+		End If
 	End Sub
 
 	Private Sub SetColours()
