@@ -848,7 +848,7 @@ Public Module Lanlevo_Sources_Functions
     ''' (Process.Start with the address); Mono on Linux does not, so there it goes to xdg-open.
     ''' </summary>
     Public Sub OpenAddress(ByVal Address As String)
-        If Environment.OSVersion.Platform = PlatformID.Unix Then
+        If RunningOnMono Then
             Process.Start("xdg-open", """" & Address & """")
         Else
             Process.Start(Address)
