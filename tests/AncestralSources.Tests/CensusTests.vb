@@ -8,8 +8,6 @@ Imports System.Reflection
 ''' </summary>
 Public Class CensusTests
 
-    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
-
     ' Grid columns of the UK 1881 census.
     Private Const ColName As Integer = 0, ColRelation As Integer = 1, ColCondition As Integer = 2, ColAge As Integer = 3, ColOccupation As Integer = 5
 
@@ -22,36 +20,9 @@ Public Class CensusTests
         "0 @F1@ FAM|1 HUSB @I1@|1 WIFE @I2@|1 MARR|2 DATE 10 OCT 1843|1 CHIL @I3@|" &
         "0 @F2@ FAM|1 HUSB @I3@|1 WIFE @I4@|1 MARR|2 DATE 4 APR 1870|"
 
-    ''' <summary>
-    ''' A control or value of the program's reached by its (Friend) names, such as
-    ''' "ConPlaceAddress.TxtPlace".
-    ''' </summary>
-    Private Shared Function Member(Owner As Object, Names As String) As Object
-        For Each Name As String In Names.Split("."c)
-            Dim OwnerType As Type = Owner.GetType
-            Do
-                Dim Prop As PropertyInfo = OwnerType.GetProperty(Name, Flags)
-                If Prop IsNot Nothing Then Owner = Prop.GetValue(Owner, Nothing) : Exit Do
-                Dim Field As FieldInfo = OwnerType.GetField(Name, Flags)
-                If Field IsNot Nothing Then Owner = Field.GetValue(Owner) : Exit Do
-                OwnerType = OwnerType.BaseType
-            Loop
-        Next
-        Return Owner
-    End Function
-
-    Private Shared Sub SetText(Owner As Object, Names As String, Text As String)
-        CType(Member(Owner, Names), Control).Text = Text
-    End Sub
-
     Private Shared Function GetText(Owner As Object, Names As String) As String
         Return CType(Member(Owner, Names), Control).Text
     End Function
-
-    Private Shared Sub Click(Owner As Object, Names As String)
-        Dim Item As Object = Member(Owner, Names)
-        If TypeOf Item Is ToolStripItem Then CType(Item, ToolStripItem).PerformClick() Else CType(Item, Button).PerformClick()
-    End Sub
 
     ''' <summary>
     ''' Raises a control's event as the user's keys or focus would, through its protected On method.
@@ -61,43 +32,11 @@ Public Class CensusTests
     End Sub
 
     ''' <summary>
-    ''' A fresh home whose default file is the family, opened by a new main window on the census
-    ''' entry as after a restart. The retain form and the birth pages are off, so a save shows only
-    ''' message boxes.
+    ''' The family opened by a new main window on the census entry.
     ''' </summary>
     Private Shared Function OpenMainWindow() As frmMain
-        CloseMainWindow()
-        LoadStartUpObjects()
-        Dim FileName As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "census", "family.ged")
-        Directory.CreateDirectory(Path.GetDirectoryName(FileName))
-        File.WriteAllText(FileName, Family.Replace("|", vbCrLf) & "0 TRLR" & vbCrLf)
-        Opt.SetStringValue("Default File", FileName)
-        Opt.SetBooleanValue("Show Startup", False)
-        Opt.SetStringValue("CurrentEntryType", OptCensus)
-        Opt.SetBooleanValue("DisplayRetainForm", False, OptCensus)
-        Opt.SetBooleanValue("BirthEvents", False, OptCensus)
-        Opt.SaveOptions()
-        CommandLineArguments.Failed = False
-        Dim Main As frmMain = Member(MyForms, "frmMain")
-        Main.Show()
-        Application.DoEvents()
-        Return Main
+        Return TestHome.OpenMainWindow(Family)
     End Function
-
-    Private Shared Function MyForms() As Object
-        Return GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing)
-    End Function
-
-    ''' <summary>
-    ''' Disposes the main window and clears its default instance and the entry's globals, as before
-    ''' the program's start: the next window uses them while it is being made and loaded.
-    ''' </summary>
-    Private Shared Sub CloseMainWindow()
-        MyForms.GetType.GetProperty("frmMain", Flags).SetValue(MyForms, Nothing, Nothing)
-        CurrentEntryType = Nothing
-        CurrentCensus = Nothing
-        CensusIndividuals.Clear()
-    End Sub
 
     Private Shared Function Grid(Main As frmMain) As DataGridView
         Return Member(Main, "GrdCensus")
@@ -136,10 +75,6 @@ Public Class CensusTests
     ''' </summary>
     Private Shared Function Save(Main As frmMain) As List(Of String)
         Return AnswerMessageBoxes(Sub() Click(Main, "tsbSaveFile"))
-    End Function
-
-    Private Shared Function Saved() As String
-        Return File.ReadAllText(Opt.GetStringValue("Default File", "00")).Replace(vbCr, "")
     End Function
 
     Private Shared Function FolderFiles(FolderOption As String) As String()
