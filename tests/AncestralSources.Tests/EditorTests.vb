@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' The birth, baptism, marriage, death and burial editors: the real main window opens a family file
 ''' of the test's own on the entry type, people are added with the list and the Select button (and
@@ -7,9 +5,6 @@ Imports System.Reflection
 ''' with the toolbar's save button, which validates and saves through BMDFunctions.
 ''' </summary>
 Public Class EditorTests
-
-    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
-    Private Shared ReadOnly MyForms As Object = GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing)
 
     ' Two families over three generations: John and Mary Smith's son William married Robert and
     ' Ann Jones's daughter Sarah; their son is Thomas.
@@ -26,41 +21,6 @@ Public Class EditorTests
         "0 @F1@ FAM|1 HUSB @I1@|1 WIFE @I2@|1 CHIL @I3@|1 MARR|2 DATE 1845|" &
         "0 @F2@ FAM|1 HUSB @I4@|1 WIFE @I5@|1 CHIL @I6@|1 CHIL @I7@|" &
         "0 @F3@ FAM|1 HUSB @I3@|1 WIFE @I6@|1 CHIL @I8@|"
-
-    ''' <summary>
-    ''' A control or value of the program's reached by its (Friend) names, such as
-    ''' "ConIndividualNameID.TxtName".
-    ''' </summary>
-    Private Shared Function Member(Owner As Object, Names As String) As Object
-        For Each Name As String In Names.Split("."c)
-            Dim OwnerType As Type = Owner.GetType
-            Do
-                Dim Prop As PropertyInfo = OwnerType.GetProperty(Name, Flags)
-                If Prop IsNot Nothing AndAlso Prop.GetIndexParameters.All(Function(Index) Index.IsOptional) Then
-                    Owner = Prop.GetValue(Owner, Prop.GetIndexParameters.Select(Function(Index) Index.DefaultValue).ToArray) : Exit Do
-                End If
-                Dim Field As FieldInfo = OwnerType.GetField(Name, Flags)
-                If Field IsNot Nothing Then Owner = Field.GetValue(Owner) : Exit Do
-                OwnerType = OwnerType.BaseType
-            Loop
-        Next
-        Return Owner
-    End Function
-
-    Private Shared Sub SetText(Owner As Object, Names As String, Text As String)
-        CType(Member(Owner, Names), Control).Text = Text
-    End Sub
-
-    Private Shared Sub Click(Owner As Object, Names As String)
-        Dim Item As Object = Member(Owner, Names)
-        If TypeOf Item Is ToolStripItem Then
-            CType(Item, ToolStripItem).PerformClick()
-        ElseIf TypeOf Item Is LinkLabel Then
-            GetType(LinkLabel).GetMethod("OnLinkClicked", Flags).Invoke(Item, {New LinkLabelLinkClickedEventArgs(Nothing)})
-        Else
-            CType(Item, Button).PerformClick()
-        End If
-    End Sub
 
     ''' <summary>
     ''' Runs Action while each dialog of type T that the program shows is answered by Answer, as the
@@ -103,37 +63,12 @@ Public Class EditorTests
     End Function
 
     ''' <summary>
-    ''' A fresh home whose default file is the family, opened by the real main window on the entry
-    ''' type as after a restart. The retain form and the birth and death pages are off, so a save
-    ''' shows only message boxes and the program's choosers.
+    ''' The family opened by a new main window on the entry type. The death pages are off too, so a
+    ''' save shows only message boxes and the program's choosers.
     ''' </summary>
     Private Shared Function OpenMainWindow(EntryType As String) As frmMain
-        LoadStartUpObjects()
-        Dim FileName As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "editors", "family.ged")
-        Directory.CreateDirectory(Path.GetDirectoryName(FileName))
-        File.WriteAllText(FileName, Family.Replace("|", vbCrLf) & "0 TRLR" & vbCrLf)
-        Opt.SetStringValue("Default File", FileName)
-        Opt.SetBooleanValue("Show Startup", False)
-        Opt.SetStringValue("CurrentEntryType", EntryType)
-        Opt.SetBooleanValue("DisplayRetainForm", False, EntryType)
-        Opt.SetBooleanValue("BirthEvents", False, EntryType)
-        Opt.SetBooleanValue("DeathEvents", False, EntryType)
-        Opt.SaveOptions()
-        CommandLineArguments.Failed = False
-        Dim Main As frmMain = Member(MyForms, "frmMain")
-        Main.Show()
-        Application.DoEvents()
-        Return Main
+        Return TestHome.OpenMainWindow(Family, EntryType, Sub() Opt.SetBooleanValue("DeathEvents", False, EntryType))
     End Function
-
-    ''' <summary>
-    ''' Disposes the main window and clears its default instance and the entry type, as before the
-    ''' program's start: the next window's controls use them while it is being made.
-    ''' </summary>
-    Private Shared Sub CloseMainWindow()
-        MyForms.GetType.GetProperty("frmMain", Flags).SetValue(MyForms, Nothing, Nothing)
-        CurrentEntryType = Nothing
-    End Sub
 
     ''' <summary>
     ''' Picks the person in the list and presses Select; where the program offers its menu of
@@ -174,10 +109,6 @@ Public Class EditorTests
         Dim Asked As List(Of String) = AnswerMessageBoxes(Sub() Click(Main, "tsbSaveFile"), Answer)
         LastSave = Now
         Return Asked
-    End Function
-
-    Private Shared Function Saved() As String
-        Return File.ReadAllText(Opt.GetStringValue("Default File", "00")).Replace(vbCr, "")
     End Function
 
     <Fact>
