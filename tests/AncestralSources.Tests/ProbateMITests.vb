@@ -7,87 +7,19 @@ Imports System.Reflection
 ''' </summary>
 Public Class ProbateMITests
 
-    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
-
-    Private Shared ReadOnly MyForms As Object = GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing)
-
     Private Const Family As String =
         "0 HEAD|1 SOUR FAMILY_HISTORIAN|2 VERS 7.0.15|1 GEDC|2 VERS 5.5.1|2 FORM LINEAGE-LINKED|1 CHAR UTF-8|" &
         "0 @I1@ INDI|1 NAME Thomas /Brown/|1 SEX M|1 BIRT|2 DATE 1790|" &
         "0 @I2@ INDI|1 NAME Ann /Brown/|1 SEX F|1 BIRT|2 DATE 1795|"
 
     ''' <summary>
-    ''' A control or value of the program's reached by its (Friend) names, such as
-    ''' "conWillPlace.ConPlaceAddress.TxtPlace".
-    ''' </summary>
-    Private Shared Function Member(Owner As Object, Names As String) As Object
-        For Each Name As String In Names.Split("."c)
-            Dim OwnerType As Type = Owner.GetType
-            Do
-                Dim Prop As PropertyInfo = OwnerType.GetProperty(Name, Flags)
-                If Prop IsNot Nothing Then Owner = Prop.GetValue(Owner, Nothing) : Exit Do
-                Dim Field As FieldInfo = OwnerType.GetField(Name, Flags)
-                If Field IsNot Nothing Then Owner = Field.GetValue(Owner) : Exit Do
-                OwnerType = OwnerType.BaseType
-            Loop
-        Next
-        Return Owner
-    End Function
-
-    Private Shared Sub SetText(Owner As Object, Names As String, Text As String)
-        CType(Member(Owner, Names), Control).Text = Text
-    End Sub
-
-    Private Shared Sub Click(Owner As Object, Names As String)
-        Dim Item As Object = Member(Owner, Names)
-        If TypeOf Item Is ToolStripItem Then
-            CType(Item, ToolStripItem).PerformClick()
-        ElseIf TypeOf Item Is Button Then
-            CType(Item, Button).PerformClick()
-        Else
-            ' A check box has no PerformClick; a click is what ticks it.
-            GetType(Control).GetMethod("OnClick", Flags).Invoke(Item, {EventArgs.Empty})
-        End If
-    End Sub
-
-    ''' <summary>
-    ''' A fresh home whose default file is the family, opened by the real main window with probate
-    ''' enabled and the entry type chosen, as after a restart. The retain form and the birth pages
-    ''' are off, so a save shows only message boxes and the death or burial pages.
+    ''' The family opened by a new main window on the entry type, with probate enabled.
     ''' </summary>
     Private Shared Function OpenMainWindow(EntryType As String) As frmMain
-        LoadStartUpObjects()
-        Dim FileName As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "probate", "family.ged")
-        Directory.CreateDirectory(Path.GetDirectoryName(FileName))
-        File.WriteAllText(FileName, Family.Replace("|", vbCrLf) & "0 TRLR" & vbCrLf)
-        Opt.SetStringValue("Default File", FileName)
-        Opt.SetBooleanValue("Show Startup", False)
-        Opt.SetBooleanValue("BetaWillProbateSourceSupport", True)
-        Opt.SetStringValue("CurrentEntryType", EntryType)
-        Opt.SetBooleanValue("DisplayRetainForm", False, EntryType)
-        Opt.SetBooleanValue("BirthEvents", False, EntryType)
-        Opt.SaveOptions()
-        CommandLineArguments.Failed = False
-        Dim Main As frmMain = Member(MyForms, "frmMain")
-        Main.Show()
-        Application.DoEvents()
+        Dim Main As frmMain = TestHome.OpenMainWindow(Family, EntryType, Sub() Opt.SetBooleanValue("BetaWillProbateSourceSupport", True))
         Assert.True(ProbateAvailable)
         Return Main
     End Function
-
-    ''' <summary>
-    ''' Dropping the default instance disposes the window, so the next test makes a new one. Mono
-    ''' keeps the registry in memory, so the settings that outlive the home are put back.
-    ''' </summary>
-    Private Shared Sub CloseMainWindow()
-        MyForms.GetType.GetProperty("frmMain", Flags).SetValue(MyForms, Nothing, Nothing)
-        ' As at start-up: with an entry type set, the new window's controls reach for the window.
-        CurrentEntryType = Nothing
-        Opt.SetStringValue("Default File", "")
-        Opt.SetStringValue("CurrentEntryType", "01")
-        Opt.SetBooleanValue("BetaWillProbateSourceSupport", False)
-        Opt.SaveOptions()
-    End Sub
 
     Private Shared Function Editor(Main As frmMain) As ASProbateMI
         Return Member(Main, "conProbateMI")
@@ -127,10 +59,6 @@ Public Class ProbateMITests
             Ticker.Start()
             Return AnswerMessageBoxes(Sub() Click(Main, "tsbSaveFile"))
         End Using
-    End Function
-
-    Private Shared Function Saved() As String
-        Return File.ReadAllText(Opt.GetStringValue("Default File", "00")).Replace(vbCr, "")
     End Function
 
     <Fact>
