@@ -1,12 +1,8 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' The source parts every entry shares: images, editing an existing source, repository, source
 ''' templates and auto text, driven through the main window on a small GEDCOM file of the test's own.
 ''' </summary>
 Public Class SourcePartsTests
-
-    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
 
     Private Const Family As String =
         "0 HEAD|1 SOUR FAMILY_HISTORIAN|2 VERS 7.0.15|1 GEDC|2 VERS 5.5.1|2 FORM LINEAGE-LINKED|1 CHAR UTF-8|" &
@@ -21,17 +17,6 @@ Public Class SourcePartsTests
         "1 FDEF|2 NAME Repository|2 CODE REPOSITORY|2 TYPE RP|2 CITN N|1 FDEF|2 NAME Piece|2 CODE PIECE|2 TYPE TX|2 CITN Y|" &
         "1 FDEF|2 NAME Head of household|2 CODE HEAD_OF_HOUSEHOLD|2 TYPE NM|2 CITN Y|1 FDEF|2 NAME No type|2 CODE NOTYPE|"
 
-    Private Shared Function Member(Owner As Object, Name As String) As Object
-        Dim OwnerType As Type = Owner.GetType
-        Do
-            Dim Prop As PropertyInfo = OwnerType.GetProperty(Name, Flags)
-            If Prop IsNot Nothing Then Return Prop.GetValue(Owner, Nothing)
-            Dim Field As FieldInfo = OwnerType.GetField(Name, Flags)
-            If Field IsNot Nothing Then Return Field.GetValue(Owner)
-            OwnerType = OwnerType.BaseType
-        Loop
-    End Function
-
     Private Shared Function Invoke(Owner As Object, Name As String, ParamArray Args() As Object) As Object
         Return Owner.GetType.GetMethod(Name, Flags).Invoke(Owner, Args)
     End Function
@@ -41,54 +26,9 @@ Public Class SourcePartsTests
     ''' </summary>
     Private Shared ReadOnly SourceEdit As Type = GetType(frmMain).Assembly.GetType("AncestralSources.modSourceEditRoutines")
 
-    Private Shared ReadOnly MyForms As Object = GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing)
-
     Private Shared Function SaveSourceEditDataToTree() As Boolean
         Return SourceEdit.GetMethod("SaveSourceEditDataToTree").Invoke(Nothing, Nothing)
     End Function
-
-    Private Shared Function GedcomFile(Lines As String) As String
-        Dim FileName As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "parts", "family.ged")
-        Directory.CreateDirectory(Path.GetDirectoryName(FileName))
-        File.WriteAllText(FileName, Lines.Replace("|", vbCrLf) & "0 TRLR" & vbCrLf)
-        Return FileName
-    End Function
-
-    Private Shared Function Saved() As String
-        Return File.ReadAllText(Opt.GetStringValue("Default File", "00")).Replace(vbCr, "")
-    End Function
-
-    ''' <summary>
-    ''' A fresh home whose default file is the given GEDCOM, then the real main window opening it as
-    ''' at start-up. Settings runs before the window loads the options.
-    ''' </summary>
-    Private Shared Function OpenMainWindow(Lines As String, Optional Settings As Action = Nothing) As frmMain
-        LoadStartUpObjects()
-        Opt.SetStringValue("Default File", GedcomFile(Lines))
-        Opt.SetBooleanValue("Show Startup", False)
-        Opt.SetBooleanValue("BirthEvents", False, "01")
-        Opt.SetStringValue("CurrentEntryType", "01")
-        If Settings IsNot Nothing Then Settings()
-        Opt.SaveOptions()
-        CommandLineArguments.Failed = False
-        Dim Main As frmMain = Member(MyForms, "frmMain")
-        Main.Show()
-        Application.DoEvents()
-        Return Main
-    End Function
-
-    Private Shared Sub CloseMainWindow(Main As frmMain)
-        If ImageForm IsNot Nothing Then ImageForm.Dispose() : ImageForm = Nothing
-        ' The window's own close of the file clears the entry's globals (the census and its grid).
-        Main.ClearAndDisableMainScreenAndEntryVariables(True)
-        ' Setting the default instance to Nothing disposes it, so the next test makes a new one.
-        MyForms.GetType.GetProperty("frmMain", Flags).SetValue(MyForms, Nothing, Nothing)
-        ' As at start-up, no entry type while the next main window is made.
-        CurrentEntryType = Nothing
-        ' Mono keeps the registry in memory: the next fresh home must not look for this file.
-        Opt.SetStringValue("Default File", "")
-        Opt.SaveOptions()
-    End Sub
 
     ''' <summary>
     ''' A 1911 census entry at Leeds with the given people added as the user does, with the list and
@@ -134,7 +74,7 @@ Public Class SourcePartsTests
     ''' A plain picture as a PNG, or as a JPEG carrying an EXIF Orientation tag.
     ''' </summary>
     Private Shared Function ImageFile(Name As String, Optional Orientation As Byte = 0) As String
-        Dim FileName As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "parts", Name)
+        Dim FileName As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "family", Name)
         Directory.CreateDirectory(Path.GetDirectoryName(FileName))
         Using Picture As New Drawing.Bitmap(40, 20), Stream As New MemoryStream
             Picture.Save(Stream, If(Orientation = 0, Drawing.Imaging.ImageFormat.Png, Drawing.Imaging.ImageFormat.Jpeg))
@@ -287,7 +227,7 @@ Public Class SourcePartsTests
     <Fact>
     Public Sub ATemplatedSourceIsSavedWithTheFieldsOfTheTemplateDialog()
         ' A template set up in the template editor for census entries, as the settings file keeps it.
-        Dim Main As frmMain = OpenMainWindow(Family & Template,
+        Dim Main As frmMain = OpenMainWindow(Family & Template, Settings:=
             Sub()
                 Opt.SetBooleanValue("TemplatedSources", True)
                 File.WriteAllText(Opt.GetStringValue("Settings Folder", "00").Replace("\", "/") & "/SourceTemplate.xml",
