@@ -1,54 +1,9 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' The tools dialogs of issue 12, each opened from its menu on the real main window and driven
 ''' through its own controls: the autotext template editor, Edit Lists, and the options backup
 ''' (through the routine its menu calls once a file name is chosen).
 ''' </summary>
 Public Class ToolsTests
-
-    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
-
-    Private Shared Function Member(Owner As Object, Name As String) As Object
-        Dim OwnerType As Type = Owner.GetType
-        Do
-            Dim Prop As PropertyInfo = OwnerType.GetProperty(Name, Flags)
-            If Prop IsNot Nothing Then Return Prop.GetValue(Owner, Nothing)
-            Dim Field As FieldInfo = OwnerType.GetField(Name, Flags)
-            If Field IsNot Nothing Then Return Field.GetValue(Owner)
-            OwnerType = OwnerType.BaseType
-        Loop
-    End Function
-
-    Private Shared Sub Click(Owner As Form, Name As String)
-        Dim Target As Object = Member(Owner, Name)
-        Target.GetType.GetMethod("PerformClick", Type.EmptyTypes).Invoke(Target, Nothing)
-    End Sub
-
-    Private Shared Function MyForms() As Object
-        Return GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing)
-    End Function
-
-    ''' <summary>
-    ''' A fresh start with no file open and the census as the entry type, and the main window shown.
-    ''' </summary>
-    Private Shared Function OpenMainWindow() As frmMain
-        LoadStartUpObjects()
-        GL = Nothing
-        Opt.SetBooleanValue("Show Startup", False)
-        Opt.SetStringValue("CurrentEntryType", OptCensus)
-        Opt.SaveOptions()
-        Dim F As frmMain = MyForms.GetType.GetProperty("frmMain").GetValue(MyForms, Nothing)
-        Assert.Empty(AnswerMessageBoxes(Sub() F.Show()))
-        Application.DoEvents()
-        Return F
-    End Function
-
-    Private Shared Sub CloseMainWindow(F As frmMain)
-        AnswerMessageBoxes(Sub() F.Close(), DialogResult.No)
-        MyForms.GetType.GetProperty("frmMain").SetValue(MyForms, Nothing, Nothing)
-        CurrentEntryType = Nothing
-    End Sub
 
     ''' <summary>
     ''' Runs the main window's menu handler and, once its dialog of type T shows, Change on it. The
