@@ -152,6 +152,35 @@ Public Module TestHome
     End Sub
 
     ''' <summary>
+    ''' Runs the main window's menu handler and, once a dialog of type T shows, Work on it. The
+    ''' dialog is closed in any case (its questions answered OK), so a failing Work cannot block.
+    ''' Returns the texts of the message boxes shown meanwhile.
+    ''' </summary>
+    Public Function RunMenu(Of T As Form)(Main As frmMain, Handler As String, Work As Action(Of T)) As List(Of String)
+        Dim Done As Boolean = False
+        Dim Failure As Exception = Nothing
+        Dim Shown As List(Of String)
+        Using Ticker As New Timer With {.Interval = 100}
+            AddHandler Ticker.Tick, Sub()
+                                        For Each Dialog As T In Application.OpenForms.OfType(Of T).Where(Function(D) D.Visible And Not Done).ToList
+                                            Done = True
+                                            Try
+                                                Work(Dialog)
+                                            Catch ex As Exception
+                                                Failure = ex
+                                            End Try
+                                            If Dialog.Visible Then Dialog.Close()
+                                        Next
+                                    End Sub
+            Ticker.Start()
+            Shown = AnswerMessageBoxes(Sub() Click(Main, Handler))
+        End Using
+        Assert.True(Done)
+        If Failure IsNot Nothing Then Throw New Exception(GetType(T).Name & ": " & Failure.ToString, Failure)
+        Return Shown
+    End Function
+
+    ''' <summary>
     ''' Runs Action on this thread and answers each message box the program shows meanwhile with
     ''' Answer, as a user pressing that button would. Returns the texts the boxes showed.
     ''' </summary>

@@ -6,8 +6,6 @@ Imports System.Reflection
 ''' </summary>
 Public Class ToolsDialogTests
 
-    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
-
     Private Const Family As String =
         "0 HEAD|1 SOUR TESTS|1 GEDC|2 VERS 5.5.1|2 FORM LINEAGE-LINKED|1 CHAR UTF-8|" &
         "0 @I1@ INDI|1 NAME William /Hartley/|1 SEX M|1 CENS|2 DATE 3 APR 1881|2 PLAC Halifax, Yorkshire, England|2 ADDR High St|2 SOUR @S1@|1 FAMS @F1@|" &
@@ -16,85 +14,17 @@ Public Class ToolsDialogTests
         "0 @F1@ FAM|1 HUSB @I1@|1 WIFE @I2@|" &
         "0 @S1@ SOUR|1 TITL 1881 Census Halifax|"
 
-    Private Shared Function Member(Owner As Object, Names As String) As Object
-        For Each Name As String In Names.Split("."c)
-            Dim OwnerType As Type = Owner.GetType
-            Do
-                Dim Prop As PropertyInfo = OwnerType.GetProperty(Name, Flags)
-                If Prop IsNot Nothing Then Owner = Prop.GetValue(Owner, Nothing) : Exit Do
-                Dim Field As FieldInfo = OwnerType.GetField(Name, Flags)
-                If Field IsNot Nothing Then Owner = Field.GetValue(Owner) : Exit Do
-                OwnerType = OwnerType.BaseType
-            Loop
-        Next
-        Return Owner
-    End Function
-
-    Private Shared Function MyForms() As Object
-        Return GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing)
-    End Function
-
-    Private Shared Sub CloseMainWindow()
-        MyForms.GetType.GetProperty("frmMain", Flags).SetValue(MyForms, Nothing, Nothing)
-        CurrentEntryType = Nothing
-        CurrentCensus = Nothing
-        CensusIndividuals.Clear()
-    End Sub
-
     ''' <summary>
-    ''' A fresh home whose default file is the family, opened by a new main window on the census entry.
+    ''' The family opened by a new main window on the census entry; FileName gets the file's name.
     ''' </summary>
     Private Shared Function OpenMainWindow(ByRef FileName As String) As frmMain
-        CloseMainWindow()
-        LoadStartUpObjects()
-        FileName = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "tools", "family.ged")
-        Directory.CreateDirectory(Path.GetDirectoryName(FileName))
-        File.WriteAllText(FileName, Family.Replace("|", vbCrLf) & "0 TRLR" & vbCrLf)
-        Opt.SetStringValue("Default File", FileName)
-        Opt.SetBooleanValue("Show Startup", False)
-        Opt.SetStringValue("CurrentEntryType", OptCensus)
-        Opt.SetBooleanValue("DisplayRetainForm", False, OptCensus)
-        Opt.SetBooleanValue("BirthEvents", False, OptCensus)
-        Opt.SaveOptions()
-        CommandLineArguments.Failed = False
-        Dim Main As frmMain = Member(MyForms, "frmMain")
-        Main.Show()
-        Application.DoEvents()
+        Dim Main As frmMain = TestHome.OpenMainWindow(Family)
+        FileName = Opt.GetStringValue("Default File", "00")
         Return Main
     End Function
 
-    ''' <summary>
-    ''' Runs the main window's menu handler and, once a dialog of type T shows, Work on it. The
-    ''' dialog is closed in any case (its questions answered OK), so a failing Work cannot block.
-    ''' </summary>
-    Private Shared Function RunMenu(Of T As Form)(Main As frmMain, Handler As String, Work As Action(Of T)) As List(Of String)
-        Dim Done As Boolean = False
-        Dim Failure As Exception = Nothing
-        Dim Shown As List(Of String)
-        Using Ticker As New Timer With {.Interval = 100}
-            AddHandler Ticker.Tick, Sub()
-                                        For Each Dialog As T In Application.OpenForms.OfType(Of T).Where(Function(D) D.Visible And Not Done).ToList
-                                            Done = True
-                                            Try
-                                                Work(Dialog)
-                                            Catch ex As Exception
-                                                Failure = ex
-                                            End Try
-                                            If Dialog.Visible Then Dialog.Close()
-                                        Next
-                                    End Sub
-            Ticker.Start()
-            Shown = AnswerMessageBoxes(Sub() GetType(frmMain).GetMethod(Handler, Flags).Invoke(Main, {Nothing, EventArgs.Empty}))
-        End Using
-        Assert.True(Done)
-        If Failure IsNot Nothing Then Throw New Exception(GetType(T).Name & ": " & Failure.ToString, Failure)
-        Return Shown
-    End Function
-
     Private Shared Sub Finish(Main As frmMain)
-        AnswerMessageBoxes(Sub() Main.Close(), DialogResult.No)
-        CloseMainWindow()
-        GL = Nothing
+        CloseMainWindow(Main)
     End Sub
 
     <Fact>

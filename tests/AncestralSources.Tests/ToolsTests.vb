@@ -5,40 +5,11 @@
 ''' </summary>
 Public Class ToolsTests
 
-    ''' <summary>
-    ''' Runs the main window's menu handler and, once its dialog of type T shows, Change on it. The
-    ''' dialog is closed in any case (its own questions answered OK), so a failing Change cannot block.
-    ''' Returns the texts of the message boxes shown meanwhile.
-    ''' </summary>
-    Private Shared Function RunDialog(Of T As Form)(F As frmMain, Handler As String, Change As Action(Of T)) As List(Of String)
-        Dim Done As Boolean = False
-        Dim Failure As Exception = Nothing
-        Dim Shown As List(Of String)
-        Using Ticker As New Timer With {.Interval = 100}
-            AddHandler Ticker.Tick, Sub()
-                                        For Each Dialog As T In Application.OpenForms.OfType(Of T).Where(Function(D) D.Visible And Not Done).ToList
-                                            Done = True
-                                            Try
-                                                Change(Dialog)
-                                            Catch ex As Exception
-                                                Failure = ex
-                                            End Try
-                                            If Dialog.Visible Then Dialog.Close()
-                                        Next
-                                    End Sub
-            Ticker.Start()
-            Shown = AnswerMessageBoxes(Sub() GetType(frmMain).GetMethod(Handler, Flags).Invoke(F, {Nothing, EventArgs.Empty}))
-        End Using
-        Assert.True(Done)
-        If Failure IsNot Nothing Then Throw New Exception(GetType(T).Name & ": " & Failure.Message, Failure)
-        Return Shown
-    End Function
-
     <Fact>
     Public Sub AutoTextTemplateSavedIsInTheFileAndOfferedToTheNextCensusEntry()
         Dim F As frmMain = OpenMainWindow()
         Dim Template As String = "{YEAR} census at {ADDRESS}" & vbCrLf & "Second line"
-        Dim Shown As List(Of String) = RunDialog(Of frmAutoTextTemplate)(F, "menAutoTextTemplateEditor_Click",
+        Dim Shown As List(Of String) = RunMenu(Of frmAutoTextTemplate)(F, "menAutoTextTemplateEditor_Click",
             Sub(Dialog)
                 Assert.Equal("Census", CType(CType(Member(Dialog, "ddlSourceType"), ComboBox).SelectedItem, strucListbox).Data)
                 CType(Member(Dialog, "txtTitle"), Control).Text = "Tests template"
@@ -61,7 +32,7 @@ Public Class ToolsTests
     Public Sub EditListsSavesAnAddedItemAndRefusesADuplicate()
         Dim F As frmMain = OpenMainWindow()
         Dim Duplicate As List(Of String) = Nothing
-        Dim Shown As List(Of String) = RunDialog(Of frmLists)(F, "EditListsMenuItem_Click",
+        Dim Shown As List(Of String) = RunMenu(Of frmLists)(F, "EditListsMenuItem_Click",
             Sub(Dialog)
                 Dim Lists As ComboBox = Member(Dialog, "cmbList")
                 Lists.SelectedItem = Lists.Items.Cast(Of clsOptions.ASListRecord).First(Function(L) L.Title = "Occupation")
