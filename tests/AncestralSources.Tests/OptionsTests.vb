@@ -1,31 +1,4 @@
-Imports System.Reflection
-
 Public Class OptionsTests
-
-    Private Shared Function MyForms() As Object
-        Return GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing)
-    End Function
-
-    ''' <summary>
-    ''' Puts the main window back as before the program's start: no default instance (setting
-    ''' My.Forms.frmMain to Nothing, which disposes one left open) and no entry type or census yet.
-    ''' The next frmMain uses them while it is made and loaded: its name controls would reach for
-    ''' the default instance being made, and its Load would shade the columns of a census it has not.
-    ''' </summary>
-    Private Shared Sub ClearMainForm()
-        MyForms.GetType.GetProperty("frmMain").SetValue(MyForms, Nothing, Nothing)
-        CurrentEntryType = Nothing
-        CurrentCensus = Nothing
-        CensusIndividuals.Clear()
-    End Sub
-
-    ''' <summary>
-    ''' A new frmMain default instance, made as at the program's start.
-    ''' </summary>
-    Private Shared Function MainForm() As frmMain
-        ClearMainForm()
-        Return MyForms.GetType.GetProperty("frmMain").GetValue(MyForms, Nothing)
-    End Function
 
     Private Shared Function Find(Of T As Control)(Parent As Control, Name As String) As T
         Return CType(Parent.Controls.Find(Name, True).Single, T)
@@ -33,28 +6,10 @@ Public Class OptionsTests
 
     ''' <summary>
     ''' Runs Tools > Options on the main window and, once the dialog shows, Change on it (which
-    ''' ends with OK or Cancel). The dialog is closed in any case, so a failing Change cannot block.
+    ''' ends with OK or Cancel). No message box may show.
     ''' </summary>
     Private Shared Sub RunOptions(F As frmMain, Change As Action(Of Form))
-        Dim Done As Boolean = False
-        Dim Failure As Exception = Nothing
-        Using Ticker As New Timer With {.Interval = 100}
-            AddHandler Ticker.Tick, Sub()
-                                        For Each Dialog As frmOptions In Application.OpenForms.OfType(Of frmOptions).Where(Function(D) D.Visible And Not Done).ToList
-                                            Done = True
-                                            Try
-                                                Change(Dialog)
-                                            Catch ex As Exception
-                                                Failure = ex
-                                            End Try
-                                            If Dialog.Visible Then Dialog.Close()
-                                        Next
-                                    End Sub
-            Ticker.Start()
-            Assert.Empty(AnswerMessageBoxes(Sub() GetType(frmMain).GetMethod("MenOptions_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(F, {Nothing, EventArgs.Empty})))
-        End Using
-        Assert.True(Done)
-        If Failure IsNot Nothing Then Throw New Exception("Options dialog: " & Failure.Message, Failure)
+        Assert.Empty(RunMenu(Of frmOptions)(F, "MenOptions_Click", Change))
     End Sub
 
     ''' <summary>
@@ -71,17 +26,10 @@ Public Class OptionsTests
 
     <Fact>
     Public Sub OKSavesTheChangedOptionsAndCancelLeavesEveryValueAsItWas()
-        LoadStartUpObjects()
-        GL = Nothing ' no file open, as at a fresh start
-        Opt.SetBooleanValue("Show Startup", False)
-        ' frmMain_Load reads the options again from what was saved.
-        Opt.SaveOptions()
-        Dim F As frmMain = MainForm()
-        Assert.Empty(AnswerMessageBoxes(Sub() F.Show()))
-        Application.DoEvents()
+        Dim F As frmMain = OpenMainWindow() ' no file open, as at a fresh start
         Dim TemplateKey As String = "Method" & Opt.GetIntegerValue("Method", OptCensus) & "TitleTemplate"
         Dim TemplateWas As String = Opt.GetStringValue(TemplateKey, OptCensus)
-        Dim Baptism As ToolStripItem = GetType(frmMain).GetProperty("tsbBaptism", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(F, Nothing)
+        Dim Baptism As ToolStripItem = Member(F, "tsbBaptism")
 
         ' Cancel, after another source type was chosen (which writes the census options left).
         RunOptions(F, Sub(Dialog)
@@ -110,9 +58,7 @@ Public Class OptionsTests
         ' The toolbar labels show at once.
         Assert.Equal("Baptism", Baptism.Text)
 
-        AnswerMessageBoxes(Sub() F.Close(), DialogResult.No)
-        ClearMainForm()
-        GL = Nothing
+        CloseMainWindow(F)
     End Sub
 
 End Class
