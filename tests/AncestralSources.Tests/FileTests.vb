@@ -1,42 +1,8 @@
 Imports System.Net
-Imports System.Reflection
 Imports System.Runtime.InteropServices
 Imports System.Text
 
 Public Class FileTests
-
-    Private Shared Function MyForms() As Object
-        Return GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing)
-    End Function
-
-    ''' <summary>
-    ''' Puts the main window back as before the program's start: no default instance (setting
-    ''' My.Forms.frmMain to Nothing, which disposes one left open) and no entry type or census yet.
-    ''' The next frmMain uses them while it is made and loaded: its name controls would reach for
-    ''' the default instance being made, and its Load would shade the columns of a census it has not.
-    ''' </summary>
-    Private Shared Sub ClearMainForm()
-        MyForms.GetType.GetProperty("frmMain").SetValue(MyForms, Nothing, Nothing)
-        CurrentEntryType = Nothing
-        CurrentCensus = Nothing
-        CensusIndividuals.Clear()
-    End Sub
-
-    ''' <summary>
-    ''' A new frmMain default instance, made as at the program's start.
-    ''' </summary>
-    Private Shared Function MainForm() As frmMain
-        ClearMainForm()
-        Return MyForms.GetType.GetProperty("frmMain").GetValue(MyForms, Nothing)
-    End Function
-
-    ''' <summary>
-    ''' Runs a handler of frmMain as its menu item's Click does.
-    ''' </summary>
-    Private Shared Sub Click(Form As frmMain, Handler As String, Optional MenuItem As String = Nothing)
-        Dim Sender As Object = If(MenuItem Is Nothing, Nothing, GetType(frmMain).GetProperty(MenuItem, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Form, Nothing))
-        GetType(frmMain).GetMethod(Handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Form, {Sender, EventArgs.Empty})
-    End Sub
 
     ''' <summary>
     ''' Shows the main window as the program starts it, without the welcome window. The message
@@ -46,23 +12,12 @@ Public Class FileTests
         Opt.SetBooleanValue("Show Startup", False)
         ' frmMain_Load reads the options again from what was saved.
         Opt.SaveOptions()
-        Dim F As frmMain = MainForm()
+        Dim F As frmMain = Member(MyForms, "frmMain")
         Dim Boxes As List(Of String) = AnswerMessageBoxes(Sub() F.Show())
         Application.DoEvents()
         If Shown Is Nothing Then Assert.Empty(Boxes) Else Shown.AddRange(Boxes)
         Return F
     End Function
-
-    ''' <summary>
-    ''' File > Close GEDCOM file, then the window, leaving no file and no window for the next test.
-    ''' </summary>
-    Private Shared Sub CloseMainForm(F As frmMain)
-        AnswerMessageBoxes(Sub()
-                               Click(F, "CloseFileToolStripMenuItem_Click")
-                               F.Close()
-                           End Sub, DialogResult.No)
-        ClearMainForm()
-    End Sub
 
     Private Shared Function GedcomLines(CharSet As String) As String()
         Return {"0 HEAD", "1 SOUR TEST", "1 GEDC", "2 VERS 5.5.1", "2 FORM LINEAGE-LINKED", "1 CHAR " & CharSet,
@@ -99,7 +54,7 @@ Public Class FileTests
             Dim Expected() As Byte = Kind.Item3.GetPreamble.Concat(Kind.Item3.GetBytes(String.Join(vbCrLf, Lines.Where(Function(L) L <> "")) & vbCrLf)).ToArray
             Assert.Equal(Expected, File.ReadAllBytes(FileName))
         Next
-        CloseMainForm(F)
+        CloseMainWindow(F)
     End Sub
 
     ''' <summary>
@@ -135,7 +90,7 @@ Public Class FileTests
         Dim F As frmMain = StartMainForm()
         Assert.Equal(Named, CurrentGEDCOMFilePath)
         Assert.True(CommandLineArguments.CloseAfterSave)
-        CloseMainForm(F)
+        CloseMainWindow(F)
         ' A file opened with the program (its path the only argument).
         Assert.Equal(Named, ParseCommandLine(Named).OpenFile())
 
@@ -146,7 +101,7 @@ Public Class FileTests
         F = StartMainForm(Shown)
         Assert.Equal({"The file specified '" & Path.Combine(Folder, "missing.ged") & "' does not exist and therefore can not be loaded"}, Shown)
         Assert.Equal("", CurrentGEDCOMFilePath)
-        CloseMainForm(F)
+        CloseMainWindow(F)
         CommandLineArguments = ParseCommandLine() ' as a start with no arguments
     End Sub
 
@@ -174,28 +129,12 @@ Public Class FileTests
         Dim F As frmMain = StartMainForm()
         Dim Free As New Sockets.TcpListener(IPAddress.Loopback, 0)
         Free.Start()
-        Dim Root As String = "http://127.0.0.1:" & CType(Free.LocalEndpoint, IPEndPoint).Port & "/"
+        Dim Port As Integer = CType(Free.LocalEndpoint, IPEndPoint).Port
         Free.Stop()
         Dim Served As String = ""
-        Using Listener As New HttpListener
-            Listener.Prefixes.Add(Root)
-            Listener.Start()
-            Dim Serve As AsyncCallback = Nothing
-            Serve = Sub(Result As IAsyncResult)
-                        Dim Context As HttpListenerContext
-                        Try
-                            Context = Listener.EndGetContext(Result)
-                        Catch ex As Exception
-                            Return ' stopped
-                        End Try
-                        Listener.BeginGetContext(Serve, Nothing)
-                        Dim Body() As Byte = Encoding.UTF8.GetBytes("<Update><Version>" & Served & "</Version><Info>" & Root & "info</Info><Download>" & Root & "download</Download></Update>")
-                        Context.Response.ContentType = "text/xml"
-                        Context.Response.OutputStream.Write(Body, 0, Body.Length)
-                        Context.Response.Close()
-                    End Sub
-            Listener.BeginGetContext(Serve, Nothing)
-            Opt.SetStringValue("UpdateCheckAddress", Root & "update.xml")
+        ' The stand-in update server of stubs/UpdateServer, answering with the version Served holds.
+        Using Listener As HttpListener = UpdateServer.Serve(Port, Function() Served)
+            Opt.SetStringValue("UpdateCheckAddress", "http://127.0.0.1:" & Port & "/update.xml")
 
             Dim Ours() As String = GetApplicationProductVersion().Split("."c)
             Served = (CInt(Ours(0)) + 1) & ".0.0"
@@ -208,7 +147,7 @@ Public Class FileTests
         End Using
         ' With the server gone the manual check reports the error.
         Assert.StartsWith("Error checking for update: ", AnswerMessageBoxes(Sub() Click(F, "menUpdates_Click")).Single)
-        CloseMainForm(F)
+        CloseMainWindow(F)
     End Sub
 
 End Class
