@@ -7,19 +7,6 @@ Imports System.Reflection
 ''' </summary>
 Public Class RichTextTests
 
-    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
-
-    Private Shared Function Member(Owner As Object, Name As String) As Object
-        Dim OwnerType As Type = Owner.GetType
-        Do
-            Dim Prop As PropertyInfo = OwnerType.GetProperty(Name, Flags)
-            If Prop IsNot Nothing Then Return Prop.GetValue(Owner, Nothing)
-            Dim Field As FieldInfo = OwnerType.GetField(Name, Flags)
-            If Field IsNot Nothing Then Return Field.GetValue(Owner)
-            OwnerType = OwnerType.BaseType
-        Loop
-    End Function
-
     ''' <summary>
     ''' The editor with its toolbar on a window of its own, set up as frmNoteText sets it up, with
     ''' the font families loaded as frmMain_Load loads them.
