@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' The tools dialogs of issue 12, each opened from its menu on the real main window and driven
 ''' through its own controls: the autotext template editor, Edit Lists, and the options backup
@@ -7,83 +5,11 @@ Imports System.Reflection
 ''' </summary>
 Public Class ToolsTests
 
-    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
-
-    Private Shared Function Member(Owner As Object, Name As String) As Object
-        Dim OwnerType As Type = Owner.GetType
-        Do
-            Dim Prop As PropertyInfo = OwnerType.GetProperty(Name, Flags)
-            If Prop IsNot Nothing Then Return Prop.GetValue(Owner, Nothing)
-            Dim Field As FieldInfo = OwnerType.GetField(Name, Flags)
-            If Field IsNot Nothing Then Return Field.GetValue(Owner)
-            OwnerType = OwnerType.BaseType
-        Loop
-    End Function
-
-    Private Shared Sub Click(Owner As Form, Name As String)
-        Dim Target As Object = Member(Owner, Name)
-        Target.GetType.GetMethod("PerformClick", Type.EmptyTypes).Invoke(Target, Nothing)
-    End Sub
-
-    Private Shared Function MyForms() As Object
-        Return GetType(frmMain).Assembly.GetType("AncestralSources.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing)
-    End Function
-
-    ''' <summary>
-    ''' A fresh start with no file open and the census as the entry type, and the main window shown.
-    ''' </summary>
-    Private Shared Function OpenMainWindow() As frmMain
-        LoadStartUpObjects()
-        GL = Nothing
-        Opt.SetBooleanValue("Show Startup", False)
-        Opt.SetStringValue("CurrentEntryType", OptCensus)
-        Opt.SaveOptions()
-        Dim F As frmMain = MyForms.GetType.GetProperty("frmMain").GetValue(MyForms, Nothing)
-        Assert.Empty(AnswerMessageBoxes(Sub() F.Show()))
-        Application.DoEvents()
-        Return F
-    End Function
-
-    Private Shared Sub CloseMainWindow(F As frmMain)
-        AnswerMessageBoxes(Sub() F.Close(), DialogResult.No)
-        MyForms.GetType.GetProperty("frmMain").SetValue(MyForms, Nothing, Nothing)
-        CurrentEntryType = Nothing
-    End Sub
-
-    ''' <summary>
-    ''' Runs the main window's menu handler and, once its dialog of type T shows, Change on it. The
-    ''' dialog is closed in any case (its own questions answered OK), so a failing Change cannot block.
-    ''' Returns the texts of the message boxes shown meanwhile.
-    ''' </summary>
-    Private Shared Function RunDialog(Of T As Form)(F As frmMain, Handler As String, Change As Action(Of T)) As List(Of String)
-        Dim Done As Boolean = False
-        Dim Failure As Exception = Nothing
-        Dim Shown As List(Of String)
-        Using Ticker As New Timer With {.Interval = 100}
-            AddHandler Ticker.Tick, Sub()
-                                        For Each Dialog As T In Application.OpenForms.OfType(Of T).Where(Function(D) D.Visible And Not Done).ToList
-                                            Done = True
-                                            Try
-                                                Change(Dialog)
-                                            Catch ex As Exception
-                                                Failure = ex
-                                            End Try
-                                            If Dialog.Visible Then Dialog.Close()
-                                        Next
-                                    End Sub
-            Ticker.Start()
-            Shown = AnswerMessageBoxes(Sub() GetType(frmMain).GetMethod(Handler, Flags).Invoke(F, {Nothing, EventArgs.Empty}))
-        End Using
-        Assert.True(Done)
-        If Failure IsNot Nothing Then Throw New Exception(GetType(T).Name & ": " & Failure.Message, Failure)
-        Return Shown
-    End Function
-
     <Fact>
     Public Sub AutoTextTemplateSavedIsInTheFileAndOfferedToTheNextCensusEntry()
         Dim F As frmMain = OpenMainWindow()
         Dim Template As String = "{YEAR} census at {ADDRESS}" & vbCrLf & "Second line"
-        Dim Shown As List(Of String) = RunDialog(Of frmAutoTextTemplate)(F, "menAutoTextTemplateEditor_Click",
+        Dim Shown As List(Of String) = RunMenu(Of frmAutoTextTemplate)(F, "menAutoTextTemplateEditor_Click",
             Sub(Dialog)
                 Assert.Equal("Census", CType(CType(Member(Dialog, "ddlSourceType"), ComboBox).SelectedItem, strucListbox).Data)
                 CType(Member(Dialog, "txtTitle"), Control).Text = "Tests template"
@@ -106,7 +32,7 @@ Public Class ToolsTests
     Public Sub EditListsSavesAnAddedItemAndRefusesADuplicate()
         Dim F As frmMain = OpenMainWindow()
         Dim Duplicate As List(Of String) = Nothing
-        Dim Shown As List(Of String) = RunDialog(Of frmLists)(F, "EditListsMenuItem_Click",
+        Dim Shown As List(Of String) = RunMenu(Of frmLists)(F, "EditListsMenuItem_Click",
             Sub(Dialog)
                 Dim Lists As ComboBox = Member(Dialog, "cmbList")
                 Lists.SelectedItem = Lists.Items.Cast(Of clsOptions.ASListRecord).First(Function(L) L.Title = "Occupation")
