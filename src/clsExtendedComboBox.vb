@@ -16,7 +16,9 @@ Public Class clsExtendedComboBox
         ChangeCursorColour()
     End Sub
 
-    Private ButtonWidth As Integer = GetSystemMetricsForDpi(SM_CXVSCROLL, GetDpiForWindow(Me.Handle))
+    ' Mono makes a window made before the control has a parent a top-level one and moves it into
+    ' the parent only if it is visible when the parent is shown, so there no window is made here.
+    Private ButtonWidth As Integer = If(RunningOnMono, 0, GetSystemMetricsForDpi(SM_CXVSCROLL, GetDpiForWindow(Me.Handle)))
 
     'Set the theme dpi settings
     Protected Overrides Sub OnHandleCreated(e As EventArgs)

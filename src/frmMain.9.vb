@@ -452,10 +452,10 @@ Partial Public Class frmMain
         ' so it matches a list item.
         If NewDefaultType = "Will Only" Then
             NewDefaultType = "Will"
-            Opt.SetStringValue("DefaultType", CurrentEntryType, "Will")
+            Opt.SetStringValue("DefaultType", "Will", CurrentEntryType)
         ElseIf NewDefaultType = "Probate Only" Then
             NewDefaultType = "Probate"
-            Opt.SetStringValue("DefaultType", CurrentEntryType, "Probate")
+            Opt.SetStringValue("DefaultType", "Probate", CurrentEntryType)
         End If
 
         ' A selection kept across an options change wins only if it is still listed. "Letters of
@@ -467,7 +467,7 @@ Partial Public Class frmMain
         Else
             'if not set select probate
             ConRefIDOther.Type = "Will and Probate"
-            Opt.SetStringValue("DefaultType", CurrentEntryType, "Will and Probate")
+            Opt.SetStringValue("DefaultType", "Will and Probate", CurrentEntryType)
         End If
     End Sub
     ''' <summary>

@@ -167,8 +167,8 @@ Partial Public Class frmMain
         ' FirstTime keeps the start-up work to a single run.
         frmMain_Activated(sender, e)
 
+        Me.menProbate.Enabled = ProbateAvailable
         If ProbateAvailable = False Then
-            Me.menProbate.Enabled = False
             Me.tsbProbate.Enabled = False
             Me.tsbProbate.ToolTipText = "Create probate/will entries (See Help->Beta Testing if you want to assist in testing this new feature)"
         End If

@@ -171,6 +171,26 @@ Public Class ProbateMITests
     End Sub
 
     <Fact>
+    Public Sub AProbateChosenInTheSubTypeBoxIsSavedAsAProbateOnly()
+        Dim Main As frmMain = OpenMainWindow("07")
+        Try
+            ' The box is shown inside the main window, where the user opens its list.
+            Dim SubType As ComboBox = Member(Main, "ConRefIDOther.cmbType")
+            Assert.True(Main.RectangleToScreen(Main.ClientRectangle).Contains(SubType.RectangleToScreen(SubType.ClientRectangle)))
+            SubType.SelectedItem = "Probate"
+            Assert.Equal(EnumWillProbate.ProbateOnly, Editor(Main).ProbateWillMode)
+
+            SetText(AddPerson(Main, 1), "conWillProbateDate.txtDate2", "4 May 1860")
+            Save(Main)
+            Assert.Matches("0 @I1@ INDI\n(1 .*\n|2 .*\n)*1 PROB\n2 DATE 4 MAY 1860\n2 SOUR @S1@\n", Saved())
+            Assert.Matches("1 TITL Probate Thomas Brown 1860\n1 _TYPE Probate\n", Saved())
+            Assert.DoesNotContain("1 WILL", Saved())
+        Finally
+            CloseMainWindow()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AnInscriptionOfTwoPeopleIsSavedWithTheirDeathsAndBurials()
         Dim Main As frmMain = OpenMainWindow("08")
         Try
