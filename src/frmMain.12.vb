@@ -240,8 +240,11 @@ Partial Public Class frmMain
       If Index = -1 Then Exit While
       ' A line feed at position 0 has no preceding character, so it always gets a CR.
       If Index = 0 OrElse txtSourceText.Text.Substring(Index - 1, 1) <> vbCr Then
-        ' Insert a carriage return.
+        ' Insert a carriage return. Mono's Return types a bare line feed, and assigning Text puts
+        ' the caret at the start, so the caret is put back where the user was typing.
+        Dim Caret As Integer = txtSourceText.SelectionStart
         txtSourceText.Text = txtSourceText.Text.Insert(Index, vbCr)
+        txtSourceText.SelectionStart = If(Index < Caret, Caret + 1, Caret)
         Index += 1
       End If
       Index += 1
