@@ -471,12 +471,15 @@ Partial Public Class clsGEDCOMTree
     Public Function SuggestMarriedName(ByVal IndividualID As Long, ByVal ChosenDatestr As String, ByRef PotentialIDs As ArrayList, ByVal NameFormat As String) As String
         Dim ChosenDate As Date
         ' A bare four-digit year is taken as 1 January of that year, so "1881" becomes 1 Jan 1881.
-        ' Any other string goes through DateValue, which parses by the current culture and throws
-        ' if the string is not a date.
+        ' Any other string goes through DateValue, which parses by the current culture. A string
+        ' that is no date there, such as "1" or "185" typed on the way to a full date, gives the
+        ' name unmarried.
         If ChosenDatestr.Length = 4 And IsNumeric(ChosenDatestr) Then
             ChosenDate = DateSerial(CInt(ChosenDatestr), 1, 1)
-        Else
+        ElseIf IsDate(ChosenDatestr) Then
             ChosenDate = DateValue(ChosenDatestr)
+        Else
+            Return If(NameFormat = "1", NameSurnameForenames(IndividualID, False, True, ""), NameForenamesSurname(IndividualID, False, ""))
         End If
 
         Dim Marriages As List(Of StrucMarriageInfo)

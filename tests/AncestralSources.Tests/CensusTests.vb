@@ -310,4 +310,23 @@ Public Class CensusTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ADateTypedWithAutoTextOnGivesAWifeHerMarriedNameOnceItIsADate()
+        Dim Main As frmMain = OpenMainWindow()
+        Try
+            ChooseYear(Main, "1851")
+            AddPerson(Main, 1)
+            AddPerson(Main, 2)
+            Click(Main, "CmdAutoText")
+            ' The first digit of a date typed key by key is no date yet.
+            Dim CensusDate As TextBox = Member(Main, "txtcensusdate")
+            CensusDate.Text = "3"
+            Assert.Contains("Mary Sutcliffe,Wife,Mar", Main.GetSourceText)
+            CensusDate.Text = "30 MAR 1851"
+            Assert.Contains("Mary Hartley,Wife,Mar", Main.GetSourceText)
+        Finally
+            CloseMainWindow()
+        End Try
+    End Sub
+
 End Class
