@@ -45,6 +45,14 @@ Partial Public Class frmMain
         PrevDDLCountryIndex = -1
 
         DisplayCensusDatePanel()
+        ' Regions made in the dialog are added to the region list, which keeps its selection. Mono's
+        ' Items.Clear in DisplayCensusDatePanel raises no SelectedIndexChanged, so the record type's
+        ' handler, which builds the list, sees its old index again and does not run.
+        If ddlRecordType.SelectedIndex <> -1 Then
+            For Each Country As String In CensusSettings.AllCountries(ddlRecordType.SelectedItem)
+                If Not DDLCensusCountries.Items.Contains(Country) Then DDLCensusCountries.Items.Add(Country)
+            Next
+        End If
         ErrEntryDate.SetError(txtcensusdate, "")
 
         'If the record type has changed then update this on the main census panel
