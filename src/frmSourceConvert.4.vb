@@ -53,7 +53,9 @@ Partial Public Class frmSourceConvert
                 AutoText = CType(ddlAutoTemplate.SelectedItem, clsAutoText.clsAutoTextTemplate)
                 ' The count passed excludes the first row, which holds the headings, and the last
                 ' row. For example, 5 rows pass 3; with 2 or fewer rows, 0 is passed.
-                conRTF.TextPlain = AutoTextFunctions.ParseTextStringFromTemplate(AutoText, True, If(Me.GrdCensus.Rows.Count <= 2, 0, Me.GrdCensus.Rows.Count - 2), Me)
+                AutoTextGedcom = AutoTextFunctions.ParseTextStringFromTemplate(AutoText, True, If(Me.GrdCensus.Rows.Count <= 2, 0, Me.GrdCensus.Rows.Count - 2), Me)
+                conRTF.TextPlain = AutoTextGedcom
+                AutoTextRTF = conRTF.TextRTF
 
             End If
         End If
@@ -398,7 +400,10 @@ Partial Public Class frmSourceConvert
         ASLog.AddAmendTopLevelEntry(clsLog.EntryTypesEnum.asSourceEdit, conFilter.SelectedSourceID, "", True)
 
         If ConvertRTF Then
-            GL.replaceSourceText(conFilter.SelectedSourceID, conRTF.TextPlain.TrimEnd)
+            ' Mono's RichTextBox drops the census table and the linked names of the template's text,
+            ' so there the template's text is saved while the box holds just what the template put in,
+            ' its lines ending in CRLF as the box gives them (lines read from AutoText.xml end in LF).
+            GL.replaceSourceText(conFilter.SelectedSourceID, If(RunningOnMono AndAlso conRTF.TextRTF = AutoTextRTF, AutoTextGedcom.Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf), conRTF.TextPlain).TrimEnd)
             ASLog.AddSubEntry(clsLog.EntryTypesEnum.asSourceEdit, conFilter.SelectedSourceID, clsLog.EntryTypesEnum.asSourceConvertedToRTF, "")
         End If
 

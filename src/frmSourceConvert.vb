@@ -84,6 +84,8 @@ Partial Public Class frmSourceConvert
     Dim ConvertRTF As Boolean = True  'only convert text if it has changed
     Dim FitClicked As Boolean = False 'when true then don't need to confirm correct page is displayed because FIT forces correct display
     Dim PreviousCountry As String = "" 'used to identify when the country changes
+    Dim AutoTextGedcom As String = "" 'the template's text last put into the rich text box
+    Dim AutoTextRTF As String = "" 'the box's RTF just after that
     ''' <summary>
     ''' Set once when the form is built, before InitializeComponent runs. DeviceDpi is 96 at 100%
     ''' scaling and 144 at 150%, so moving from the first monitor to the second changes the ratio
