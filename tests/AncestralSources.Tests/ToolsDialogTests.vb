@@ -150,19 +150,34 @@ Public Class ToolsDialogTests
     Public Sub SourceConvertSplitsLineFeedOnlyCensusTextIntoGridRows()
         Dim FileName As String = Nothing
         Dim Main As frmMain = OpenMainWindow(FileName)
+        ' An old-style source text, heading and reference line; the screen lists only sources with text.
+        GL.AddTextNodesBelowAfterReplace(GL.sources(1), clsGEDCOMTree.enumAddTextNodeType.Below, "TEXT", "1881 Census Halifax" & vbCrLf & "Reference: RG11/4400 folio 5 page 3")
         Dim Rows As List(Of String) = Nothing
-        RunMenu(Of frmSourceConvert)(Main, "menSourceConvert_Click",
+        Dim Shown = RunMenu(Of frmSourceConvert)(Main, "menSourceConvert_Click",
             Sub(Dialog)
                 ' The menu shows the default instance, which the note editor and grid undo reach.
                 Assert.Same(Dialog, Member(MyForms, "frmSourceConvert"))
-                Dim Text As String = String.Join(vbLf, {"William Hartley  Head  Mar  61  Wool Comber  Halifax",
+                Dim Sources As ComboBox = Member(Dialog, "conFilter.ddlSources")
+                Sources.SelectedItem = Sources.Items.Cast(Of strucListbox).First(Function(I) I.Data.Contains("1881 Census Halifax"))
+                ' The source's text as Mono's text box holds it, with lone LF line ends; Scan reads it.
+                CType(Member(Dialog, "TabSourceText"), TabControl).SelectedIndex = 0
+                CType(Member(Dialog, "txtOriginal"), TextBox).Text = String.Join(vbLf, {"Name  Relation  Cond  Age  Occupation  Born",
+                                                        "William Hartley  Head  Mar  61  Wool Comber  Halifax",
                                                         "Mary Hartley  Wife  Mar  58  Weaver  Heptonstall",
                                                         "John Hartley  Son  Unm  35  Weaver  Halifax"})
-                GetType(frmSourceConvert).GetMethod("ConvertCensusSourceToTable", Flags).Invoke(Dialog, {Text, True})
+                CType(Member(Dialog, "cmdScan"), Button).PerformClick()
                 Dim Grid As DataGridView = Member(Dialog, "GrdCensus")
                 Rows = Grid.Rows.Cast(Of DataGridViewRow).Where(Function(R) Not R.IsNewRow).Select(Function(R) CStr(R.Cells(0).Value)).ToList
+                ' The Auto list offers the shipped rich-text census template, whose text Save writes.
+                Assert.Equal("Default", CType(Member(Dialog, "ddlAutoTemplate"), ComboBox).Text)
+                CType(Member(Dialog, "cmdConfirm"), Button).PerformClick()
             End Sub)
-        Assert.Equal({"William Hartley", "Mary Hartley", "John Hartley"}, Rows.ToArray)
+        Assert.Equal({"Name", "William Hartley", "Mary Hartley", "John Hartley"}, Rows.ToArray)
+        Assert.Empty(Shown)
+        Dim Lines As String() = File.ReadAllLines(FileName)
+        Assert.Contains("2 CONT <row> <rec=1,""William Hartley"",text> | Head | Mar | 61 | Wool Comber | Halifax </row>", Lines)
+        Assert.Contains("2 CONT <row> <rec=2,""Mary Hartley"",text> | Wife | Mar | 58 | Weaver | Heptonstall </row>", Lines)
+        Assert.Equal(2, Lines.Count(Function(L) L = "2 SOUR @S1@"))
         Finish(Main)
     End Sub
 
