@@ -121,7 +121,7 @@ Public Class CensusTests
             Assert.Equal({"4", "Wool Comber"}, {CStr(Census(ColAge, 2).Value), CStr(Census(ColOccupation, 0).Value)})
             SetText(Main, "ConPlaceAddress.TxtPlace", "Halifax, Yorkshire, England")
             SetText(Main, "ConPlaceAddress.CombAddresses", "12 Mill Lane")
-            Click(Main, "CmdAutoText")
+            ChooseAutoText(Main)
             Assert.Contains("John Hartley,Head,Mar,35,M,Wool Comber", Main.GetSourceText)
 
             Save(Main)
@@ -252,7 +252,7 @@ Public Class CensusTests
             ChooseYear(Main, "1851")
             AddPerson(Main, 1)
             AddPerson(Main, 2)
-            Click(Main, "CmdAutoText")
+            ChooseAutoText(Main)
             ' The first digit of a date typed key by key is no date yet.
             Dim CensusDate As TextBox = Member(Main, "txtcensusdate")
             CensusDate.Text = "3"

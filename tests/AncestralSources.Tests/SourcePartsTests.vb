@@ -276,7 +276,7 @@ Public Class SourcePartsTests
             AddPeopleToCensus(Main, 1)
             Assert.Equal("Census 1911 Leeds, Yorkshire, England RG14 (John Smith)", Title.Text)
 
-            AnswerMessageBoxes(Sub() Invoke(Main, "CmdAutoText_Click", Nothing, EventArgs.Empty))
+            AnswerMessageBoxes(Sub() ChooseAutoText(Main))
             Dim Text As String = Main.GetSourceText
             Assert.Contains("1911 Census, UK", Text)
             Assert.Contains("Reference: RG14", Text)

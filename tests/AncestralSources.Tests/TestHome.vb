@@ -129,6 +129,19 @@ Public Module TestHome
     End Sub
 
     ''' <summary>
+    ''' Presses Auto as the user does. Where it opens its menu of templates (census has a plain and
+    ''' a rich text Default), the plain text Default is chosen from it.
+    ''' </summary>
+    Public Sub ChooseAutoText(Main As frmMain)
+        Click(Main, "CmdAutoText_Click")
+        Dim Menu As ContextMenuStrip = Member(Main, "ContextMenuAutoText")
+        If Menu.Visible Then
+            Menu.Items.Cast(Of ToolStripItem).First(Function(Item) Not CType(Item.Tag, clsAutoText.clsAutoTextTemplate).RTF).PerformClick()
+            Menu.Close()
+        End If
+    End Sub
+
+    ''' <summary>
     ''' Clicks the named button, menu or toolbar item, link or check box as the user does. A name
     ''' ending in _Click is a handler of Owner's, run as its menu item's Click runs it, with the item
     ''' named MenuItem as sender.
