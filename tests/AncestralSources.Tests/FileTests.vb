@@ -105,24 +105,6 @@ Public Class FileTests
         CommandLineArguments = ParseCommandLine() ' as a start with no arguments
     End Sub
 
-    ''' <summary>
-    ''' Runs Action and closes each frmUpdates it shows, returning their titles.
-    ''' </summary>
-    Private Shared Function CloseUpdateForms(Action As Action) As List(Of String)
-        Dim Titles As New List(Of String)
-        Using Ticker As New Timer With {.Interval = 100}
-            AddHandler Ticker.Tick, Sub()
-                                        For Each Shown As frmUpdates In Application.OpenForms.OfType(Of frmUpdates).Where(Function(U) U.Visible).ToList
-                                            Titles.Add(Shown.Controls.Find("LabTitle", True)(0).Text)
-                                            Shown.Close()
-                                        Next
-                                    End Sub
-            Ticker.Start()
-            Action()
-        End Using
-        Return Titles
-    End Function
-
     <Fact>
     Public Sub UpdateCheckShowsANewerVersionAndSaysWhenUpToDate()
         LoadStartUpObjects()
@@ -138,8 +120,8 @@ Public Class FileTests
 
             Dim Ours() As String = GetApplicationProductVersion().Split("."c)
             Served = (CInt(Ours(0)) + 1) & ".0.0"
-            Dim Titles As List(Of String) = Nothing
-            Assert.Empty(AnswerMessageBoxes(Sub() Titles = CloseUpdateForms(Sub() Click(F, "menUpdates_Click"))))
+            Dim Titles As New List(Of String)
+            Assert.Empty(WithDialog(Of frmUpdates)(Sub() Click(F, "menUpdates_Click"), Sub(Shown) Titles.Add(Shown.Controls.Find("LabTitle", True)(0).Text)))
             Assert.Equal({"Ancestral Sources v" & Served & " is now available to download."}, Titles)
 
             Served = String.Join(".", Ours)

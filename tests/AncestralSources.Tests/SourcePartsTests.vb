@@ -48,29 +48,6 @@ Public Class SourcePartsTests
     End Sub
 
     ''' <summary>
-    ''' Runs Action and hands each dialog of type T that it opens to Answer, which fills it in and
-    ''' closes it as a user would (or it is closed); message boxes meanwhile are answered OK. Returns
-    ''' their texts.
-    ''' </summary>
-    Private Shared Function WithDialog(Of T As Form)(Action As Action, Answer As Action(Of T)) As List(Of String)
-        Dim Answered As New List(Of Form)
-        Using Ticker As New Timer With {.Interval = 200}
-            AddHandler Ticker.Tick, Sub()
-                                        For Each Dialog As T In Application.OpenForms.OfType(Of T).ToList
-                                            If Dialog.Visible AndAlso Not Answered.Contains(Dialog) Then
-                                                Answered.Add(Dialog)
-                                                Answer(Dialog)
-                                                ' A dialog that refused the answer is closed, so the test never waits.
-                                                If Dialog.Visible Then Dialog.Close()
-                                            End If
-                                        Next
-                                    End Sub
-            Ticker.Start()
-            Return AnswerMessageBoxes(Action)
-        End Using
-    End Function
-
-    ''' <summary>
     ''' A plain picture as a PNG, or as a JPEG carrying an EXIF Orientation tag.
     ''' </summary>
     Private Shared Function ImageFile(Name As String, Optional Orientation As Byte = 0) As String

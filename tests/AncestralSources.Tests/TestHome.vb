@@ -165,6 +165,29 @@ Public Module TestHome
     End Sub
 
     ''' <summary>
+    ''' Runs Action and hands each dialog of type T that it opens to Answer, which fills it in and
+    ''' closes it as a user would (or it is closed); message boxes meanwhile are answered OK. Returns
+    ''' their texts.
+    ''' </summary>
+    Public Function WithDialog(Of T As Form)(Action As Action, Answer As Action(Of T)) As List(Of String)
+        Dim Answered As New List(Of Form)
+        Using Ticker As New Timer With {.Interval = 200}
+            AddHandler Ticker.Tick, Sub()
+                                        For Each Dialog As T In Application.OpenForms.OfType(Of T).ToList
+                                            If Dialog.Visible AndAlso Not Answered.Contains(Dialog) Then
+                                                Answered.Add(Dialog)
+                                                Answer(Dialog)
+                                                ' A dialog that refused the answer is closed, so the test never waits.
+                                                If Dialog.Visible Then Dialog.Close()
+                                            End If
+                                        Next
+                                    End Sub
+            Ticker.Start()
+            Return AnswerMessageBoxes(Action)
+        End Using
+    End Function
+
+    ''' <summary>
     ''' Runs the main window's menu handler and, once a dialog of type T shows, Work on it. The
     ''' dialog is closed in any case (its questions answered OK), so a failing Work cannot block.
     ''' Returns the texts of the message boxes shown meanwhile.
@@ -172,22 +195,15 @@ Public Module TestHome
     Public Function RunMenu(Of T As Form)(Main As frmMain, Handler As String, Work As Action(Of T)) As List(Of String)
         Dim Done As Boolean = False
         Dim Failure As Exception = Nothing
-        Dim Shown As List(Of String)
-        Using Ticker As New Timer With {.Interval = 100}
-            AddHandler Ticker.Tick, Sub()
-                                        For Each Dialog As T In Application.OpenForms.OfType(Of T).Where(Function(D) D.Visible And Not Done).ToList
-                                            Done = True
-                                            Try
-                                                Work(Dialog)
-                                            Catch ex As Exception
-                                                Failure = ex
-                                            End Try
-                                            If Dialog.Visible Then Dialog.Close()
-                                        Next
-                                    End Sub
-            Ticker.Start()
-            Shown = AnswerMessageBoxes(Sub() Click(Main, Handler))
-        End Using
+        Dim Shown As List(Of String) = WithDialog(Of T)(Sub() Click(Main, Handler),
+                                                         Sub(Dialog)
+                                                             Done = True
+                                                             Try
+                                                                 Work(Dialog)
+                                                             Catch ex As Exception
+                                                                 Failure = ex
+                                                             End Try
+                                                         End Sub)
         Assert.True(Done)
         If Failure IsNot Nothing Then Throw New Exception(GetType(T).Name & ": " & Failure.ToString, Failure)
         Return Shown

@@ -23,10 +23,6 @@ Public Class ToolsDialogTests
         Return Main
     End Function
 
-    Private Shared Sub Finish(Main As frmMain)
-        CloseMainWindow(Main)
-    End Sub
-
     <Fact>
     Public Sub FlagBatchAddWritesTheFlagToEveryPersonOfTheSource()
         Dim FileName As String = Nothing
@@ -49,7 +45,7 @@ Public Class ToolsDialogTests
         Dim Lines As String() = File.ReadAllLines(FileName)
         Assert.Equal(3, Lines.Count(Function(L) L = "1 _FLGS"))
         Assert.Equal(3, Lines.Count(Function(L) L = "2 __CENSUS1881 In 1881 census"))
-        Finish(Main)
+        CloseMainWindow(Main)
     End Sub
 
     <Fact>
@@ -75,7 +71,7 @@ Public Class ToolsDialogTests
         Dim Lines As String() = File.ReadAllLines(FileName)
         Assert.Equal(2, Lines.Count(Function(L) L = "2 ADDR High Street"))
         Assert.DoesNotContain("2 ADDR High St", Lines)
-        Finish(Main)
+        CloseMainWindow(Main)
     End Sub
 
     <Fact>
@@ -110,7 +106,7 @@ Public Class ToolsDialogTests
         Assert.Contains("2 CONT <row> <rec=1,""William Hartley"",text> | Head | Mar | 61 | Wool Comber | Halifax </row>", Lines)
         Assert.Contains("2 CONT <row> <rec=2,""Mary Hartley"",text> | Wife | Mar | 58 | Weaver | Heptonstall </row>", Lines)
         Assert.Equal(2, Lines.Count(Function(L) L = "2 SOUR @S1@"))
-        Finish(Main)
+        CloseMainWindow(Main)
     End Sub
 
 End Class
