@@ -181,11 +181,11 @@ Partial Public Class frmMain
 
         EnableDisableSelectIndividualButton()
 
-        ' The individual from the command line is applied on every rebuild, including after a
-        ' reload; -1 means none was given.
+        ' The individual from the command line is applied on every rebuild except a reload,
+        ' which keeps the restored selection; -1 means none was given.
         Dim NewSelectedIndividual As Long = CommandLineArguments.IndividualID
 
-        If NewSelectedIndividual > -1 Then
+        If NewSelectedIndividual > -1 AndAlso Not Reloading Then
 
             lstAllIndividuals.SelectedIndex = ModListboxFunctions.ListboxFindValue(lstAllIndividuals, NewSelectedIndividual)
 
