@@ -844,12 +844,12 @@ Public Class ASIndividualNameID
                     namecreated = True
                 End If
             ' Result is the forenames plus a space and the initials. The space is left out when
-            ' there are no initials. namecreated stays False here, so the informant blanking at
-            ' the end does not apply.
+            ' there are no initials.
             Case "GN_INIT"
                 If Modifier = "" Or Modifier = "CAPS" Or Modifier = "PERIODS" Or Modifier = "CAPSPERIODS" Then
                     Dim inits As String = GL.NameInitials(-1, Modifier = "PERIODS" Or Modifier = "CAPSPERIODS", True, t)
                     name = GL.NameForenames(-1, Modifier = "CAPS" Or Modifier = "CAPSPERIODS", True, False, t) & IIf(inits = "", "", " " & inits)
+                    namecreated = True
                 End If
 
             Case "INIT"
@@ -1312,11 +1312,11 @@ Public Class ASIndividualNameID
     End Sub
 
     ''' <summary>
-    ''' Only IDs above 0 produce text. ID 0, -1 and name-only IDs return an empty string.
+    ''' Only IDs above -1 produce text. -1 and name-only IDs return an empty string.
     ''' </summary>
     Function NameForenamesSurnameID() As String
         ' Return the name of this individual including ID if appropriate
-        If _IndividualID > 0 Then
+        If _IndividualID > -1 Then
             Return GL.NameForenamesSurnameID(_IndividualID, Me.CustomID, TxtName.Text)
         Else
             Return ""
