@@ -806,6 +806,7 @@ Public Class ASLinkedIndividuals
                 CurrentInd = thisAssoc.IndID
                 txtName.Text = thisAssoc.IndName
                 Me.txtDescription.Text = thisAssoc.Description
+                Me.txtDescription2.Text = thisAssoc.Description2
                 TxtNote.Text = thisAssoc.Note
 
                 If thisAssoc.DescEdited = True Then
@@ -817,6 +818,12 @@ Public Class ASLinkedIndividuals
                     OriginalDescription = txtDescription.Text
                     OriginalUnParsedDescription = thisAssoc.OriginalUnParsedDescription
                 End If
+                If thisAssoc.Desc2Edited = True Then
+                    OriginalDescription2 = "FDGSSDFGwer"
+                Else
+                    OriginalDescription2 = txtDescription2.Text
+                    OriginalUnParsedDescription2 = thisAssoc.OriginalUnParsedDescription2
+                End If
                 If thisAssoc.NoteEdited = True Then
                     OriginalNote = "FDGSSDFGwer"
                 Else
@@ -824,12 +831,10 @@ Public Class ASLinkedIndividuals
                     OriginalUnParsedNote = thisAssoc.OriginalUnparsedNote
                 End If
 
-                ' Re-parses only the fields not marked as edited, for this entry's individual. The
-                ' baselines are then reset so that later individual changes are compared against
-                ' what is now shown.
+                ' Re-parses only the fields not marked as edited, for this entry's individual, and
+                ' makes what they now show their baseline. Edited fields keep the mismatch, so an
+                ' update keeps them as edited.
                 Me.UpdateDescriptionAndNoteKeywords(thisAssoc.IndID, False)
-                OriginalDescription = txtDescription.Text
-                OriginalNote = TxtNote.Text
                 CmdDelete.Enabled = True
                 cmdSave.Text = "&Update"
             End If
@@ -922,8 +927,9 @@ Public Class ASLinkedIndividuals
             ' With index 2, a group of three or more names such as "A, B, C" becomes "A, B and C".
             ' A group with one name is left as it is.
             If Count(TextDescription.IndexOf(Text)) > 1 And index = 2 Then
-                Text = Text.Substring(0, Text.LastIndexOf(", ")) + " and " + Text.Substring(Text.LastIndexOf(", ") + 2) + RTFNormalOFF
+                Text = Text.Substring(0, Text.LastIndexOf(", ")) + " and " + Text.Substring(Text.LastIndexOf(", ") + 2)
             End If
+            If Parameter = "*" Then Text += RTFNormalOFF
 
             If Not FinalText = "" Then FinalText += vbNewLine
             FinalText += Text
