@@ -13,13 +13,13 @@ Public Class ASNote
             Return _Label
         End Get
         Set(value As String)
-            _Label = value
-            ' The hint is written only while _Text is empty. SelectAll leaves it highlighted, so
-            ' the first keystroke replaces it.
-            If _Text = "" Then
-                txtNote.Text = _Label
+            ' The hint is written only while the box is empty or shows the previous hint. SelectAll
+            ' leaves it highlighted, so the first keystroke replaces it.
+            If txtNote.Text = "" Or txtNote.Text = _Label Then
+                txtNote.Text = value
                 txtNote.SelectAll()
             End If
+            _Label = value
         End Set
     End Property
     Public ReadOnly Property Notetext As String
@@ -44,7 +44,7 @@ Public Class ASNote
         End Get
     End Property
     Public Sub Clear()
-        txtNote.Text = ""
+        txtNote.Text = _Label
     End Sub
     Private Sub ASNote_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.DoubleBuffered = True
