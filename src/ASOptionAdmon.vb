@@ -11,7 +11,6 @@ Public Class ASOptionAdmon
         Set(ByVal value As Boolean)
             If Not chkAdmon.Checked = value Then
                 chkAdmon.Checked = value
-                RaiseEvent ValueAdmonChanged()
             End If
 
         End Set
