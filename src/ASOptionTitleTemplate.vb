@@ -214,7 +214,7 @@ Public Class ASOptionTitleTemplate
         Dim ExampleByFormat As String = txtTemplate.Text
         ' Whether the image-info placeholder is filled depends on the caption text set by Type.
         ' Changing a caption changes this result.
-        If GrpTitle.Text.ToLower.Contains("image title") Then ExampleByFormat = ExampleByFormat.Replace("{IMAGEINFO}", "Optional image info goes here")
+        If GrpTitle.Text.ToLower.Contains("image/media record title") Then ExampleByFormat = ExampleByFormat.Replace("{IMAGEINFO}", "Optional image info goes here")
         ' A Label treats a single "&" as a mnemonic prefix, so each "&" is doubled to show it
         ' literally.
         If AutoTextFunctions IsNot Nothing Then LabExample.Text = "Example: " & Replace(CStr(AutoTextFunctions.ParseTitle(_SourceType, ExampleByFormat, True)), "&", "&&")
@@ -231,7 +231,7 @@ Public Class ASOptionTitleTemplate
     ''' </summary>
     Private Sub DisplayKeywordMenus(SourceType As String)
         Dim ImageTitle As Boolean = False
-        If GrpTitle.Text.ToLower.Contains("image title") Then ImageTitle = True
+        If GrpTitle.Text.ToLower.Contains("image/media record title") Then ImageTitle = True
         If AutoTextFunctions IsNot Nothing Then
             ' Clearing first stops repeated Type changes from stacking duplicate items.
             MnuKeywords.Items.Clear()
