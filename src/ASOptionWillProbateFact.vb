@@ -125,11 +125,11 @@ Partial Public Class ASOptionWillProbateFact
       BackColor = AncestralSourcesGlobals.ColourSchemeCurrent.ColourSubPanel
     End If
 
-    ' This runs at Load, so a fact type set before the control loads is replaced by attribute.
-    ' Both inputs stay disabled until the usage selection changes.
-    ddlFactType.SelectedIndex = 0
-    ddlFactType.Enabled = False
-    txtFactName.Enabled = False
+    ' This runs at Load, so attribute is chosen only when no fact type has been set yet.
+    ' Both inputs follow the current usage selection.
+    If ddlFactType.SelectedIndex < 0 Then ddlFactType.SelectedIndex = 0
+    ddlFactType.Enabled = (ddlFactUsage.SelectedIndex > 0)
+    txtFactName.Enabled = (ddlFactUsage.SelectedIndex > 0)
 
     ' The handler ignores its arguments, so Nothing is passed for both.
     ASOptionWillProbateFact_Resize(Nothing, Nothing)
