@@ -307,7 +307,7 @@ Public Class ASPlaceAddressControl
                 End If
             End If
             If Not frmMain.ConInformant Is Nothing Then
-                If Not Me Is frmMain.ConInformant.conInformantPlace Then
+                If Not Me Is frmMain.ConInformant.conInformantPlace.ConPlaceAddress Then
                     AddExtraTemporaryAddressFromControl(frmMain.ConInformant.conInformantPlace.ConPlaceAddress)
                 End If
             End If
@@ -470,6 +470,7 @@ Public Class ASPlaceAddressControl
     End Sub
     Private Sub cmdChurchFlatButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdChurchFlatButton.Click
         ChurchChecked = Not ChurchChecked
+        chkChurch_CheckedChanged(sender, e)
     End Sub
     Public Sub SetColours()
         ' ReadOnly, rather than a disabled box, leaves the place text selectable. Label colours
