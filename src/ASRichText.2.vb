@@ -212,7 +212,7 @@ Partial Public Class ASRichText
             Dim DefaultFontChanged As Boolean = False
             ' Is compares references, not values, so an equal but separate Font object still
             ' counts as changed.
-            If rtfSource.Font IsNot DefaultFontVal Then
+            If value IsNot DefaultFontVal Then
                 DefaultFontChanged = True
             End If
             DefaultFontVal = value
@@ -263,8 +263,11 @@ Partial Public Class ASRichText
         Set(ByVal value As String)
             ' This keeps a programmatic RTF assignment from raising TextUpdated.
             IgnoreRTFUpdate = True
-            rtfSource.Rtf = value
-            IgnoreRTFUpdate = False
+            Try
+                rtfSource.Rtf = value
+            Finally
+                IgnoreRTFUpdate = False
+            End Try
         End Set
     End Property
 
@@ -573,16 +576,18 @@ Partial Public Class ASRichText
             Dim combo As ComboBox = CType(sender, ComboBox)
             Using brush As New SolidBrush(e.ForeColor)
                 Dim cmbFont As Font = e.Font
-                cmbFont = New Font(combo.Items(e.Index).ToString, cmbFont.Size)
-                Dim FontType As ModFontInformation.PanoseFontFamilyTypes = ModFontInformation.PanoseFontFamilyType(e.Graphics, cmbFont)
-                ' Pictorial or unclassified families are drawn in the list's own font, so their
-                ' names stay readable.
-                If FontType = ModFontInformation.PanoseFontFamilyTypes.PAN_FAMILY_PICTORIAL Or FontType = ModFontInformation.PanoseFontFamilyTypes.PAN_ANY Then
-                    cmbFont = e.Font
-                End If
-                e.DrawBackground()
-                e.Graphics.DrawString(combo.Items(e.Index).ToString, cmbFont, brush, e.Bounds)
-                e.DrawFocusRectangle()
+                Using itemFont As New Font(combo.Items(e.Index).ToString, cmbFont.Size)
+                    cmbFont = itemFont
+                    Dim FontType As ModFontInformation.PanoseFontFamilyTypes = ModFontInformation.PanoseFontFamilyType(e.Graphics, cmbFont)
+                    ' Pictorial or unclassified families are drawn in the list's own font, so their
+                    ' names stay readable.
+                    If FontType = ModFontInformation.PanoseFontFamilyTypes.PAN_FAMILY_PICTORIAL Or FontType = ModFontInformation.PanoseFontFamilyTypes.PAN_ANY Then
+                        cmbFont = e.Font
+                    End If
+                    e.DrawBackground()
+                    e.Graphics.DrawString(combo.Items(e.Index).ToString, cmbFont, brush, e.Bounds)
+                    e.DrawFocusRectangle()
+                End Using
             End Using
         End If
     End Sub
@@ -600,8 +605,9 @@ Partial Public Class ASRichText
             Try
                 ' Families that throw when a 12 pt font is built from them are left out of the
                 ' list.
-                Dim TestingFont As New Font(rtfFontFamily, 12, GraphicsUnit.Point)
-                cmbFontList.Items.Add(rtfFontFamily.Name)
+                Using TestingFont As New Font(rtfFontFamily, 12, GraphicsUnit.Point)
+                    cmbFontList.Items.Add(rtfFontFamily.Name)
+                End Using
             Catch ex As Exception
 
             End Try
