@@ -37,9 +37,11 @@ Partial Public Class ASRichText
                     Do
                         findStart = rtfHidden.Rtf.IndexOf("\qr", findStart)
                         If findStart <> -1 Then
-                            If findStart = 0 OrElse rtfHidden.Rtf.Substring(findStart - 1, 0) <> "\" Then
+                            If findStart = 0 OrElse rtfHidden.Rtf.Substring(findStart - 1, 1) <> "\" Then
                                 rtfHidden.Rtf = rtfHidden.Rtf.Remove(findStart, 3)
                                 rtfHidden.Rtf = rtfHidden.Rtf.Insert(findStart, "\qj")
+                            Else
+                                findStart += 3
                             End If
                         Else
                             Exit Do
@@ -395,11 +397,11 @@ Partial Public Class ASRichText
 
             ' After an insert, pos lands on the same "|". The next search finds it preceded by "\"
             ' and steps over it, so each unescaped pipe gets exactly one backslash.
-            pos = 1
+            pos = 0
             Do
                 pos = FHString.IndexOf("|", pos)
                 If pos <> -1 Then
-                    If pos = 0 Or FHString.Substring(pos - 1, 1) <> "\" Then
+                    If pos = 0 OrElse FHString.Substring(pos - 1, 1) <> "\" Then
                         FHString = FHString.Insert(pos, "\")
                     End If
                     pos += 1
@@ -584,6 +586,7 @@ Partial Public Class ASRichText
             e.IsInputKey = False
         Else
             If e.KeyCode = Keys.V And e.Modifiers = (Keys.Shift Or Keys.Control) Then
+                PreviewHandled = True
                 menPasteUnformatted_Click(Nothing, Nothing)
                 e.IsInputKey = False
             ElseIf e.Modifiers = Keys.Control And e.KeyCode = Keys.Z Then
@@ -703,20 +706,20 @@ Partial Public Class ASRichText
 
     Private Sub ContextMenuStrip1_Opening(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles menRTFcontext.Opening
         menCopy.Enabled = rtfSource.SelectedText.Length > 0
-        ' Paste starts enabled only for RTF in a writable box. Any plain text or HTML on the
-        ' clipboard then enables it too.
+        ' Paste starts enabled only for RTF in a writable box. In a writable box, any plain text
+        ' or HTML on the clipboard then enables it too.
         menCut.Enabled = (rtfSource.SelectedText.Length > 0) And (rtfSource.ReadOnly = False)
         menPaste.Enabled = (Clipboard.ContainsText(TextDataFormat.Rtf) And rtfSource.ReadOnly = False)
 
         If Clipboard.ContainsText() = True Then
             menPasteUnformatted.Enabled = True
-            menPaste.Enabled = True
+            menPaste.Enabled = (rtfSource.ReadOnly = False)
         Else
             menPasteUnformatted.Enabled = False
         End If
         If Clipboard.ContainsText(TextDataFormat.Html) Then
             menPasteWebsite.Visible = True
-            menPaste.Enabled = True
+            menPaste.Enabled = (rtfSource.ReadOnly = False)
         Else
             menPasteWebsite.Visible = False
         End If
