@@ -148,6 +148,7 @@ Partial Public Class ASRichText
         pos = rtfString.IndexOf(" ", pos)
         pos += 1
         pos2 = rtfString.IndexOf("}}}", pos)
+        If pos2 <= -1 Then Exit Sub
         LinkText = rtfString.Substring(pos, pos2 - pos)
         ' The link text must end within the last 8 characters of the selected RTF; otherwise the
         ' selection does not reach the end of the link.
@@ -205,9 +206,9 @@ Partial Public Class ASRichText
                 ' The selection is rewritten only when something changed.
                 If newrtf <> rtfSource.SelectedRtf Then rtfSource.SelectedRtf = newrtf
 
-                frmWeb.Close()
-                frmWeb.Dispose()
             End If
+            frmWeb.Close()
+            frmWeb.Dispose()
             ImageViewerVisibleCheckAfter()
 
         End If
