@@ -130,9 +130,9 @@ Public Class ASSourcePicker
 
             'Create list of individuals associated with the sources
             Dim strucListboxItem As strucListbox
-            ' More than one item is required. The -2 entry is skipped, so "All Sources..." gives
+            ' At least one item is required. The -2 entry is skipped, so "All Sources..." gives
             ' the union over every listed source, with no duplicates.
-            If ddlSources.Items.Count > 1 And ddlSources.SelectedItem IsNot Nothing Then
+            If ddlSources.Items.Count > 0 And ddlSources.SelectedItem IsNot Nothing Then
                 strucListboxItem = DirectCast(ddlSources.SelectedItem, strucListbox)
                 If strucListboxItem.Value = -2 Then
                     'Then the Selection is All Sources and ddlSources.SelectedIndex <> 0
@@ -392,6 +392,8 @@ Public Class ASSourcePicker
                                 Else
                                     st = PlainText.Trim
                                 End If
+                            Else
+                                st = PlainText.Trim
                             End If
                         Next
 
