@@ -54,9 +54,9 @@ Public Class ASSourceTemplateField
     Public Property FieldValue() As String
         Get
             ' The setter writes both controls, so they hold the same text until one is edited.
-            ' Visible is False while the control or a parent is hidden, which makes the combo text
-            ' the one returned.
-            Return CStr(IIf(Me.txtFieldValue.Visible = True, Me.txtFieldValue.Text, Me.cmbFieldValue.Text))
+            ' The combo text is returned once a list has been assigned, whether or not the field is
+            ' currently shown.
+            Return CStr(IIf(_EnumList Is Nothing, Me.txtFieldValue.Text, Me.cmbFieldValue.Text))
         End Get
         Set(value As String)
             Me.txtFieldValue.Text = value
