@@ -14,7 +14,7 @@ Public Class ASTextBoxButtonCell
         ' The cast holds only because EditType names this control; any other editor type would
         ' throw here.
         Dim ctl As ASTextBoxButtonEditingControl = CType(DGV.EditingControl, ASTextBoxButtonEditingControl)
-        ctl.txtTextBox.Text = CStr(Value)
+        ctl.txtTextBox.Text = If(IsDBNull(Value), "", CStr(Value))
         ' Select all existing text so typing replaces it; Nothing converts to an empty string and
         ' selects nothing.
         If ctl.txtTextBox.Text <> "" Then
