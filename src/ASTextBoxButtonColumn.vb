@@ -13,7 +13,7 @@ Public Class ASTextBoxButtonColumn
     Set(value As DataGridViewCell)
       ' Nothing passes; any template that fails the type check throws rather than replacing the
       ' current one.
-      If value IsNot Nothing AndAlso Not value.[GetType]().IsAssignableFrom(GetType(ASTextBoxButtonCell)) Then
+      If value IsNot Nothing AndAlso Not GetType(ASTextBoxButtonCell).IsAssignableFrom(value.[GetType]()) Then
         Throw New InvalidCastException("Must be an ASTextBoxButtonControl")
       End If
       MyBase.CellTemplate = value
