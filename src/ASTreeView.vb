@@ -224,7 +224,7 @@ Public Class ASTreeView
         ElseIf IndividualGender = "F" Then
             CreateNode.ForeColor = ColourTreeFemale
         End If
-        CreateNode.Tag = New NodeInfo(IndID, True, IndividualGender)
+        CreateNode.Tag = New NodeInfo(IndID, False, IndividualGender)
         CreateNode.ContextMenuStrip = ContextMenuAddIndividualTree
         ' Keyed by individual, so a later node for the same person replaces the earlier entry.
         ' Highlighting and renaming then reach only the newest node.
@@ -504,7 +504,7 @@ Public Class ASTreeView
         ' Unchecking nodes inside ClearCheckedNodes raises this event again. The flag makes the
         ' handler do nothing then. Without it, the handler would remove keys from
         ' IndividualsChecked while that loop is enumerating them, which throws.
-        If Not _InClearCheckedNodes Then
+        If Not _InClearCheckedNodes AndAlso e.Node.Tag IsNot Nothing Then
             If e.Node.Checked Then
                 ' Only nodes with no background colour can be checked. Highlighted nodes, already
                 ' added to the entry, are unchecked at once. That re-raises this event, and the
