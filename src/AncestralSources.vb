@@ -175,7 +175,7 @@ Public Class clsCensus
         Opt.AddCensusImagePathToList(RecordType & "_" & Country & "_" & Year & "_CopyTo", ImageFolder, False, False)
         If Not CurrentIsProject Then
             Dim countryyear As String = Country & "_" & Year & "_CopyTo"
-            If RecordType.ToLower <> "census" Then countryyear = RecordType & "_" & countryyear
+            countryyear = RecordType & "_" & countryyear
             Registry.SetValue(ASRegistryRoot, countryyear, ImageFolder)
         End If
     End Sub
