@@ -282,7 +282,7 @@ Public Class FrmNewIndividual
                 If CheckFamilyID = -1 Then
                     CheckFamilyID = i
                 Else
-                    If CheckFamilyID <> tmpIndividualsFamilies.FamilyID Then
+                    If IndividualsFamilies.Item(CheckFamilyID).FamilyID <> tmpIndividualsFamilies.FamilyID Then
                         'There is not just one family that the individual belongs to
                         ConsistantFamilyID = True
                         Exit For
