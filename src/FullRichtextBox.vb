@@ -19,7 +19,7 @@ Friend Class FullRichtextBox
     Public Declare Auto Function GetScrollPos Lib "user32.dll" Alias "GetScrollPos" (ByVal hWnd As IntPtr, ByVal nBar As Integer) As Integer
     Private Declare Function SetScrollPos Lib "user32.dll" (ByVal hWnd As IntPtr, ByVal nBar As Integer, ByVal nPos As Integer, ByVal bRedraw As Boolean) As Integer
     Private Declare Function PostMessageA Lib "user32.dll" (ByVal hWnd As IntPtr, ByVal nBar As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Boolean
-    Private Declare Function SendMessage Lib "user32.dll" Alias "SendMessage" (ByVal hWnd As IntPtr, ByVal msg As Integer, ByVal wParam As IntPtr, ByVal lParam As IntPtr) As IntPtr
+    Private Declare Auto Function SendMessage Lib "user32.dll" Alias "SendMessage" (ByVal hWnd As IntPtr, ByVal msg As Integer, ByVal wParam As IntPtr, ByVal lParam As IntPtr) As IntPtr
 
     Public Property VScrollPos() As Integer
         Get
@@ -33,7 +33,7 @@ Friend Class FullRichtextBox
             SetScrollPos(Me.Handle, SB_VERT, value, True)
             ' The message is posted rather than sent, so the text scrolls after the setter
             ' returns.
-            PostMessageA(Me.Handle, WM_VSCROLL, SB_THUMBPOSITION + &H10000 * value, 0)
+            PostMessageA(Me.Handle, WM_VSCROLL, SB_THUMBPOSITION Or (value << 16), 0)
         End Set
     End Property
 
@@ -43,7 +43,7 @@ Friend Class FullRichtextBox
         End Get
         Set(ByVal value As Integer)
             SetScrollPos(Me.Handle, SB_HORZ, value, True)
-            PostMessageA(Me.Handle, WM_HSCROLL, SB_THUMBPOSITION + &H10000 * value, 0)
+            PostMessageA(Me.Handle, WM_HSCROLL, SB_THUMBPOSITION Or (value << 16), 0)
         End Set
     End Property
 
@@ -162,6 +162,8 @@ Friend Class FullRichtextBox
                     dlg = Nothing
                 End If
             Catch ex As Exception
+                ' Let the base handler put the typed character back over the selected marker.
+                If SelectedText = "▲" Then e.Handled = False
             End Try
             ' Whatever the dialog did, this state is reset so the next press starts fresh.
             textplacedown = False
