@@ -36,14 +36,18 @@ Public Module Lanlevo_Sources_Functions
         ' The device context comes from the desktop window (handle zero) and is released after
         ' both passes.
         Dim hdc As IntPtr = ASGraphics.GetHdc()
-        Dim lf As Object = New ModFontInformation.NativeMethods.LOGFONT
-        ModFontInformation.NativeMethods.EnumFontFamiliesEx(hdc, lf, AddressOf EnumFontFamExProc, IntPtr.Zero, 0)
-        ' The second pass enumerates again with charset 2, so faces listed only under that charset
-        ' are added too. Faces found in the first pass are skipped by the callback.
-        lf.lfCharSet = 2
-        ModFontInformation.NativeMethods.EnumFontFamiliesEx(hdc, lf, AddressOf EnumFontFamExProc, IntPtr.Zero, 0)
-        ' Release device context.
-        ASGraphics.ReleaseHdc()
+        Try
+            Dim lf As Object = New ModFontInformation.NativeMethods.LOGFONT
+            ModFontInformation.NativeMethods.EnumFontFamiliesEx(hdc, lf, AddressOf EnumFontFamExProc, IntPtr.Zero, 0)
+            ' The second pass enumerates again with charset 2, so faces listed only under that charset
+            ' are added too. Faces found in the first pass are skipped by the callback.
+            lf.lfCharSet = 2
+            ModFontInformation.NativeMethods.EnumFontFamiliesEx(hdc, lf, AddressOf EnumFontFamExProc, IntPtr.Zero, 0)
+        Finally
+            ' Release device context.
+            ASGraphics.ReleaseHdc()
+            ASGraphics.Dispose()
+        End Try
     End Sub
 
     Private Function EnumFontFamExProc(ByRef lpelf As ModFontInformation.NativeMethods.ENUMLOGFONT, ByRef lpntm As ModFontInformation.NativeMethods.NEWTEXTMETRIC, ByVal FontType As UInt32, ByVal lParam As IntPtr) As Integer
@@ -1612,6 +1616,7 @@ Public Module Lanlevo_Sources_Functions
                 frmMain.aToolTip.SetToolTip(frmMain.LabRepository, "")
                 frmMain.LabRepository.Text = RepositoryText.Replace("&", "&&")
             End If
+            g.Dispose()
             If isNewValue Then
                 frmMain.LabRepository.Visible = False
                 frmMain.lnkRepository.Text = frmMain.LabRepository.Text
