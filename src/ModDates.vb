@@ -251,7 +251,7 @@ Module ModDates
         GetDateFromGEDCOMDate = False
         Dim LatestDate As Date
         If Not TryNormaliseToStandardGEDCOMDate(GEDCOMDate, False) Then Exit Function
-        ReturnEarliestLatestDate(GEDCOMDate, ActualDate, LatestDate)
+        ReturnEarliestLatestDate(NormaliseToStandardGEDCOMDate(GEDCOMDate.Trim), ActualDate, LatestDate)
         GetDateFromGEDCOMDate = True
     End Function
 
