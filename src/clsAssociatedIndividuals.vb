@@ -39,6 +39,7 @@ Public Class clsAssociatedIndividuals
     End Class
     Public AITypes As New List(Of AIType)
     Private AssociatedIndividualsVersion As String = ""
+    Private LoadingUserFile As Boolean = False
 
     Public Sub New()
         Dim ForceUpdate As Boolean = False
@@ -298,7 +299,7 @@ Public Class clsAssociatedIndividuals
             End Select
         Next
         ' Fixes error in 2.0.0 version with InFileDescription and Description2 when InFileMethod was "TwoWay"
-        If AssociatedIndividualsVersion = "2.0.0" And (ThisAI.InFileMethod = enumAssocMethod.AIAssocStruc Or ThisAI.InFileMethod = enumAssocMethod.AIAssocTwoWayStruc) Then
+        If LoadingUserFile And AssociatedIndividualsVersion = "2.0.0" And (ThisAI.InFileMethod = enumAssocMethod.AIAssocStruc Or ThisAI.InFileMethod = enumAssocMethod.AIAssocTwoWayStruc) Then
             Dim d As String = ThisAI.InFileDescription
             ThisAI.InFileDescription = ThisAI.InFileDescription2
             ThisAI.InFileDescription2 = d
@@ -325,6 +326,7 @@ Public Class clsAssociatedIndividuals
                 If ImportExportFilePath = "" And Not Save Then
                     AssociatedIndividualsVersion = nodeRoot.Attributes("Version").Value
                 End If
+                LoadingUserFile = (ImportExportFilePath = "")
                 Dim NodeSourceType As String = ""
                 Dim NodeTitle As String = ""
                 Dim RecordCount As Long = 0
