@@ -228,12 +228,14 @@ Partial Public Class clsAutoText
                                 HasError = True
                                 ReturnFunction = ""
                                 AutoTextExecuteValues.FunctionLength = Position
+                                Exit Sub
                             End If
                         Else
                             AutoTextError.RecordAutoTextError(9, "First argument to =LOOP must be a variable name", 0, Position)
                             HasError = True
                             ReturnFunction = ""
                             AutoTextExecuteValues.FunctionLength = Position
+                            Exit Sub
                         End If
                     End If
 
@@ -492,9 +494,9 @@ Partial Public Class clsAutoText
 
             If ArgumentIndex <> ArgumentCount Then
                 Dim MissingChar As String = "]"
-                ' When exactly two arguments remain unparsed, the missing character is
+                ' When two or more arguments remain unparsed, the missing character is
                 ' reported as '%'; otherwise it is reported as ']'.
-                If ArgumentIndex = ArgumentCount - 2 Then
+                If ArgumentIndex <= ArgumentCount - 2 Then
                     MissingChar = "%"
                 End If
                 AutoTextError.RecordAutoTextError(6, "Missing '" & MissingChar & "' character", 0, Position)
