@@ -330,6 +330,9 @@ Partial Public Class clsAutoText
           If ColumnsToRemove.Contains(ColumnCount) Then
             ' In RTF a hidden last column still has to close the row.
             If ColumnCount = currentcensus.Columns.Count - 1 And AutoTextExecuteValues.RTF = True Then
+              If ReturnValue.EndsWith(" |") Then
+                ReturnValue = ReturnValue.Substring(0, ReturnValue.Length - 2)
+              End If
               ReturnValue = ReturnValue & " </row>" & ControlChars.NewLine
             End If
           Else
