@@ -168,8 +168,8 @@ Partial Public Class clsBMD
         End If
 
         Dim AssocIndsAdded As String = ""
-        ' Associated individuals are checked against PersonCitationIndividuals but never added to
-        ' it, so the list still holds only the people cited above.
+        ' Associated individuals are checked against PersonCitationIndividuals and added to it
+        ' once cited, so each person gets one person citation.
         For Each tmpAssocInd As ASLinkedIndividuals.AssocIndivid In frmMain.ConLinkedIndividuals.lstAssociated.Items
             With tmpAssocInd
 
@@ -179,6 +179,7 @@ Partial Public Class clsBMD
                 If .IndID <> -1 AndAlso Not PersonCitationIndividuals.Contains(.IndID) Then
                     'Creating Person Citations for the Associated Individual
                     SaveCreateWholePersonCitation(.IndID, sourceid, Noteid, WhereInSource, CitationEntryDate, CitationText, Assessment, ImageCountMainFact <> 0, RTFModeOn, SourceTemplate)
+                    PersonCitationIndividuals.Add(.IndID)
                 End If
 
                 ' AILocalNote entries only build text, and that text is written as the note of the
