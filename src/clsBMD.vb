@@ -440,7 +440,11 @@ Partial Public Class clsBMD
                         Dim DialogueResult = A.ShowDialog(MarriageNode, "", ExistingFactText)
                         A.Dispose()
                         ImageViewerOnTopCheckAfter()
-                        If DialogueResult = DialogResult.Cancel Then Return False
+                        If DialogueResult = DialogResult.Cancel Then
+                            BMDFunctions.ClearIndividualBirthDeathBurialDetails()
+                            frmMain.Saving = False
+                            Return False
+                        End If
                         GL.DeleteNode(MarriageNode, False)
                         AncestralSourcesGlobals.ASLog.AddSubEntry(clsLog.EntryTypesEnum.asFamily, CStr(FamilyID), clsLog.EntryTypesEnum.asFactDelete, "Marriage")
                     End If
