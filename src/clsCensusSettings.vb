@@ -33,9 +33,9 @@ Public Class clsCensusSettings
           ' Yes by default, so when nothing is modified every template is replaced without asking.
           Dim dr As Windows.Forms.DialogResult = DialogResult.Yes
 
-          ' Only the first character of the version is tested. For versions below 7, or exactly
+          ' Only the major version, before the first dot, is tested. For versions below 7, or exactly
           ' 7.0.0, the whole file is set aside rather than merged.
-          If IsNumeric(CensusSettingsVersion.Substring(0, 1)) AndAlso (CInt(CensusSettingsVersion.Substring(0, 1)) < 7 Or CensusSettingsVersion = "7.0.0") Then
+          If IsNumeric(CensusSettingsVersion.Split("."c)(0)) AndAlso (CInt(CensusSettingsVersion.Split("."c)(0)) < 7 Or CensusSettingsVersion = "7.0.0") Then
             Dim tag As String = "Previous Settings v" & CensusSettingsVersion
             Try
               Dim currentsettingsfilepath = Opt.GetSettingsXMLFilePath()
