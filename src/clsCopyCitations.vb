@@ -186,9 +186,9 @@ Public Class clsCopyCitations
                     If Not firstsour Is Nothing Then
                         lastshar = GL.InsertExistingNodeBefore(firstsour, shar)
                     ElseIf Not lastobje Is Nothing Then
-                        lastshar = GL.InsertExistingNodeBefore(lastobje, shar)
+                        lastshar = GL.InsertExistingNodeBefore(firstobje, shar)
                     ElseIf Not lastnote Is Nothing Then
-                        lastshar = GL.InsertExistingNodeBefore(lastnote, shar)
+                        lastshar = GL.InsertExistingNodeBefore(firstnote, shar)
                     Else
                         lastshar = GL.InsertExistingNodeAfter(Factnode.LastChild, shar)
                     End If
