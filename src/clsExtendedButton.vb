@@ -24,6 +24,8 @@ Public Class clsExtendedButton
             ' as "Save", and "&&" loses both characters.
             Dim strText As String = Me.Text.Replace("&", "")
             G.DrawString(strText, Me.Font, StringBrush, Me.ClientRectangle, StringFormat)
+            StringBrush.Dispose()
+            StringFormat.Dispose()
         Else
             MyBase.OnPaint(pevent)
         End If
