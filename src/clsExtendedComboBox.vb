@@ -28,6 +28,14 @@ Public Class clsExtendedComboBox
         ButtonWidth = GetSystemMetricsForDpi(SM_CXVSCROLL, GetDpiForWindow(Me.Handle))
     End Sub
 
+    Protected Overrides Sub OnHandleDestroyed(e As EventArgs)
+        If disabledBrush <> IntPtr.Zero Then
+            DeleteObject(disabledBrush)
+            disabledBrush = IntPtr.Zero
+        End If
+        MyBase.OnHandleDestroyed(e)
+    End Sub
+
     'Monitor display changes from the OS for dpi changes
     Protected Overrides Sub OnDpiChangedAfterParent(e As EventArgs)
         MyBase.OnDpiChangedAfterParent(e)
@@ -36,6 +44,8 @@ Public Class clsExtendedComboBox
 
     ''' CARET HANDLING
     Private caretBitmap As Bitmap
+
+    Private caretHBitmap As IntPtr = IntPtr.Zero
 
     Private textBoxHandle As IntPtr
 
@@ -106,6 +116,7 @@ Public Class clsExtendedComboBox
             ' A new edit handle means the native child was recreated. HandleJustChanged makes the
             ' next text change rebuild the caret once more.
             If PrevTextBoxHandle <> textBoxHandle Then
+                caretBitmap.Dispose()
                 ChangeCursorColour()
                 PrevTextBoxHandle = textBoxHandle
                 HandleJustChanged = True
@@ -114,7 +125,11 @@ Public Class clsExtendedComboBox
             End If
             ' When a bitmap is given, the caret takes its size from it, so the zero width and
             ' height are not used.
-            CreateCaret(textBoxHandle, caretBitmap.GetHbitmap(), 0, 0)
+            Dim newCaretHBitmap As IntPtr = caretBitmap.GetHbitmap()
+            CreateCaret(textBoxHandle, newCaretHBitmap, 0, 0)
+            ' The new caret has replaced the old one, so the old caret bitmap handle is no longer used.
+            If caretHBitmap <> IntPtr.Zero Then DeleteObject(caretHBitmap)
+            caretHBitmap = newCaretHBitmap
             ShowCaret(textBoxHandle)
         End If
     End Sub
@@ -219,6 +234,9 @@ Public Class clsExtendedComboBox
 
     Const WM_CTLCOLORSTATIC As Integer = &H138
 
+    Private disabledBrush As IntPtr = IntPtr.Zero
+    Private disabledBrushColour As Integer = 0
+
     ''' <summary>
     ''' The default must match the initializer on _borderColor, or the designer serializes the wrong
     ''' values.
@@ -277,6 +295,8 @@ Public Class clsExtendedComboBox
         End If
 
         e.DrawFocusRectangle()
+        fgBrush.Dispose()
+        bgBrush.Dispose()
     End Sub
 
     Protected Overrides Sub WndProc(ByRef m As Message)
@@ -294,7 +314,13 @@ Public Class clsExtendedComboBox
         If m.Msg = WM_CTLCOLORSTATIC AndAlso Not Enabled Then
             SetBkColor(m.WParam, ColorTranslator.ToWin32(BackColor))
             SetTextColor(m.WParam, ColorTranslator.ToWin32(SystemColors.GrayText))
-            Dim result As IntPtr = CreateSolidBrush(ColorTranslator.ToWin32(BackColor))
+            Dim brushColour As Integer = ColorTranslator.ToWin32(BackColor)
+            If disabledBrush = IntPtr.Zero OrElse disabledBrushColour <> brushColour Then
+                If disabledBrush <> IntPtr.Zero Then DeleteObject(disabledBrush)
+                disabledBrush = CreateSolidBrush(brushColour)
+                disabledBrushColour = brushColour
+            End If
+            Dim result As IntPtr = disabledBrush
             m.Result = result
             Return
         End If
@@ -522,24 +548,31 @@ Public Class clsExtendedComboBox
             If e.KeyChar = CurrentKeyDown Then 'if key was held down then show accents dialog.
                 IgnoreKeyDown = True
                 e.Handled = True  'stop the character being typed
+                Dim myDialog As frmAccentDialog = Nothing
+                Dim textBeforeMarker As String = Nothing
                 Try
                     ' Only letters and characters listed in Opt.Accents open the picker.
                     If Opt.Accents.ContainsKey(e.KeyChar) Or Char.IsLetter(e.KeyChar) Then
                         Dim SelectionStartTemp As Integer = SelectionStart
                         SelectedText = ""
+                        textBeforeMarker = Text
                         ' The typed character at lastkeydownpos is replaced by a marker while the
                         ' dialog is open. The chosen character is then written just before
                         ' SelectionStartTemp.
                         Text = Text.Substring(0, lastkeydownpos) & "▲" & Text.Substring(lastkeydownpos + 1)
-                        Dim myDialog As frmAccentDialog = ShowDialogFormAccent(Me.FindForm(), Me, e, SelectionStartTemp, True)
+                        myDialog = ShowDialogFormAccent(Me.FindForm(), Me, e, SelectionStartTemp, True)
 
                         'assign selected character to text position
                         Text = Text.Substring(0, SelectionStartTemp - 1) & myDialog.SelectedCharacter & Text.Substring(SelectionStartTemp)
+                        textBeforeMarker = Nothing
                         SelectionStart = SelectionStartTemp
                         myDialog.Dispose()
                         myDialog = Nothing
                     End If
                 Catch ex As Exception
+                    System.Diagnostics.Debug.WriteLine(ex.ToString())
+                    If textBeforeMarker IsNot Nothing Then Text = textBeforeMarker
+                    If myDialog IsNot Nothing Then myDialog.Dispose()
                 End Try
                 textplacedown = False
                 IgnoreKeyDown = False
