@@ -22,7 +22,7 @@ Public Class clsExtendedDataGridViewTextBoxCell
 
     Public Overrides ReadOnly Property EditType As Type
         Get
-            Return GetType(clsExtendedTextBox)
+            Return GetType(clsExtendedDataGridViewTextBoxControl)
         End Get
     End Property
 
