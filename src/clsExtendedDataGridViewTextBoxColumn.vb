@@ -14,7 +14,7 @@ Public Class clsExtendedDataGridViewTextBoxColumn
         Set(ByVal value As DataGridViewCell)
             ' A null template skips the type check.
             If (Not value Is Nothing) AndAlso _
-                Not value.GetType().IsAssignableFrom(GetType(clsExtendedDataGridViewTextBoxCell)) Then
+                Not GetType(clsExtendedDataGridViewTextBoxCell).IsAssignableFrom(value.GetType()) Then
                 Throw New InvalidCastException("Must be an clsExtendedDataGridViewTextBoxCell")
             End If
             MyBase.CellTemplate = value
