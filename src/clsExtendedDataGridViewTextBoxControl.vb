@@ -162,6 +162,13 @@ Public Class clsExtendedDataGridViewTextBoxControl
     End Property
     Private Resizing As Boolean = False
 
+    Protected Overrides Sub OnTextChanged(ByVal e As System.EventArgs)
+        MyBase.OnTextChanged(e)
+        If dataGridViewControl IsNot Nothing Then
+            OnValueChanged(e)
+        End If
+    End Sub
+
     ''' <summary>
     ''' Marks the cell dirty so the grid commits the edit. EditingControlDataGridView must already
     ''' be set by the grid, or this throws.
