@@ -5,6 +5,7 @@ Public Class clsExtendedTextBox
     Inherits TextBox
 
     Private caretBitmap As Bitmap
+    Private caretHBitmap As IntPtr = IntPtr.Zero
 
     <DllImport("user32.dll")>
     Private Shared Function CreateCaret(hWnd As IntPtr, hBitmap As IntPtr, nWidth As Integer,
@@ -21,6 +22,10 @@ nHeight As Integer) As Boolean
 
     <DllImport("user32.dll")>
     Private Shared Function GetCaretPos(ByRef lpPoint As Point) As Boolean
+    End Function
+
+    <DllImport("gdi32.dll")>
+    Private Shared Function DeleteObject(hObject As IntPtr) As Boolean
     End Function
 
     Public Sub New()
@@ -41,6 +46,12 @@ nHeight As Integer) As Boolean
         caretBitmap?.Dispose() ' Mono's TextBox sets ForeColor before this class's constructor has run
         ChangeCursorColour()
         MyBase.OnForeColorChanged(e)
+    End Sub
+
+    Protected Overrides Sub OnBackColorChanged(e As EventArgs)
+        caretBitmap?.Dispose() ' Nothing while TextBox's own constructor sets BackColor
+        ChangeCursorColour()
+        MyBase.OnBackColorChanged(e)
     End Sub
 
     Private Sub ChangeCursorColour()
@@ -65,6 +76,10 @@ nHeight As Integer) As Boolean
     Protected Overrides Sub OnLostFocus(e As EventArgs)
         MyBase.OnLostFocus(e)
         DestroyCaret()
+        If caretHBitmap <> IntPtr.Zero Then
+            DeleteObject(caretHBitmap)
+            caretHBitmap = IntPtr.Zero
+        End If
     End Sub
 
     Private Sub RecreateCustomCaret()
@@ -76,8 +91,11 @@ nHeight As Integer) As Boolean
     End Sub
 
     Private Sub CreateCustomCaret()
-        CreateCaret(Handle, caretBitmap.GetHbitmap(), 0, 0)
+        Dim oldHBitmap As IntPtr = caretHBitmap
+        caretHBitmap = caretBitmap.GetHbitmap()
+        CreateCaret(Handle, caretHBitmap, 0, 0)
         ShowCaret(Handle)
+        If oldHBitmap <> IntPtr.Zero Then DeleteObject(oldHBitmap)
     End Sub
 
     Private _AllowAccents As Boolean = True
@@ -151,6 +169,8 @@ nHeight As Integer) As Boolean
 
                 IgnoreKeyDown = True
                 e.Handled = True
+                Dim originalText As String = Text
+                Dim originalSelection As Integer = SelectionStart
                 Try
                     If Opt.Accents.ContainsKey(e.KeyChar) Or Char.IsLetter(e.KeyChar) Then
                         Dim currentposition As Integer = SelectionStart
@@ -161,10 +181,14 @@ nHeight As Integer) As Boolean
                         Dim dlg As frmAccentDialog = ShowDialogFormAccent(FindForm(), Me, e, currentposition, True)
                         Text = Text.Substring(0, currentposition - 1) & dlg.SelectedCharacter & Text.Substring(currentposition)
                         SelectionStart = currentposition
+                        dlg.Dispose()
                         dlg = Nothing
                     End If
                 Catch ex As Exception
-
+                    System.Diagnostics.Debug.WriteLine(ex)
+                    Text = originalText
+                    SelectionStart = originalSelection
+                    e.Handled = False
                 End Try
                 textplacedown = False
                 IgnoreKeyDown = False
