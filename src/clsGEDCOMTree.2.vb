@@ -20,9 +20,9 @@ Partial Public Class clsGEDCOMTree
 
         prevnode = newnode
         If firstpass Then
-            ' A node shallower than the last PLAC resets place and address state, so pending
+            ' A node shallower than the last PLAC or ADDR resets place and address state, so pending
             ' addresses cannot pair with a place from a later event.
-            If newnode.Level < currentplacelevel Then
+            If newnode.Level < currentplacelevel OrElse newnode.Level < currentaddresslevel Then
                 currentplacelevel = -1
                 currentaddresslevel = -1
                 currentaddressptrlist.Clear()
