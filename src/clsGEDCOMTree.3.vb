@@ -308,7 +308,7 @@ Partial Public Class clsGEDCOMTree
         Return (NameForenames(WifeID, False, False, False) & " " & NameSurname(HusbandID, False)).Trim
     End Function
     Function MarriedNameSurnameForenames(ByVal WifeID As Long, ByVal HusbandID As Long) As String
-        Return (NameSurname(HusbandID, False) & ", " & NameForenames(WifeID, False, False, False)).Trim
+        Return (NameSurname(HusbandID, False) & ", " & NameForenames(WifeID, False, False, False)).Trim.Trim(","c).Trim
     End Function
     Function NameForenamesSurnameID(ByVal ID As Long, ByVal OptCustomID As Boolean, ByVal Optional SuppliedName As String = "") As String
         Dim s As String = ""
@@ -540,7 +540,7 @@ Partial Public Class clsGEDCOMTree
                         IDList.Add(a)
                     End If
                     For Each UnclesAuntSpouses As IndividualIDAndFamilyIDStruc In GetIndividualsSpouses(a)
-                        If IDList.Contains(UnclesAuntSpouses.IndividualID) = False Then
+                        If UnclesAuntSpouses.IndividualID <> -1 AndAlso IDList.Contains(UnclesAuntSpouses.IndividualID) = False Then
                             IDList.Add(UnclesAuntSpouses.IndividualID)
                         End If
                     Next
