@@ -103,7 +103,7 @@ Partial Public Class clsGEDCOMTree
                     SourceNote = SourceNote + ControlChars.NewLine + child.value
                 ElseIf child.keyword.ToUpper = "_FMT" And child.value = "1" Then
                     NoteTextRich = True
-                ElseIf child.keyword.ToUpper = "_LINK_I" And SourceTextRich Then
+                ElseIf child.keyword.ToUpper = "_LINK_I" And NoteTextRich Then
 
 
                     Dim IDLinked As Long = GetTopLevelID(child.value)
