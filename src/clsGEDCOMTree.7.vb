@@ -336,7 +336,7 @@ Partial Public Class clsGEDCOMTree
             DuplciateNode = ExistingNode.FirstChild
             Do Until DuplciateNode Is Nothing
                 If Not DuplciateNode Is ReturnNode Then
-                    ArrayComparisonResult = MatchingNodeTrees(DuplciateNode, ReturnNode)
+                    ArrayComparisonResult = MatchingNodes(DuplciateNode, ReturnNode) AndAlso MatchingNodeTrees(DuplciateNode.FirstChild, ReturnNode.FirstChild)
                     If ArrayComparisonResult Then
                         DeleteNode(DuplciateNode, False)
                         Exit Do
@@ -351,12 +351,12 @@ Partial Public Class clsGEDCOMTree
     ''' <summary>
     ''' Walks both sibling chains together. A differing first pair gives False. Two Nothing nodes
     ''' count as a match, so equal leaf nodes compare True. A differing later sibling pair ends the
-    ''' walk with the result True.
+    ''' walk with the result False.
     ''' </summary>
     Private Function MatchingNodeTrees(ByVal FirstNode As clsGEDCOMNode, ByVal Secondnode As clsGEDCOMNode) As Boolean
         'this  function checks that the node structure is identical for two nodes and all sub-nodes
 
-        Dim NoFault As Boolean = True 'set to true if No significant difference
+        Dim NoFault As Boolean = False 'set to true if No significant difference
         Dim Match As Boolean = False ' set to true if any comparisons were done
         Do While MatchingNodes(FirstNode, Secondnode)
             Match = True
