@@ -355,7 +355,9 @@ Partial Public Class clsGEDCOMTree
             Case "EVEN", "_ATTR", "FACT"
                 Dim factsubnode As clsGEDCOMNode
                 factsubnode = FindKeywordUnderNodeAtOneLevelBelow(EventNode, "TYPE", False)
-                FactDescription = factsubnode.value + " (custom)"
+                If factsubnode IsNot Nothing Then
+                    FactDescription = factsubnode.value + " (custom)"
+                End If
                 If EventNode.keyword.ToUpper = "_ATTR" Or EventNode.keyword.ToUpper = "FACT" Then
                     FactValue = EventNode.value
                 End If
