@@ -192,6 +192,8 @@ Public Class clsGedcomtoRTFHandler
             ' only for link display text.
             If Asc(c) > 127 Then
                 rtn += "\'" & Hex(Asc(c))
+            ElseIf c = "{" Or c = "}" Or c = "\" Then
+                rtn += "\" & c
             Else
                 rtn += c
             End If
@@ -224,6 +226,7 @@ Public Class clsGedcomtoRTFHandler
                 pos = indexOfClosingBrace + 1
             Else
                 pos = ged.IndexOf(">", pos)
+                If pos = -1 Then pos = indexOfClosingQuote
             End If
 
             ' When the shown text equals the link, the case of the link's first letter is flipped
@@ -265,6 +268,7 @@ Public Class clsGedcomtoRTFHandler
                 pos = endOfLinkText + 6
             Else
                 pos = ged.IndexOf(">", pos)
+                If pos = -1 Then pos = indexOfComma
             End If
 
             rtf += "{\field{\*\fldinst{HYPERLINK ""rec:" & hyperLinkContent & """}}{\fldrslt{\ul\cf1\cf1\ul " & RTFStringConvert(hyperLinkDisplayText) & "}}}"
@@ -345,6 +349,7 @@ Public Class clsGedcomtoRTFHandler
             pgd.AlignToApply = ""
 
             pos = ged.IndexOf(">", indexOfClosingQuote)
+            If pos = -1 Then pos = indexOfClosingQuote
 
         End If
 
@@ -423,7 +428,7 @@ Public Class clsGedcomtoRTFHandler
                         ' Sizes are relative to the default font and written in half-points. With
                         ' a 10-point default, <fs="+2"> gives \fs24. A size without a sign is
                         ' ignored.
-                        rtf += "\fs" & ((Val(fontSize) * fontDir + DefaultFont.Size) * 2).ToString & " "
+                        rtf += "\fs" & CInt((Val(fontSize) * fontDir + DefaultFont.Size) * 2).ToString & " "
                         pos = ged.IndexOf(">", indexOfClosingQuote)
                     End If
                 End If
@@ -610,7 +615,7 @@ Public Class clsGedcomtoRTFHandler
             Case "</font>"
                 rtf += "\f0 "
             Case "</fs>"
-                rtf += "\fs" & (DefaultFont.Size * 2).ToString & " "
+                rtf += "\fs" & CInt(DefaultFont.Size * 2).ToString & " "
             Case " | ", "| ", " |", "|" ' one or more cell markers
                 ' Add a paragraph breaker (unless in a non-par opencell state)
                 If pgd.PardToAdd Then
