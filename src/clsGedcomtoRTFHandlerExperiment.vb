@@ -290,6 +290,8 @@ Public Class clsGedcomtoRTFHandlerExperiment
             If Asc(c) > 127 Then
                 ' Asc uses the system ANSI code page, e.g. 'é' is "\'E9" under Windows-1252.
                 str = str & "\'" & Hex(Asc(c))
+            ElseIf c = "{" Or c = "}" Or c = "\" Then
+                str = str & "\" & c
             Else
                 str = str & c
             End If
@@ -309,9 +311,10 @@ Public Class clsGedcomtoRTFHandlerExperiment
             If (StartVis > -1 And StartVis < Endcmd) Then
                 Endcmd = ged.IndexOf(""">", pos)
                 vis = ged.Substring(StartVis + 1, Endcmd - (StartVis + 1))
-                pos = Endcmd + 6
+                pos = Endcmd + 1
             Else
                 pos = ged.IndexOf(">", pos)
+                If pos = -1 Then pos = i
             End If
             ' When the address equals the shown text, the case of the address's first letter is
             ' changed (upper, or lower if it was already upper), so the two differ.
@@ -345,6 +348,7 @@ Public Class clsGedcomtoRTFHandlerExperiment
                 pos = Endcmd + 6
             Else
                 pos = ged.IndexOf(">", pos)
+                If pos = -1 Then pos = i
             End If
 
             rtf &= "{\field{\*\fldinst{HYPERLINK ""rec:" & lnk & """}}{\fldrslt{\ul\cf1\cf1\ul " & RTFStringConvert(vis) & "}}}"
@@ -414,6 +418,7 @@ Public Class clsGedcomtoRTFHandlerExperiment
             pgd.AlignToApply = ""
             pgd.TableDisplayedRowWidths = False
             pos = ged.IndexOf(">", j)
+            If pos = -1 Then pos = j
         End If
 
     End Sub
@@ -454,8 +459,8 @@ Public Class clsGedcomtoRTFHandlerExperiment
             rtf &= "\" & c
         ElseIf c = vbTab Then
             rtf &= "\tab "
-        ElseIf Convert.ToInt16(c) > 127 Then
-            rtf &= "\u" & Convert.ToInt16(c).ToString() & "?"
+        ElseIf AscW(c) > 127 Then
+            rtf &= "\u" & If(AscW(c) > 32767, AscW(c) - 65536, AscW(c)).ToString() & "?"
         Else
             rtf &= c
         End If
@@ -483,7 +488,7 @@ Public Class clsGedcomtoRTFHandlerExperiment
                     If IsNumeric(size) Then
                         ' RTF sizes are half-points, e.g. "+2" with a 10pt default gives (2 + 10)
                         ' * 2 = "\fs24".
-                        rtf &= "\fs" & ((Val(size) * offset + DefaultFont.Size) * 2.0#).ToString & " "
+                        rtf &= "\fs" & CInt((Val(size) * offset + DefaultFont.Size) * 2.0#).ToString & " "
                         pos = ged.IndexOf(">", j)
                     End If
                 End If
@@ -658,7 +663,7 @@ Public Class clsGedcomtoRTFHandlerExperiment
             Case "</font>" : rtf &= "\f0 "
 
             ' Back to the default size in half-points, e.g. 10pt gives "\fs20".
-            Case "</fs>" : rtf &= "\fs" & (DefaultFont.Size * 2.0!).ToString & " "
+            Case "</fs>" : rtf &= "\fs" & CInt(DefaultFont.Size * 2.0!).ToString & " "
 
             Case " | ", "| ", " |", "|"
                 If pgd.PardToAdd Then
