@@ -327,6 +327,12 @@ Public Class clsLog
 
         'Create a new Log file
         Dim FullFilePath As String = FolderPath & "\" & "ASLogFrom" & Format(_DateTime, "yyyy-MM-dd HHmm") & ".xml"
+        'If a file with this name already exists, the next free minute names it, so that it is not written over, still sorts after it and keeps the name form the log viewer lists
+        Dim NameTime As Date = _DateTime
+        Do While FileIO.FileSystem.FileExists(FullFilePath)
+            NameTime = NameTime.AddMinutes(1)
+            FullFilePath = FolderPath & "\" & "ASLogFrom" & Format(NameTime, "yyyy-MM-dd HHmm") & ".xml"
+        Loop
 
         Dim myXMLTextWriter As System.Xml.XmlTextWriter = New System.Xml.XmlTextWriter(FullFilePath, System.Text.Encoding.UTF8)
         myXMLTextWriter.Formatting = System.Xml.Formatting.Indented
@@ -437,9 +443,10 @@ Public Class clsLog
     Public Sub SaveToXML()
 
         'Get the XML file to save to. This will create a new log file if required
-        Dim FilePath As String = GetLogFileToSaveTo()
-        If FilePath <> "" Then 'Blank means we have not been able to create the log file for some reason. The function above would have advised the user
-            Try
+        Dim FilePath As String = ""
+        Try
+            FilePath = GetLogFileToSaveTo()
+            If FilePath <> "" Then 'Blank means we have not been able to create the log file for some reason. The function above would have advised the user
                 'We now have a valid log file to write to so do it
                 Dim XMLDoc As New Xml.XmlDocument
                 XMLDoc.Load(FilePath)
@@ -450,11 +457,10 @@ Public Class clsLog
                 ' this bounded.
                 XMLDoc.Save(FilePath)
 
-            Catch ex As Exception
-                ASMessageBox("Error: creating log entry. A log entry will not be created. Error: " & ex.Message & ". Log File: '" & FilePath, , MessageBoxIcon.Error)
-            End Try
-
-        End If
+            End If
+        Catch ex As Exception
+            ASMessageBox("Error: creating log entry. A log entry will not be created. Error: " & ex.Message & ". Log File: '" & FilePath, , MessageBoxIcon.Error)
+        End Try
     End Sub
 
 
