@@ -478,7 +478,9 @@ Partial Public Class clsOptions
         Const CensusFlagLocation As String = "Software\Ancestral Sources\Census Flags"
 
         'Before doing anything else, kill the existing census flags registy bank completely
-        If Registry.CurrentUser.OpenSubKey(CensusFlagLocation) IsNot Nothing Then
+        Dim ExistingFlags As RegistryKey = Registry.CurrentUser.OpenSubKey(CensusFlagLocation)
+        If ExistingFlags IsNot Nothing Then
+            ExistingFlags.Close()
             ' The whole tree is deleted first, so flags removed from the list do not survive as
             ' stale FlagN subkeys.
             Registry.CurrentUser.DeleteSubKeyTree(CensusFlagLocation)
@@ -507,7 +509,9 @@ Partial Public Class clsOptions
                 regflag.SetValue("Type", f.Type, RegistryValueKind.String)
                 regflag.SetValue("Country", f.Country, RegistryValueKind.String)
                 regflag.SetValue("Year", f.Year, RegistryValueKind.String)
+                regflag.Close()
             Next
+            sk.Close()
 
         End If
 
@@ -573,6 +577,7 @@ Partial Public Class clsOptions
                     LoadError = True
                 End If
             Next
+            CensusFlagroot.Close()
 
             If LoadError Then
                 ASMessageBox("There was an error loading the census flags from the registry. Some or all may have been loaded incorrectly", "Ancestral Sources", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, Nothing)
