@@ -19,6 +19,7 @@ Partial Public Class clsOptions
 
             ' Now add the XML file into the ZIP
             Dim TempXMLOptionsFile As String = IO.Path.GetTempFileName()
+            Try
             ' CreateEntryFromFile reads from a file on disk, so the options go to a temporary file
             ' before being added.
             SaveOrLoadOptionsXML(True, TempXMLOptionsFile)
@@ -27,6 +28,9 @@ Partial Public Class clsOptions
             Using MyZip As ZipArchive = ZipFile.Open(FilePath, ZipArchiveMode.Update)
                 ZipFileExtensions.CreateEntryFromFile(MyZip, TempXMLOptionsFile, "RegSettings.xml")
             End Using
+            Finally
+                IO.File.Delete(TempXMLOptionsFile)
+            End Try
 
         Catch ex As Exception
             ' Any failure is reported and not rethrown. A failure after CreateFromDirectory leaves
@@ -96,7 +100,7 @@ Partial Public Class clsOptions
 
     End Sub
 
-    Public Function ReturnFormLocationSize(ByRef thisform As Form, ByRef Formlocation As Point, ByVal Formsize As Size) As Boolean
+    Public Function ReturnFormLocationSize(ByRef thisform As Form, ByRef Formlocation As Point, ByRef Formsize As Size) As Boolean
 
         ' Whenever _X is present, _Y, _XSize and _YSize are assumed to hold numbers, and CInt
         ' throws otherwise.
@@ -105,6 +109,7 @@ Partial Public Class clsOptions
         Else
             Formlocation = New Point(CInt(GetStringValue(thisform.Name.Trim.ToLower & "_X")), CInt(GetStringValue(thisform.Name.Trim.ToLower & "_Y")))
             Formsize = New Size(CInt(GetStringValue(thisform.Name.Trim.ToLower & "_XSize")), CInt(GetStringValue(thisform.Name.Trim.ToLower & "_YSize")))
+            ReturnFormLocationSize = True
         End If
 
     End Function
@@ -193,6 +198,7 @@ Partial Public Class clsOptions
             Thisform.Left = CInt((Screen.PrimaryScreen.Bounds.Width - Width) / 2)
             Thisform.Top = CInt((Screen.PrimaryScreen.Bounds.Height - Height) / 2)
 
+            If Thisform Is My.Forms.m_frmMain Then
             ' Set the default split positions
             frmMain.SpltMainLeft.SplitterDistance = CInt(frmMain.SpltMainLeft.Height * 0.65)
             ' The defaults are fractions of the containers' current sizes, so they must follow the
@@ -205,6 +211,7 @@ Partial Public Class clsOptions
             frmMain.SplitIndividual.SplitterDistance = CInt(frmMain.SplitIndividual.Height * 0.3)
 
             frmMain.SpltFamily.SplitterDistance = CInt(frmMain.SpltFamily.Height * 0.6)
+            End If
 
         End If
 
@@ -410,7 +417,7 @@ Partial Public Class clsOptions
                 ' Cancel does not leave the loop; the dialog reappears until an existing folder is
                 ' chosen.
                 Do
-                    Dim MyFolderBrowserDialog As New FolderBrowserDialog
+                    Using MyFolderBrowserDialog As New FolderBrowserDialog
                     MyFolderBrowserDialog.Description = "Please select your Documents folder"
                     If MyFolderBrowserDialog.ShowDialog() = DialogResult.OK Then
                         CustomPath = MyFolderBrowserDialog.SelectedPath
@@ -421,6 +428,7 @@ Partial Public Class clsOptions
                             Return CustomPath
                         End If
                     End If
+                    End Using
                 Loop
             End If
         Else
