@@ -181,7 +181,7 @@ Partial Public Class clsOptions
 		SetStringValue("SourceConvertAutoTemplate", "", "06", True, True)
 
 		SetIntegerValue("AssociatedIndividualDefault", 0, "06", True, True)
-		SetStringValue("SourceFilter", "TEXT: Birth;TYPE:Birth", "06", True, True)
+		SetStringValue("SourceFilter", "TEXT:Birth;TYPE:Birth", "06", True, True)
 
 		'1. Source Details
 
