@@ -272,7 +272,7 @@ Partial Public Class clsOptions
             If Not FileIO.FileSystem.FileExists(path) Then
                 path = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Calico Pie\Family Historian\Preferences\accent.dat"
             End If
-            Dim sr As New StreamReader(path)
+            Using sr As New StreamReader(path)
             Dim line As String = ""
             Dim accXlate As New Dictionary(Of Char, String)
             Dim keyPart1 As String
@@ -355,6 +355,7 @@ Partial Public Class clsOptions
                     End If
                 Next
             End If
+            End Using
 
             ReturnValue = True
             ' True is passed so the merged or replaced table is also written out, not just held in
