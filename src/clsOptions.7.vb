@@ -258,6 +258,7 @@ Partial Public Class clsOptions
                 End If
 
             Next
+            key.Close()
         End If
     End Sub
 
@@ -537,10 +538,13 @@ Partial Public Class clsOptions
 
         Catch Ex As Exception
             ' Load failures, including the exceptions thrown for malformed nodes, are swallowed
-            ' without a message. Settings applied before the failing node stay applied.
+            ' without a message, except the read made before a save, which is passed on so the
+            ' file is not rewritten. Settings applied before the failing node stay applied.
             If Save Then
                 ASMessageBox("Error: Saving Ancestral Sources project options file. Error: " & Ex.Message & ". File: '" & ProjectOptionsFilePath,
                       "Ancestral Sources", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            ElseIf LoadBeforeSave Then
+                Throw
             End If
         End Try
     End Sub
