@@ -125,7 +125,7 @@ Partial Public Class clsOptions
 
     Private Function ConvertFromMediaPath(ByVal FilePath As String) As String
         'Convert media path to file path if contained relative media path and exists
-        If CurrentGEDCOMMediaParentPath <> "" And LCase(Left(FilePath, 6)) = "\media" _
+        If CurrentGEDCOMMediaParentPath <> "" And LCase(Left(FilePath, 5)) = "media" _
             AndAlso FileIO.FileSystem.DirectoryExists(CurrentGEDCOMMediaParentPath + "\" + FilePath) Then
             ConvertFromMediaPath = CurrentGEDCOMMediaParentPath + "\" + FilePath
         Else
