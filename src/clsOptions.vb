@@ -284,8 +284,12 @@ Partial Public Class clsOptions
             'ListSettings node should either exist or have been created by this point
             'Deal with child nodes
             Dim x As Long
+            Dim ChildList(ListSettings.ChildNodes.Count - 1) As XmlNode
             For x = 0 To ListSettings.ChildNodes.Count - 1
-                Dim node As XmlNode = ListSettings.ChildNodes.Item(CInt(x))
+                ChildList(CInt(x)) = ListSettings.ChildNodes.Item(CInt(x))
+            Next
+            For x = 0 To ChildList.Length - 1
+                Dim node As XmlNode = ChildList(CInt(x))
                 If node.Name <> "List" Then
                     ASMessageBox("The Settings file appears to be corrupt as the ListSettings node contains a child node with name " & node.Name, "Ancestral Sources", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, Nothing)
                     Exit Sub
@@ -305,6 +309,7 @@ Partial Public Class clsOptions
                         ListSettings.RemoveChild(node)
                     Else
                         r = New ASListRecord(node)
+                        ASList.Add(r)
                     End If
                 ElseIf Save Then
                     'ListRecord exists
