@@ -340,7 +340,7 @@ Public Class clsRTFtoGedcomHandler
                     FHOut &= "<web=""" & AncestralSourcesGlobals.AutoTextFunctions.EscapeFunctionString(hyperlink, True) & """>"
                 Else
                     If hyperlink.Length >= 2 AndAlso
-                        (hyperlink.ToLower() = hyperlinktext.ToLower() And hyperlink.Substring(0, 1) <> hyperlinktext.Substring(0, 1) And hyperlink.Substring(1) = hyperlinktext.Substring(1)) Then
+                        (hyperlink.ToLower() = hyperlinktext.ToLower() AndAlso hyperlink.Substring(0, 1) <> hyperlinktext.Substring(0, 1) AndAlso hyperlink.Substring(1) = hyperlinktext.Substring(1)) Then
                         FHOut &= "<web=""" & AncestralSourcesGlobals.AutoTextFunctions.EscapeFunctionString(hyperlinktext, True) & """>"
                     Else
                         ' Otherwise both are kept, as "<web="url","text">".
@@ -573,7 +573,7 @@ Public Class clsRTFtoGedcomHandler
                         Else
                             Dim curpos As Integer = httppos + httpstring.Length
                             Dim escaped As Boolean = False
-                            While curpos < FHText.Length - 1
+                            While curpos < FHText.Length
                                 Dim curchar As Char = FHText.Substring(curpos, 1)
                                 If curchar = "\" And Not escaped Then
                                     'Unescape the next character
@@ -596,7 +596,7 @@ Public Class clsRTFtoGedcomHandler
                                 newText &= FHText.Substring(pos, httppos - pos) & "<web=""" & FHText.Substring(httppos, curpos - httppos) & """>"
                                 pos = curpos
                             Else
-                                newText &= FHText.Substring(pos, httppos - pos)
+                                newText &= FHText.Substring(pos, httppos + 1 - pos)
                                 pos = httppos + 1
                             End If
                         End If
@@ -772,9 +772,15 @@ Public Class clsRTFtoGedcomHandler
                         Dim ReturnValue As Char = Convert.ToChar(Convert.ToInt16(CommandText.Substring(1, 2), 16)) 'Hex to characters
                         FHOut = FHOut & ReturnValue
                         ' Anything read past the two hex digits is ordinary text swept into the
-                        ' word by the rule above, so it is written back unchanged.
+                        ' word by the rule above, so it is written back with markup characters
+                        ' escaped as for body text.
                         If CommandText.Length > 3 Then
-                            FHOut &= CommandText.Substring(3)
+                            For Each c As Char In CommandText.Substring(3)
+                                If c = "*"c Or c = "<"c Or c = "|"c Or c = ">"c Then
+                                    FHOut &= "\"
+                                End If
+                                FHOut &= c
+                            Next
                         End If
                     ElseIf CompareText.StartsWith("u") And CompareText.Length >= 4 AndAlso IsNumeric(CompareText.Substring(1, CompareText.Length - 2)) Then
                         Dim ReturnValue As Char = Convert.ToChar(Convert.ToUInt16(Hex(Convert.ToInt16(CommandText.Substring(1, CommandText.Length - 2), 10)), 16))
