@@ -149,7 +149,7 @@ Public Class clsRTFtoGedcomHandlerExperiment
 
 						' A backslash escapes the next character, so "\<" stays in the address.
 						' Spaces and line breaks end the address even after a backslash.
-						Do While k < FHText.Length - 1
+						Do While k < FHText.Length
 							Dim Char1 As Char = CChar(FHText.Substring(k, 1))
 							If Char1 = "\" And Not SpecialChar Then
 								SpecialChar = True
@@ -165,7 +165,7 @@ Public Class clsRTFtoGedcomHandlerExperiment
 							Output &= FHText.Substring(i, j - i) & "<web=""" & FHText.Substring(j, k - j) & """>"
 							i = k
 						Else
-							Output &= FHText.Substring(i, j - i)
+							Output &= FHText.Substring(i, j + 1 - i)
 							i = j + 1
 						End If
 
@@ -310,11 +310,14 @@ Public Class clsRTFtoGedcomHandlerExperiment
 
 						FHOut &= c2
 						If cmd2.Length > 3 Then
-							FHOut &= cmd2.Substring(3)
+							For Each c As Char In cmd2.Substring(3)
+								If c = "*"c Or c = "<"c Or c = "|"c Or c = ">"c Then FHOut &= "\"
+								FHOut &= c
+							Next
 						End If
 						'This is a hexadecimal character reference
 					ElseIf cmd.StartsWith("u") And cmd.Length >= 4 AndAlso IsNumeric(cmd.Substring(1, cmd.Length - 2)) Then
-						Dim c2 As Char = Convert.ToChar(Convert.ToInt16(cmd2.Substring(1, cmd2.Length - 2), 10))
+						Dim c2 As Char = ChrW(Convert.ToInt16(cmd2.Substring(1, cmd2.Length - 2), 10))
 						FHOut &= c2
 					ElseIf cmd.StartsWith("f") And cmd.Length >= 2 AndAlso IsNumeric(cmd.Substring(1)) Then
 						' The list index must equal the \fN number, so fonts are taken to be
@@ -375,7 +378,7 @@ Public Class clsRTFtoGedcomHandlerExperiment
 							Else
 								' The layout matches the open table, so the \cellx run is skipped
 								' and no second header is written.
-								CurrentPos = tableDef.Length + (CurrentPos - cmd.Length)
+								CurrentPos = tableDef.Length + (CurrentPos - cmd.Length) - 1
 							End If
 						End If
 
@@ -818,7 +821,7 @@ Public Class clsRTFtoGedcomHandlerExperiment
 				End If
 			ElseIf Link = DisplayedName Then
 				FHOut &= "<web=""" & AncestralSourcesGlobals.AutoTextFunctions.EscapeFunctionString(Link, True) & """>"
-			ElseIf Link.Length >= 2 AndAlso Link.ToLower = DisplayedName.ToLower And Not Link.Substring(0, 1) = DisplayedName.Substring(0, 1) And Link.Substring(1) = DisplayedName.Substring(1) Then
+			ElseIf Link.Length >= 2 AndAlso Link.ToLower = DisplayedName.ToLower AndAlso Not Link.Substring(0, 1) = DisplayedName.Substring(0, 1) AndAlso Link.Substring(1) = DisplayedName.Substring(1) Then
 				FHOut &= "<web=""" & AncestralSourcesGlobals.AutoTextFunctions.EscapeFunctionString(DisplayedName, True) & """>"
 			Else
 				FHOut &= "<web=""" & AncestralSourcesGlobals.AutoTextFunctions.EscapeFunctionString(Link, True) & """,""" & AncestralSourcesGlobals.AutoTextFunctions.EscapeFunctionString(DisplayedName, True) & """>"
