@@ -21,7 +21,9 @@ Friend Class clsToolStripRender
     Protected Overrides Sub OnRenderMenuItemBackground(ByVal e As ToolStripItemRenderEventArgs)
         If e.Item.Selected Then
             Dim fillColor As Color = System.Drawing.SystemColors.Highlight
-            e.Graphics.FillRectangle(New SolidBrush(fillColor), e.Item.ContentRectangle)
+            Using fillBrush As New SolidBrush(fillColor)
+                e.Graphics.FillRectangle(fillBrush, e.Item.ContentRectangle)
+            End Using
         Else
             MyBase.OnRenderMenuItemBackground(e)
         End If
