@@ -194,8 +194,8 @@ Public Class frmAssociatedIndividuals
         ' The method combos are set before the texts are cleared and remembered, because their
         ' handlers clear text boxes and re-check changes. Remembering last makes the blank form
         ' the baseline.
-        If ddlMethodInFile.SelectedIndex = -1 Then ddlMethodInFile.SelectedIndex = 0
-        If ddlMethodJustName.SelectedIndex = -1 Then ddlMethodJustName.SelectedIndex = 0
+        ddlMethodInFile.SelectedIndex = 0
+        ddlMethodJustName.SelectedIndex = 0
         RadBoth.Checked = True
         txtDescription.Text = ""
         txtDescription2.Text = ""
