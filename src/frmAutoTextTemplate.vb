@@ -1007,6 +1007,9 @@ Public Class frmAutoTextTemplate
             End If
         Next
 
+        OriginalTitle = txtTitle.Text
+        OriginalTemplate = rtfTemplate.Text
+        OriginalRTF = chkRich.Checked
         cmdSave.Enabled = False
         cmdCancel.Enabled = False
         cmdDelete.Enabled = True
