@@ -367,6 +367,7 @@ Public Class frmCensusCreator
         If CurrentCensus IsNot Nothing Then
             PanMain.Visible = True
             cmdDelete.Enabled = True
+            txtdate.Enabled = True
             txtdate.Text = CurrentCensus.CensusDate
             ' A Label treats a single & as an access key prefix, so spaced ampersands are
             ' doubled to display. A year of "0" is left out of the title.
@@ -1022,8 +1023,8 @@ Public Class frmCensusCreator
                 Else
                     strucVariable.NoteCaption = txtNoteCaption.Text
                 End If
-                'Clear the list and refresh - it's simpler
-                strucVariable.ItemList.Clear()
+                'Start a new list and refresh - it's simpler
+                strucVariable.ItemList = New List(Of strucCensusColumns.strucColumnItemList)
                 For Each lstItem In lstListItems.Items
                     Dim item As strucCensusColumns.strucColumnItemList = lstItem
                     strucVariable.ItemList.Add(item)
