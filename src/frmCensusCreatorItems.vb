@@ -103,6 +103,7 @@ Public Class frmCensusCreatorItems
                 AllKeys = {"Male", "Female"}
             Case Else
                 'For other columns don't generate keys
+                AllKeys = Nothing
         End Select
 
     End Sub
