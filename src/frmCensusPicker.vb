@@ -71,6 +71,7 @@ Public Class frmCensusPicker
         ' Cancel never writes here, so CensusInfo keeps its previous value unless OK is clicked.
         SourceEditInformation.CensusInfo = DirectCast(ddlCensus.SelectedItem, clsCensus)
 
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
 
