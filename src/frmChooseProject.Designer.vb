@@ -100,7 +100,7 @@ Partial Class frmChooseProject
         'cmdBrowse
         '
         Me.cmdBrowse.Anchor = System.Windows.Forms.AnchorStyles.Bottom
-        Me.cmdBrowse.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.cmdBrowse.DialogResult = System.Windows.Forms.DialogResult.None
         Me.cmdBrowse.Location = New System.Drawing.Point(106, 177)
         Me.cmdBrowse.Margin = New System.Windows.Forms.Padding(4, 4, 4, 4)
         Me.cmdBrowse.Name = "cmdBrowse"
