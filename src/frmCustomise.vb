@@ -327,7 +327,7 @@ Public Class frmCustomise
 			' designer silently stops its colour being stored.
 			Name = CType(sender, Label).Name
 			'For the texts, we want to default back to the texts colour
-			If Name.Contains("Text") Or Name.Contains("Link") Then
+			If Name.Contains("Text") Or Name.Contains("Link") Or Name = "labColourDisabled" Then
 				DefaultColour = CType(sender, Label).ForeColor
 			Else
 				DefaultColour = CType(sender, Label).BackColor
@@ -554,6 +554,9 @@ Public Class frmCustomise
 		' colour click handler does.
 		If CurrentCustomScheme Is Nothing Then
 			CurrentCustomScheme = New AncestralSourcesGlobals.clsColourScheme(CType(ddlScheme.SelectedItem, clsColourScheme))
+			If Not ExistingCustomScheme Is Nothing Then
+				ddlScheme.Items.Remove(ExistingCustomScheme)
+			End If
 			ddlScheme.Items.Add(CurrentCustomScheme)
 		End If
 
