@@ -178,6 +178,10 @@ Public Class frmFlagAssignment
             ASMessageBox("Changes not saved: you must enter a flag name", "Ancestral Sources", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, Nothing)
             Exit Sub
         End If
+        If ddlSourceType.SelectedIndex < 0 Then
+            ASMessageBox("Changes not saved: you must choose a source type", "Ancestral Sources", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, Nothing)
+            Exit Sub
+        End If
         Dim NewFlagTag = GenerateFlagTag(cmbFlag.Text)
         If Not FlagTagClash(cmbFlag.Text, NewFlagTag, GetChosenSourceType()) Then
             Opt.SetStringValue("FlagName", cmbFlag.Text, GetChosenSourceType, True, True)
@@ -206,7 +210,7 @@ Public Class frmFlagAssignment
             Next
         End If
         If Not Clash Then
-            For Each sourcetype In {"01", "02", "06", "03", "05", "04"}
+            For Each sourcetype In {"01", "02", "06", "03", "05", "04", "07", "08"}
                 ' Another non-census source type may share this flag only under the identical
                 ' name. Census is checked separately below.
                 If sourcetype <> "01" And sourcetype <> ThisSourceType Then
