@@ -125,8 +125,7 @@ Partial Class frmImageTitleTemplateEdit
         Me.ddlSpouse.Size = New System.Drawing.Size(282, 21)
         Me.ddlSpouse.Sorted = True
         Me.ddlSpouse.TabIndex = 10
-        Me.ToolTip1.SetToolTip(Me.ddlSpouse, "The key person for this entry, e.g. subject of the event, head of census househol" &
-        "d, etc.")
+        Me.ToolTip1.SetToolTip(Me.ddlSpouse, "The spouse of the key person for this entry, where relevant")
         '
         'LabSpouse
         '
