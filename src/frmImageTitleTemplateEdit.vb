@@ -198,6 +198,7 @@ Public Class frmImageTitleTemplateEdit
                     End If
                 End If
             End If
+            ThisCitationNumber += 1
         Next
 
     End Sub
