@@ -435,7 +435,7 @@ Partial Public Class frmImageViewer
                 End If
 
                 'create the graphics paper from the image panel
-                Dim gph As Graphics = SpltImageViewer.Panel1.CreateGraphics()
+                Using gph As Graphics = SpltImageViewer.Panel1.CreateGraphics()
 
                 ' draw the piece section of PicOriginal.Image into the graphics object
 
@@ -450,6 +450,7 @@ Partial Public Class frmImageViewer
                 If Not (BottomMargin.IsEmpty) And ColourInSectionHeight Then
                     gph.FillRectangle(Brushes.Black, BottomMargin)
                 End If
+                End Using
 
                 prevMagnifier = False
             Catch ex As Exception
