@@ -129,13 +129,19 @@ Partial Public Class frmImageViewer
                             End If
 
 
+                            g.Dispose()
+
                             'save the temp buffer
+                            Dim OldBuf As Image = Me.PicDrawBuff.Image
                             Me.PicDrawBuff.Image = buf
+                            If OldBuf IsNot Nothing Then OldBuf.Dispose()
 
                             ' This paints straight onto the panel outside of Paint, so any later
                             ' Paint of the panel overwrites it. The buffer is placed at the
                             ' union's top-left corner.
-                            SpltImageViewer.Panel1.CreateGraphics.DrawImageUnscaled(Me.PicDrawBuff.Image, diffx, diffy)
+                            Using pg As Graphics = SpltImageViewer.Panel1.CreateGraphics
+                                pg.DrawImageUnscaled(Me.PicDrawBuff.Image, diffx, diffy)
+                            End Using
                             prevMagnifier = True
                             ' Remembered so the next move, or ClearPreviousMagnifier, can restore
                             ' what was under it.
@@ -260,6 +266,7 @@ Partial Public Class frmImageViewer
             g.DrawImage(Me.PicOriginal.Image, prevmagnifierpos, buffrect, GraphicsUnit.Pixel)
 
             g.Save()
+            g.Dispose()
         End If
     End Sub
 
