@@ -257,7 +257,7 @@ Private Function GetThumbnailFromCurrentImage() As Image
   Dim g As Graphics = Graphics.FromImage(NewThumb)
   g.InterpolationMode = InterpolationMode.High
   g.DrawImage(PicOriginal.Image, New Rectangle(0, 0, ThumbWidth, ThumbHeight), 0, 0,
-                PicOriginal.Width, PicOriginal.Height, GraphicsUnit.Pixel)
+                PicOriginal.Image.Width, PicOriginal.Image.Height, GraphicsUnit.Pixel)
   g.Dispose()
 
   Return NewThumb
