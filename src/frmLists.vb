@@ -133,6 +133,8 @@ Public Class frmLists
 
             txtListTitle.Enabled = True
             txtListDescription.Enabled = True
+            txtListTitle.ReadOnly = False
+            txtListDescription.ReadOnly = False
 
             ' With CurrentListIndex at -1 the title and description handlers treat any entered
             ' text as an edit to a new list.
@@ -200,7 +202,7 @@ Public Class frmLists
 
         If Not chkSorted.Checked Then
             cmdUpFlatButton.Visible = lstListItems.SelectedIndex > 0
-            cmdDownFlatButton.Visible = lstListItems.SelectedIndex < lstListItems.Items.Count - 1
+            cmdDownFlatButton.Visible = lstListItems.SelectedIndex >= 0 AndAlso lstListItems.SelectedIndex < lstListItems.Items.Count - 1
         Else
             cmdUpFlatButton.Visible = False
             cmdDownFlatButton.Visible = False
@@ -227,6 +229,7 @@ Public Class frmLists
                 txtItem.Enabled = False
                 cmdRemoveFlatButton.Visible = False
                 CurrentItemIndex = -1
+                EnableDisableUpDown()
                 OriginalValue = ""
             End If
 
@@ -259,6 +262,8 @@ Public Class frmLists
             CurrentItemIndex = -1
             OriginalValue = ""
             lstListItems.Items.RemoveAt(lstListItems.SelectedIndex)
+            ListEdited = True
+            cmdDuplicate.Enabled = False
         End If
     End Sub
 
@@ -452,6 +457,7 @@ Public Class frmLists
                     IgnoreSelect = True
                     cmbList.SelectedItem = CurrentList
                     IgnoreSelect = False
+                    CurrentListIndex = cmbList.SelectedIndex
                 End If
 
             End If
