@@ -137,6 +137,8 @@ Public Class frmLogFileViewer
             AcceptableDropDownWidth = CInt(Graphic.MeasureString(NoLogFileMessage, ddlFiles.Font).Width) + 1
         End If
 
+        Graphic.Dispose()
+
         ' The drop-down width only grows and never drops below the designer's 150. The box itself
         ' is made 15 wider than the measured text.
         If ddlFiles.DropDownWidth < AcceptableDropDownWidth Then
@@ -146,7 +148,7 @@ Public Class frmLogFileViewer
 
         ' Setting the index raises SelectedIndexChanged, which loads the newest file and fills the
         ' entry-type list.
-        ddlFiles.SelectedIndex = 0
+        If ddlFiles.Items.Count > 0 Then ddlFiles.SelectedIndex = 0
 
     End Sub
 
@@ -190,6 +192,10 @@ Public Class frmLogFileViewer
                              "Ancestral Sources", MessageBoxButtons.OK, MessageBoxIcon.Information,
                              MessageBoxDefaultButton.Button1, Nothing)
 
+                ddlSourceType.Items.Clear()
+                txtEntryText.Text = ""
+                CurrentEntryPos = 0
+                UpdateNextPrevEntryDisplay()
                 Exit Sub
             End Try
 
