@@ -129,10 +129,11 @@ Partial Public Class frmMain
         If SourceID > 0 Then
             ' Display all of the citations for a source that is being edited
             TempList = GL.ReturnCitationsForSource(SourceID)
-            ' With zero citations the list is not redrawn here. The type handler clears it when
-            ' the type changes.
+            ' With zero citations the list is cleared here instead of being redrawn.
             If TempList.Count > 0 Then
                 DisplayCitations(TempList, True)
+            Else
+                lvwEditCitations.Items.Clear()
             End If
 
             ' Fill the source text box 
