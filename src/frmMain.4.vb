@@ -248,6 +248,7 @@ ExitLoop:
         RemoveHandler GrdCensus.EditingControl.KeyDown, AddressOf Me.GrdCensusOnKeyDown
         RemoveHandler GrdCensus.EditingControl.KeyUp, AddressOf Me.GrdCensusOnKeyUp
         RemoveHandler GrdCensus.EditingControl.KeyPress, AddressOf GrdCensusOnKeyPress
+        RemoveHandler GrdCensus.EditingControl.LostFocus, AddressOf GrdCensusOnLostFocus
         'Reset these variables
         GrdCensustextplacedown = False
         GrdCensusCurrentKeyDown = Nothing
@@ -397,6 +398,7 @@ ExitLoop:
                         ' the caret goes back to 4.
                         Sender.Text = Sender.Text.Substring(0, SelectionStartOriginal - 1) & Accentfrm.SelectedCharacter & Sender.Text.Substring(SelectionStartOriginal)
                         Sender.SelectionStart = SelectionStartOriginal
+                        Accentfrm.Dispose()
                         Accentfrm = Nothing
                     End If
                 Catch ex As Exception
