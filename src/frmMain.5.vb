@@ -188,7 +188,16 @@ Partial Public Class frmMain
                         ' Only removing the first row triggers a title refresh. Removals elsewhere
                         ' leave the titles as they are.
                         If GrdCensus.CurrentCell.RowIndex = 0 Then blnUpdateTitles = True
+                        If GrdCensus.CurrentCell.RowIndex = CensusKeyPerson And GrdCensus.RowCount > 1 Then
+                            CensusKeyPerson = 0
+                            blnUpdateTitles = True
+                        ElseIf GrdCensus.CurrentCell.RowIndex < CensusKeyPerson Then
+                            CensusKeyPerson -= 1
+                            blnUpdateTitles = True
+                        End If
                         CensusGridRemoveRow(GrdCensus.CurrentCell.RowIndex)
+                        If GrdCensus.RowCount = 0 Then CensusKeyPerson = -1
+                        DisplayKeyPersonToolBarButton()
                     End If
                     GrdCensusRowSelected = -1
                     If blnUpdateTitles Then UpdateSourceTitle(CurrentEntryType, PreviousLongTitle, TitleLongWarning, PreviousShortTitle, TitleShortWarning)
@@ -198,8 +207,17 @@ Partial Public Class frmMain
                 ' Remove the selected rows
                 For Each objRow As DataGridViewRow In collSelectedRows
                     If objRow.Index = 0 Then blnUpdateTitles = True
+                    If objRow.Index = CensusKeyPerson And GrdCensus.RowCount > 1 Then
+                        CensusKeyPerson = 0
+                        blnUpdateTitles = True
+                    ElseIf objRow.Index < CensusKeyPerson Then
+                        CensusKeyPerson -= 1
+                        blnUpdateTitles = True
+                    End If
                     CensusGridRemoveRow(objRow.Index)
                 Next
+                If GrdCensus.RowCount = 0 Then CensusKeyPerson = -1
+                DisplayKeyPersonToolBarButton()
                 If blnUpdateTitles Then UpdateSourceTitle(CurrentEntryType, PreviousLongTitle, TitleLongWarning, PreviousShortTitle, TitleShortWarning)
                 AutoUpdateAutoText()
             End If
