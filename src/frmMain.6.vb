@@ -507,6 +507,7 @@ Partial Public Class frmMain
 
     Private Sub StatMain_Paint(sender As Object, e As PaintEventArgs) Handles StatMain.Paint
         Dim br As New System.Drawing.Drawing2D.LinearGradientBrush(StatMain.ClientRectangle, Color.White, Color.Gray, System.Drawing.Drawing2D.LinearGradientMode.Horizontal)
+        br.Dispose()
     End Sub
 
     Private Sub CloseFileToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles menCloseFile.Click
