@@ -816,7 +816,9 @@ Partial Public Class frmMain
 
         'If column 6 (census name) is highlighted and the user presses the save button in the toolbar then the changed value in the cell does not update itself in the data table
         'resulting in the original value entered into the grid bing displayed still
-        GrdCensus.EndEdit()
+        If GrdCensus IsNot Nothing Then
+            GrdCensus.EndEdit()
+        End If
 
     End Sub
 #End Region
