@@ -194,18 +194,19 @@ Partial Public Class frmMain
         ' values, can be inserted again. CurrentRow is assumed to be row RowID.
         Dim RemoveRow As DataGridViewRow = GrdCensus.CurrentRow
         Dim DoAutoTextUpdate As Boolean = False
+        If (MoveUp AndAlso RowID < 1) OrElse (Not MoveUp AndAlso RowID >= CensusIndividuals.Count - 1) Then Exit Sub
         CensusIndividuals.RemoveAt(RowID)
         GrdCensus.Rows.RemoveAt(RowID)
-        ' Moving up needs RowID of at least 1, and moving down needs a row below. Insert throws
-        ' when the index is out of range, and by then the row is already removed from both lists.
+        ' Moving up needs RowID of at least 1, and moving down needs a row below. Otherwise the
+        ' check above returns before anything is removed.
         If MoveUp Then
             CensusIndividuals.Insert(RowID - 1, MoveIndividual)
             GrdCensus.Rows.Insert(RowID - 1, RemoveRow)
             GrdCensus.CurrentCell = GrdCensus(ColID, RowID - 1)
-            If CensusKeyPerson > 0 And CensusKeyPerson = RowID Then
+            If CensusKeyPerson >= 0 And CensusKeyPerson = RowID Then
                 CensusKeyPerson -= 1
                 DoAutoTextUpdate = True
-            ElseIf CensusKeyPerson > 0 And CensusKeyPerson = RowID - 1 Then
+            ElseIf CensusKeyPerson >= 0 And CensusKeyPerson = RowID - 1 Then
                 CensusKeyPerson += 1
                 DoAutoTextUpdate = True
             ElseIf RowID = 0 Then
@@ -215,10 +216,10 @@ Partial Public Class frmMain
             CensusIndividuals.Insert(RowID + 1, MoveIndividual)
             GrdCensus.Rows.Insert(RowID + 1, RemoveRow)
             GrdCensus.CurrentCell = GrdCensus(ColID, RowID + 1)
-            If CensusKeyPerson > 0 And CensusKeyPerson = RowID Then
+            If CensusKeyPerson >= 0 And CensusKeyPerson = RowID Then
                 CensusKeyPerson += 1
                 DoAutoTextUpdate = True
-            ElseIf CensusKeyPerson > 0 And CensusKeyPerson = RowID + 1 Then
+            ElseIf CensusKeyPerson >= 0 And CensusKeyPerson = RowID + 1 Then
                 CensusKeyPerson -= 1
                 DoAutoTextUpdate = True
             ElseIf RowID = 0 Then
@@ -303,6 +304,8 @@ Partial Public Class frmMain
             Case "04" : tsbDeath.Checked = True : tsbDeath.Text = "Death"
             Case "05" : tsbBurial.Checked = True : tsbBurial.Text = "Burial"
             Case "06" : tsbBirth.Checked = True : tsbBirth.Text = "Birth"
+            Case "07" : tsbProbate.Checked = True : tsbProbate.Text = "Will/Probate"
+            Case "08" : tsbMI.Checked = True : tsbMI.Text = "MI"
         End Select
     End Sub
     Public Sub DisplayCurrentEntryTypePanel()
