@@ -10,7 +10,7 @@ Public Class frmMainChooseFamily
 
     Public Property YesNoCancelButtons As Boolean
         Get
-            Return cmdNo.Visible
+            Return cmdOK.Text = "&Yes"
         End Get
         Set(value As Boolean)
             If value Then
@@ -80,8 +80,10 @@ Public Class frmMainChooseFamily
 
     Private Sub lstFamilies_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstFamilies.DoubleClick
         ' PerformClick does nothing on a disabled button, so OK is enabled first.
-        cmdOK.Enabled = True
-        cmdOK.PerformClick()
+        If lstFamilies.SelectedIndex > -1 Then
+            cmdOK.Enabled = True
+            cmdOK.PerformClick()
+        End If
     End Sub
 
     Private Sub lstFamilies_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstFamilies.SelectedIndexChanged
