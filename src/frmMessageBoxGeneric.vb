@@ -34,6 +34,7 @@ Public Class frmMessageBoxGeneric
 			ChkAgree.Text = CheckBoxCaption
 			ChkAgree.Visible = True
 			ChkAgree.Checked = CheckBoxValue
+			ReturnResult.CheckBoxTicked = ChkAgree.Checked
 		End If
 
 
@@ -101,7 +102,7 @@ Public Class frmMessageBoxGeneric
 	End Sub
 
 	Private Sub ChkAgree_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChkAgree.CheckedChanged
-		' CheckBoxTicked follows the box only through this event, which fires only when Checked
+		' After ShowDialog sets it, CheckBoxTicked follows the box through this event, which fires only when Checked
 		' actually changes.
 		ReturnResult.CheckBoxTicked = ChkAgree.Checked
 	End Sub
