@@ -149,6 +149,7 @@ Partial Class FrmNewIndividualsDelete
         '
         'cmdCancel
         '
+        Me.cmdCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.cmdCancel.Location = New System.Drawing.Point(173, 8)
         Me.cmdCancel.Margin = New System.Windows.Forms.Padding(4)
         Me.cmdCancel.Name = "cmdCancel"
@@ -181,7 +182,7 @@ Partial Class FrmNewIndividualsDelete
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.CancelButton = Me.cmdDelete
+        Me.CancelButton = Me.cmdCancel
         Me.ClientSize = New System.Drawing.Size(870, 263)
         Me.Controls.Add(Me.PanButtons)
         Me.Controls.Add(Me.PanExtras)
