@@ -362,11 +362,13 @@ Public Class FrmNewIndividualsDelete
             Dim RectBrush As Brush
             RectBrush = New SolidBrush(System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.Highlight))
             e.Graphics.FillRectangle(RectBrush, e.Bounds)
+            RectBrush.Dispose()
         Else
             ListBrush = New SolidBrush(System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.ControlText))
         End If
 
         e.Graphics.DrawString(CType(LstNewRecords.Items(e.Index), ModListboxFunctions.strucListbox).Data, e.Font, ListBrush, New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
+        ListBrush.Dispose()
         e.DrawFocusRectangle()
     End Sub
 
