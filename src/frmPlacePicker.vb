@@ -6,6 +6,9 @@ Public Class frmPlacePicker
     ''' </summary>
     Private PrevPlace As clsGEDCOMTree.GEDCOMPlaces = Nothing
 
+    'Address passed in by the caller, applied once the place list has been displayed in Load
+    Private _InitialAddress As String = ""
+
     'PlacePicker 
     Public ReadOnly Property Place
         Get
@@ -84,6 +87,12 @@ Public Class frmPlacePicker
         'Display the place list
         DisplayPlaceList()
 
+        'Apply the caller's starting address to the filter and selection, if a place was preselected
+        If PrevPlace IsNot Nothing AndAlso Not String.IsNullOrEmpty(_InitialAddress) Then
+            txtAddress.Text = _InitialAddress
+            If lstAddress.Items.Contains(_InitialAddress) Then lstAddress.SelectedItem = _InitialAddress
+        End If
+
         'and set appearance settings
         frmPlacePicker_Resize(Nothing, Nothing)
 
@@ -95,6 +104,7 @@ Public Class frmPlacePicker
         ChurchChecked = Church
         ' Fills the place filter before Load; DisplayPlaceList then preselects an exact match.
         txtPlace.Text = InitialPlace
+        _InitialAddress = InitialAddress
         Return MyBase.ShowDialog
     End Function
 
