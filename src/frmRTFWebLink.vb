@@ -21,7 +21,7 @@ Public Class frmRTFWebLink
         Get
             Dim ExtendedString As String = txtURL.Text.Trim
             If ExtendedString.Length >= 2 Then
-                If TxtDisplayName.Text = "" Or TxtDisplayName.Text = ExtendedString Then
+                If TxtDisplayName.Text.Trim = "" Or TxtDisplayName.Text.Trim = ExtendedString Then
                     If ExtendedString.Substring(0, 1).ToUpper <> ExtendedString.Substring(0, 1) Then
                         Return ExtendedString.Substring(0, 1).ToUpper & ExtendedString.Substring(1)
                     Else
