@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.IO.Compression
+Imports System.Linq
 Public Class frmRecover
     Private RecoverZip As String
 
@@ -162,9 +163,10 @@ Public Class frmRecover
             ' there are overwritten.
             Dim RestoreFolderPath = If(TempFolderPath = "", Opt.GetStringValue("Settings Folder", "00"), TempFolderPath)
             'go into the zip file and get the file
-            Using archive As ZipArchive = ZipFile.Open(ZipFilePath, ZipArchiveMode.Update)
-                'get file entry from zip
-                Dim entry As ZipArchiveEntry = archive.GetEntry(FileName)
+            Using archive As ZipArchive = ZipFile.OpenRead(ZipFilePath)
+                'get file entry from zip (a ByRef parameter cannot be used in a lambda)
+                Dim EntryName = FileName
+                Dim entry As ZipArchiveEntry = archive.Entries.FirstOrDefault(Function(x) String.Equals(x.FullName, EntryName, StringComparison.OrdinalIgnoreCase))
                 ' A missing entry is skipped silently and still returns True.
                 If entry IsNot Nothing Then
                     'save the entry file to disk
