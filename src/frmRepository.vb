@@ -270,7 +270,7 @@ Public Class frmRepository
 
         DisplayCurrentRepository()
 
-        If RadExisting.Checked = True Then txtName.Focus() Else txtFilter.Focus()
+        If RadNew.Checked = True Then txtName.Focus() Else txtFilter.Focus()
 
         InLoadForm = False
 
