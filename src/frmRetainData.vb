@@ -205,6 +205,7 @@ Public Class frmRetainData
             Dim ItemValue As String = ListItem.Text.Substring(ColonPosition + 2, ListItem.Text.Length - (ColonPosition + 2))
 
             If ItemName = "Parent" Then ItemName = "Parents"
+            If ItemName = "Registrar" Then ItemName = "Minister"
 
             If ListItem.Checked Then
 
@@ -232,8 +233,8 @@ Public Class frmRetainData
                     Case "Other Info"
                         RetainedSettings.OtherInfo = frmMain.ConRefIDOther.Other
 
-                    ' "Registrar" stays as its own name here, because only "Parent" is renamed
-                    ' above.
+                    ' "Registrar" is renamed to "Minister" above, so it reaches this case as
+                    ' "Minister".
                     Case "Minister", "Registrar"
                         RetainedSettings.Minister = frmMain.ConMinister.txtMinister.Text
 
