@@ -153,6 +153,9 @@ Partial Public Class frmSourceConvert
         Else
             ClearEntry()
             PanSaveOptionsEnableDisable(False)
+            lnkSourceTemplate.Visible = False
+            lnkSourceTemplate.Enabled = False
+            ConvertRTF = False
         End If
 
         ' There is work to do if the source can still become templated or its text still needs
