@@ -386,7 +386,7 @@ NextGridListRow:
         Dim GuessList As New List(Of Char)
         Dim BestGuessPerc As New List(Of Decimal)
         Dim BestGuessPos As Integer = -1
-        Dim BestGuessAve As Integer = 0
+        Dim BestGuessAve As Double = 0
         Dim CharCount As Integer
 
         GuessList.AddRange(New Char() {",", vbTab, "|", ";", "-", "^"})
@@ -418,8 +418,8 @@ NextGridListRow:
             End If
 
             ' With no lines the division gives NaN, which never compares greater, so an empty list
-            ' returns Nothing. BestGuessAve is an Integer, so the stored average is rounded, e.g.
-            ' 2.4 is kept as 2.
+            ' returns Nothing. BestGuessAve is a Double, so the stored average keeps its fraction,
+            ' e.g. 2.4 is kept as 2.4.
             If CharCount / tL.Count > BestGuessAve Then
                 BestGuessAve = CharCount / tL.Count
                 ' BestGuessPerc gets one entry per candidate after this check, so its count equals
