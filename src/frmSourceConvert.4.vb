@@ -184,7 +184,8 @@ Partial Public Class frmSourceConvert
         Dim RowCount As Integer = GrdCensus.Rows.Count - 1
         Dim FirstRowInserted As Boolean = False
 
-        For i As Integer = 0 To RowCount
+        Dim i As Integer = 0
+        While i <= RowCount
             If GrdCensus.Rows(i).Selected = True Then
                 If Not RowsPresent Then
                     PushGrid()
@@ -203,7 +204,8 @@ Partial Public Class frmSourceConvert
                 ' as selected a second time.
                 i += 1
             End If
-        Next
+            i += 1
+        End While
 
         If FirstRowInserted Then
             MatchIndividuals()
@@ -212,7 +214,8 @@ Partial Public Class frmSourceConvert
         ' Selected rows take priority. Columns are inserted only when no row is selected.
         If Not RowsPresent Then
             Dim ColumnCount As Integer = GrdCensus.Columns.Count - 1
-            For i As Integer = 0 To ColumnCount
+            i = 0
+            While i <= ColumnCount
                 If GrdCensus.Columns(i).Selected = True Then
                     If Not RowsPresent Then
                         PushGrid()
@@ -229,7 +232,8 @@ Partial Public Class frmSourceConvert
                     ' This steps past the column that was just pushed right from i.
                     i += 1
                 End If
-            Next
+                i += 1
+            End While
             HighlightFirstRow()
         End If
 
@@ -499,6 +503,8 @@ Partial Public Class frmSourceConvert
                 ASLog.SetMainLogInfo(CurrentEntryType, CurrentGEDCOMFilePath)
                 ASLog.SaveToXML()
             End If
+        Else
+            Return False
         End If
         Return True
     End Function
@@ -629,6 +635,11 @@ Partial Public Class frmSourceConvert
                 Next
                 If ShouldIRemoveTheColumn Then
                     GrdCensus.Columns.RemoveAt(ColumnCount)
+                    If NameColumn = ColumnCount Then
+                        NameColumn = -1
+                    ElseIf NameColumn > ColumnCount Then
+                        NameColumn -= 1
+                    End If
                 End If
             Next
 
