@@ -264,6 +264,7 @@ Partial Public Class frmSourceConvert
         ElseIf e.Modifiers = Keys.Control And e.KeyCode = Keys.A Then
             GrdCensus.SelectAll()
         ElseIf e.KeyCode = Keys.Delete Then
+            PushGrid()
             For Each i As DataGridViewCell In GrdCensus.SelectedCells
                 i.Value = ""
             Next
@@ -490,6 +491,7 @@ Partial Public Class frmSourceConvert
                     ' Setting Text moves the caret, so it is put back on the next line.
                     Sender.Text = Sender.Text.Substring(0, selectionStart - 1) & dlgAccent.SelectedCharacter & Sender.Text.Substring(selectionStart)
                     Sender.SelectionStart = selectionStart
+                    dlgAccent.Dispose()
                     dlgAccent = Nothing
                 End If
             Catch ex As Exception
