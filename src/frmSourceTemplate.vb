@@ -202,6 +202,15 @@ Public Class frmSourceTemplate
         PafFields.Visible = True
         PanNotAvailable.Visible = False
 
+        Do While PafFields.Controls.Count > 0
+            Dim oldControl As Control = PafFields.Controls(0)
+            Dim oldFont As Font = If(TypeOf oldControl Is Label, oldControl.Font, Nothing)
+            If TypeOf oldControl Is ASSourceField Then
+                RemoveHandler CType(oldControl, ASSourceField).TemplateField_TextLostFocusChanged, AddressOf TemplateField_TextLostFocusChanged
+            End If
+            oldControl.Dispose()
+            If oldFont IsNot Nothing AndAlso oldFont IsNot PafFields.Font AndAlso oldFont IsNot Me.Font Then oldFont.Dispose()
+        Loop
         PafFields.Controls.Clear()
         Dim containsSourceFields As Boolean = False
         Dim containsCitationFields As Boolean = False
@@ -368,8 +377,12 @@ Public Class frmSourceTemplate
     Private Sub TemplateField_TextLostFocusChanged(sender As Object)
         'Enable or disable the OK button according to whether the field contains invalid data
 
-        'Enable the OK button only if a valid date has been entered
-        Me.cmdOK.Enabled = Not CType(sender, ASSourceField).DateValidationError
+        'Enable the OK button only if a valid date has been entered in every field and the template is usable
+        Dim hasDateError As Boolean = False
+        For Each ctl As Control In PafFields.Controls
+            If TypeOf ctl Is ASSourceField AndAlso CType(ctl, ASSourceField).DateValidationError Then hasDateError = True
+        Next
+        Me.cmdOK.Enabled = Not hasDateError AndAlso Not lblTopMessage.Visible
     End Sub
 
     Private Sub lnkTemplateEditor_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkTemplateEditor.LinkClicked
