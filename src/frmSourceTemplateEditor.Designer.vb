@@ -526,7 +526,7 @@ Partial Class frmSourceTemplateEditor
         '
         Me.mnuFunctionCommaindex.Name = "mnuFunctionCommaindex"
         Me.mnuFunctionCommaindex.Size = New System.Drawing.Size(314, 22)
-        Me.mnuFunctionCommaindex.Text = "=COMMAINDEX[[Numeric%Text]"
+        Me.mnuFunctionCommaindex.Text = "=COMMAINDEX[Numeric%Text]"
         '
         'tssFunctionLoopRecords
         '
