@@ -9,6 +9,7 @@ Public Class frmSourceTemplateEditor
   Private CurrentSourceTemplate As clsSourceTemplate = Nothing
   Private CurrentASSourceTemplate As clsSourceTemplateAS = (Nothing)
   Private LostFocusTextBox As Control = Nothing
+  Private NotLinkedWarningText As String = Nothing
   Private _InitialTemplate As clsSourceTemplateAS
   Private _NewTemplateBasedOnID As Int64 = -1
   Private _NewTemplateBasedOnIDMessageShown As Boolean = False
@@ -432,7 +433,8 @@ Public Class frmSourceTemplateEditor
 
   Private Sub DisplayNotLinkedWarning()
     ' The label text holds a $Template$ placeholder, which is filled with the template details.
-    lblNotAvailable.Text = lblNotAvailable.Text.Replace("$Template$", CurrentASSourceTemplate.GetTemplateDetails)
+    If NotLinkedWarningText Is Nothing Then NotLinkedWarningText = lblNotAvailable.Text
+    lblNotAvailable.Text = NotLinkedWarningText.Replace("$Template$", CurrentASSourceTemplate.GetTemplateDetails)
     PanNotAvailable.Visible = True
     PafFields.Visible = False
   End Sub
