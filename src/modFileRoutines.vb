@@ -71,10 +71,10 @@ Module modFileRoutines
                     Call ASMessageBox("Error: This is not a valid Family Historian project: the names of the project file, fh_data and .ged file do not match.", "Ancestral Sources")
                     RetVal = ""
 
-                ElseIf FileIO.FileSystem.GetFileInfo(TempPath).IsReadOnly Then
+                ElseIf FileIO.FileSystem.GetFileInfo(RetVal).IsReadOnly Then
 
-                    ' This read-only test is on the chosen .fh_proj file, not on the .ged file it
-                    ' points to.
+                    ' This read-only test is on the project's .ged file, not on the chosen .fh_proj
+                    ' file.
                     Call ASMessageBox("Error: The selected project is 'read only' and therefore will not be opened. Change this attribute and try again", "Ancestral Sources")
                     RetVal = ""
 
