@@ -15,11 +15,16 @@ Public Module ModListboxFunctions
 
         'Amend individual in sorted list
         If lstBox Is frmMain.lstAllIndividuals Then
-            ' strucListbox is a structure, so the entry is replaced whole rather than edited in
-            ' place. The individual must already be in the list, because a not-found result of -1
-            ' is not a valid index.
-            frmMain.sortedindividuals.Item(CInt(ListboxFindID(lstBox, IndIndex))) = strucListboxEntry
+            ' strucListbox is a structure, so the entry is removed and added again in sorted order
+            ' rather than edited in place. The individual must already be in the list, because a
+            ' not-found result of -1 is not a valid index. A selected individual is selected
+            ' again by ID, as the entry may move.
+            Dim SelectedID As Long = -1
+            If lstBox.SelectedIndex > -1 Then SelectedID = CType(lstBox.SelectedItem, strucListbox).Value
+            frmMain.sortedindividuals.RemoveAt(CInt(ListboxFindID(lstBox, IndIndex)))
+            AddIndividualToListbox(lstBox, IndIndex, OptIDOnly, GT, OptDateAndID, OptCustomID)
             frmMain.sortedindividuals.ResetBindings()
+            If SelectedID = IndIndex Then lstBox.SelectedIndex = CInt(ListboxFindID(lstBox, IndIndex))
         Else
             'Or Amend individual in standard listbox
             lstBox.Items(CInt(ListboxFindID(lstBox, IndIndex))) = strucListboxEntry
