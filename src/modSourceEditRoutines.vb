@@ -307,6 +307,10 @@ Module modSourceEditRoutines
                         If (Citation.FactName = "Burial") Or (Citation.FactName = "Cremation") Then ShowThis = True
                     Case "04"
                         If (Citation.FactName = "Death") Then ShowThis = True
+                    Case "08"
+                        ShowThis = True
+                    Case "07"
+                        If (Citation.FactName = "Will") Or (Citation.FactName = "Probate") Then ShowThis = True
                 End Select
             ElseIf Citation.CitationType = clsGEDCOMTree.enumSourceCitationTypes.sctFamilyFact Then
                 If (CurrentSourceType = "03") And (Citation.FactName = "Married") Then ShowThis = True
@@ -555,7 +559,7 @@ Module modSourceEditRoutines
                                         End If
                                     End If
                                 Else
-                                    If Parent2 <> -1 Then Parent1 = Parent2
+                                    If Parent2 <> -1 Then Parent1 = Parent2 : Parent2 = -1
                                 End If
                                 If Parent1 <> -1 Then
                                     SourceEditInformation.FactIndividuals.Add(Parent1)
@@ -735,7 +739,7 @@ Module modSourceEditRoutines
             Dim CurrObject As clsImages.ImageDetails
             Dim SourceID As strucListbox = DirectCast(frmMain.ddlEditSourceList.SelectedItem, strucListbox)
 
-            If Opt.GetIntegerValue("Method", SourceEditInformation.SourceType) = 1 Then
+            If Opt.GetIntegerValue("Method", SourceType) = 1 Then
                 'add images to sources
                 GL.AddImageLinksBelowNode(GL.FindNodeByID(SourceID.Value, clsGEDCOMNode.TopLevelNodeTypes.gcSource), ASImages)
                 For LoopCount As Integer = 0 To ASImages.ImageCount - 1
