@@ -359,14 +359,16 @@ Module modSourceScreenSetup
 
     If frmMain.TabParents.Controls.Contains(frmMain.ConFatherNameID) = False Then
       frmMain.TabParents.Controls.Add(frmMain.ConFatherNameID)
-      ' The caption resets to "Father:" only when the control is moved onto TabParents. Coming
-      ' from the marriage screen, where it already sits on TabParents, it keeps "Ind. Father:".
-      frmMain.ConFatherNameID.IndividualCaption = "Father:"
     End If
+    ' The captions are set even when the controls already sit on TabParents, as they do after the
+    ' marriage screen, which gives them its own wording.
+    frmMain.ConFatherNameID.IndividualCaption = "Father:"
     If frmMain.TabParents.Controls.Contains(frmMain.ConMotherNameID) = False Then
       frmMain.TabParents.Controls.Add(frmMain.ConMotherNameID)
-      frmMain.ConMotherNameID.IndividualCaption = "Mother:"
     End If
+    frmMain.ConMotherNameID.IndividualCaption = "Mother:"
+    frmMain.ConFatherOccupation.OccupationCaption = "Father's Occupation:"
+    frmMain.ConMotherOccupation.OccupationCaption = "Mother's Occupation:"
     If frmMain.TabParents.Controls.Contains(frmMain.ConSpouseNameID) = False Then frmMain.TabParents.Controls.Add(frmMain.ConSpouseNameID)
     If frmMain.TabParents.Controls.Contains(frmMain.ConFatherResidence) = False Then frmMain.TabParents.Controls.Add(frmMain.ConFatherResidence)
     If frmMain.TabParents.Controls.Contains(frmMain.ConMotherResidence) = False Then frmMain.TabParents.Controls.Add(frmMain.ConMotherResidence)
@@ -523,12 +525,14 @@ Module modSourceScreenSetup
 
     If frmMain.TabParents.Controls.Contains(frmMain.ConFatherNameID) = False Then
       frmMain.TabParents.Controls.Add(frmMain.ConFatherNameID)
-      frmMain.ConFatherNameID.IndividualCaption = "Father:"
     End If
+    frmMain.ConFatherNameID.IndividualCaption = "Father:"
     If frmMain.TabParents.Controls.Contains(frmMain.ConMotherNameID) = False Then
       frmMain.TabParents.Controls.Add(frmMain.ConMotherNameID)
-      frmMain.ConMotherNameID.IndividualCaption = "Mother:"
     End If
+    frmMain.ConMotherNameID.IndividualCaption = "Mother:"
+    frmMain.ConFatherOccupation.OccupationCaption = "Father's Occupation:"
+    frmMain.ConMotherOccupation.OccupationCaption = "Mother's Occupation:"
     If frmMain.TabParents.Controls.Contains(frmMain.ConSpouseNameID) = False Then frmMain.TabParents.Controls.Add(frmMain.ConSpouseNameID)
     If frmMain.TabParents.Controls.Contains(frmMain.ConFatherResidence) = False Then frmMain.TabParents.Controls.Add(frmMain.ConFatherResidence)
     If frmMain.TabParents.Controls.Contains(frmMain.ConMotherResidence) = False Then frmMain.TabParents.Controls.Add(frmMain.ConMotherResidence)
@@ -886,6 +890,7 @@ Module modSourceScreenSetup
       g = e.Graphics
       s = New SolidBrush(Page.BackColor)
       g.FillRectangle(s, e.Bounds)
+      s.Dispose()
 
       Dim r As Rectangle = e.Bounds
       ' Equality is tested, so this branch runs only when the state is exactly Selected. The title
@@ -908,6 +913,7 @@ Module modSourceScreenSetup
       Dim RectF As New System.Drawing.RectangleF(TabRect.X + TabRect.Width, TabRect.Y - BarHeight, .Width - (TabRect.X + TabRect.Width), TabRect.Height + BarHeight)
       Dim b As New SolidBrush(FormBackColor)
       e.Graphics.FillRectangle(b, RectF) 'This will blend the bottom of the tabcontrol with the form.
+      b.Dispose()
 
     End With
 
