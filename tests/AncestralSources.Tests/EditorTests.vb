@@ -170,6 +170,37 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub AnAssociationOpenedAgainAndUpdatedKeepsItsRelations()
+        ' The user's own two-way baptism type "Godchild": godparent and godchild each get a relation.
+        Dim OwnType As String = "<Entry SourceType=""02"" Title=""Godchild""><InFileOption>2</InFileOption><InFileMethod>5</InFileMethod>" &
+            "<InFileDescription>Godparent</InFileDescription><InFileDescription2>Godchild</InFileDescription2><JustNameMethod>2</JustNameMethod></Entry>"
+        Dim Main As frmMain = TestHome.OpenMainWindow(Family, OptBaptism,
+            Sub() File.WriteAllText(Opt.GetStringValue("Settings Folder", "00").Replace("\", "/") & "/Associated.xml",
+                                    File.ReadAllText(AppDomain.CurrentDomain.BaseDirectory & "Associated.xml").Replace("</AssociatedIndividuals>", OwnType & "</AssociatedIndividuals>")))
+        Try
+            AddPerson(Main, 7, "ContextMenuIndividualIndividual")
+            EnterEvent(Main, "20 May 1855", "Wakefield, Yorkshire, England")
+            Dim Linked As ASLinkedIndividuals = Member(Main, "ConLinkedIndividuals")
+            CType(Member(Main, "TabMainDetails"), TabControl).SelectedTab = Member(Main, "TabReference")
+            Dim Types As ComboBox = Member(Linked, "ddlAssociation")
+            Types.SelectedItem = Types.Items.Cast(Of strucListbox).First(Function(I) I.Data = "Godchild")
+            AddPerson(Main, 4)
+            SetText(Linked, "txtDescription", "Godfather")
+            SetText(Linked, "txtDescription2", "Godson")
+            Click(Linked, "cmdSave")
+            ' Opened again from the list and updated unchanged.
+            CType(Member(Linked, "lstAssociated"), ListBox).SelectedIndex = 0
+            Assert.Equal({"Godfather", "Godson"}, {CType(Member(Linked, "txtDescription"), TextBox).Text, CType(Member(Linked, "txtDescription2"), TextBox).Text})
+            Click(Linked, "cmdSave")
+            Save(Main)
+            Assert.Matches("0 @I4@ INDI\n([123] .*\n)*1 ASSO @I7@\n2 RELA Godson\n", Saved())
+            Assert.Matches("0 @I7@ INDI\n([123] .*\n)*1 ASSO @I4@\n2 RELA Godfather\n", Saved())
+        Finally
+            CloseMainWindow()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AMarriageWithStatusAndReligionAndOneToANewSpouseAreSaved()
         Dim Main As frmMain = OpenMainWindow(OptMarriage)
         Try
