@@ -143,4 +143,18 @@ Public Class RichTextTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AWebLinkWithoutItsEndKeepsTheTextAndAnAddressAtTheEndIsLinkedWhole()
+        Using Host As New Form
+            Dim Editor As ASRichText = ShowEditor(Host)
+            Editor.TextPlain = "see <web=""example.org"" here"
+            ' (Mono's RichTextBox shows no link text.)
+            Assert.Matches("^see (example.org)? here$", Box(Editor).Text.TrimEnd)
+
+            Dim Text As String = "see www. or www.example.org"
+            Call New clsRTFtoGedcomHandler(Editor.FontRTF, Editor, New Hashtable).ConvertURLs(Text)
+            Assert.Equal("see www. or <web=""www.example.org"">", Text)
+        End Using
+    End Sub
+
 End Class
