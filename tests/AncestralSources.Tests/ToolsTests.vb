@@ -75,6 +75,23 @@ Public Class ToolsTests
         Opt.SetStringValue("Default File", "", "00", True, False)
         Assert.Empty(AnswerMessageBoxes(Sub() Opt.SaveOrLoadOptionsXML(False, Xml)))
         Assert.Equal(FileName, Opt.GetStringValue("Default File", "00"))
+        ' A backup whose names differ in case is restored by frmRecover too.
+        Dim ZipFile As Type = Type.GetType("System.IO.Compression.ZipFile, System.IO.Compression.FileSystem, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089", True)
+        For Each Entry As String In Directory.GetFiles(Unzipped)
+            File.Move(Entry, Path.Combine(Unzipped, Path.GetFileName(Entry).ToLower))
+        Next
+        Dim LowerCaseBackup As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "lowercase.zip")
+        ZipFile.GetMethod("CreateFromDirectory", {GetType(String), GetType(String)}).Invoke(Nothing, {Unzipped, LowerCaseBackup})
+        Dim AutoText As String = Path.Combine(Opt.GetStringValue("Settings Folder", "00"), "AutoText.xml")
+        File.Delete(AutoText)
+        Dim Shown = WithDialog(Of frmRecover)(Sub() Call New frmRecover().ShowDialog(LowerCaseBackup),
+                                              Sub(Dialog)
+                                                  Click(Dialog, "chkAutotext")
+                                                  Click(Dialog, "cmdOK")
+                                              End Sub)
+        ShutDownFollowingSettingRestore = False
+        Assert.Contains("Data has been restored successfully." & vbCrLf & vbCrLf & "Ancestral Sources will now close.", Shown)
+        Assert.True(File.Exists(AutoText))
     End Sub
 
 End Class
