@@ -27,6 +27,9 @@ Public Class ToolsDialogTests
     Public Sub FlagBatchAddWritesTheFlagToEveryPersonOfTheSource()
         Dim FileName As String = Nothing
         Dim Main As frmMain = OpenMainWindow(FileName)
+        ' A full log file of this minute, which the new log file of the save must not write over.
+        Dim FullLog As String = Path.Combine(Opt.GetStringValue("Logfile Folder", "00"), "ASLogFrom" & Format(Now, "yyyy-MM-dd HHmm") & ".xml")
+        File.WriteAllText(FullLog, "<?xml version=""1.0""?><LogEntries><Entry><EntryID>200</EntryID></Entry></LogEntries>")
         Dim Shown = RunMenu(Of frmFlagBatch)(Main, "menFlagBatchAdd_Click",
             Sub(Dialog)
                 Dim Sources As ComboBox = Member(Dialog, "PanSourcePicker.ddlSources")
@@ -40,6 +43,7 @@ Public Class ToolsDialogTests
                 CType(Member(Dialog, "cmdSave"), Button).PerformClick()
             End Sub)
         Assert.Contains("The flag changes have been saved to your file", Shown)
+        Assert.Contains("<EntryID>200</EntryID>", File.ReadAllText(FullLog))
         ' The saved flag lines are not left in the log for the next entry.
         Assert.Empty(CType(Member(ASLog, "TopLevelEntries"), IList))
         Dim Lines As String() = File.ReadAllLines(FileName)
