@@ -40,6 +40,9 @@ Public Class ToolsTests
                 Click(Dialog, "cmdAddFlatButton")
                 Item.Text = "Handloom Weaver"
                 Click(Dialog, "cmdSave")
+                ' A list of the user's own, then back to Occupation.
+                Click(Dialog, "cmdDuplicate")
+                Lists.SelectedItem = Lists.Items.Cast(Of clsOptions.ASListRecord).First(Function(L) L.Title = "Occupation")
                 ' The same item a second time.
                 Click(Dialog, "cmdAddFlatButton")
                 Item.Text = "Handloom Weaver"
@@ -49,6 +52,9 @@ Public Class ToolsTests
         Assert.Contains("You can't have two identical items in the list.", Shown)
         Dim Occupations As List(Of String) = Opt.ASList.First(Function(L) L.Title = "Occupation").Item
         Assert.Equal(1, Occupations.Where(Function(I) I = "Handloom Weaver").Count)
+        ' The next start reads it back from the settings file.
+        Opt = New clsOptions
+        Assert.Contains("Handloom Weaver", Opt.ASList.Single(Function(L) L.Title = "Occupation - Copy").Item)
         ' Offered by the editors' occupation lists.
         Dim Offered As New ComboBox
         Opt.ASListAddToControl("Occupation", Offered)
