@@ -113,7 +113,8 @@ Public Class SourcePartsTests
 
     <Fact>
     Public Sub AnImageAddedToAnExistingSourceIsLinkedToItOnSave()
-        Dim Main As frmMain = OpenMainWindow(Family)
+        ' Mary's custom event without a TYPE line cites the source too.
+        Dim Main As frmMain = OpenMainWindow(Family.Replace("1 FAMS @F1@|0 @F1@", "1 EVEN|2 SOUR @S1@|1 FAMS @F1@|0 @F1@"))
         Try
             AnswerMessageBoxes(Sub() CType(Member(Main, "tsbAddImagesToExistingSource"), ToolStripButton).PerformClick())
             Dim Types As ComboBox = Member(Main, "ddlEditSourceType")
