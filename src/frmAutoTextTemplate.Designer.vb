@@ -430,7 +430,7 @@ Partial Class frmAutoTextTemplate
         '
         Me.mnuFunctionCommaindex.Name = "mnuFunctionCommaindex"
         Me.mnuFunctionCommaindex.Size = New System.Drawing.Size(314, 22)
-        Me.mnuFunctionCommaindex.Text = "=COMMAINDEX[[Numeric%Text]"
+        Me.mnuFunctionCommaindex.Text = "=COMMAINDEX[Numeric%Text]"
         '
         'tssFunctionLoopRecords
         '
