@@ -62,6 +62,21 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub EditListsAsksBeforeAnUnsavedRemovalIsLost()
+        Dim F As frmMain = OpenMainWindow()
+        Dim Shown As List(Of String) = RunMenu(Of frmLists)(F, "EditListsMenuItem_Click",
+            Sub(Dialog)
+                Dim Lists As ComboBox = Member(Dialog, "cmbList")
+                Lists.SelectedItem = Lists.Items.Cast(Of clsOptions.ASListRecord).First(Function(L) L.Title = "Occupation")
+                CType(Member(Dialog, "lstListItems"), ListBox).SelectedIndex = 0
+                Click(Dialog, "cmdRemoveFlatButton")
+                Lists.SelectedItem = Lists.Items.Cast(Of clsOptions.ASListRecord).First(Function(L) L.Title <> "Occupation")
+            End Sub)
+        CloseMainWindow(F)
+        Assert.Equal({"Are you sure you want to lose changes made to this list?"}, Shown.ToArray)
+    End Sub
+
+    <Fact>
     Public Sub OptionsBackupBeforeAnyFileIsOpenedIsRestored()
         LoadStartUpObjects()
         GL = Nothing ' no file opened yet
