@@ -263,6 +263,27 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub ARegistrarUntickedInTheRetainFormStaysUnticked()
+        Dim Main As frmMain = TestHome.OpenMainWindow(Family, OptDeath, Sub()
+                                                                            Opt.SetBooleanValue("DeathEvents", False, OptDeath)
+                                                                            Opt.SetBooleanValue("DisplayRetainForm", True, OptDeath)
+                                                                        End Sub)
+        Try
+            Answering(Of frmChooseParentsOrSpouse)(Sub(Dialog) Click(Dialog, "cmdOK"), Sub() AddPerson(Main, 1))
+            EnterEvent(Main, "9 Nov 1890", "Leeds, Yorkshire, England")
+            SetText(Main, "ConMinister.txtMinister", "James Hall")
+            Answering(Of frmRetainData)(Sub(Dialog)
+                                            CType(Member(Dialog, "lvwRetain"), ListView).Items.Cast(Of ListViewItem).Single(Function(I) I.Text = "Registrar: James Hall").Checked = False
+                                            Click(Dialog, "cmdOK")
+                                        End Sub, Sub() Save(Main))
+            ' The registrar's tick is the minister's option, which the next retain form reads.
+            Assert.False(Opt.GetBooleanValue("RetainMinister", OptDeath))
+        Finally
+            CloseMainWindow()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ABurialAndTheCremationOfANewParentAreSavedWithTheirOwnCaptions()
         Dim Main As frmMain = OpenMainWindow(OptBurial)
         Try
