@@ -146,6 +146,28 @@ Public Class SourcePartsTests
     End Sub
 
     <Fact>
+    Public Sub AnImageIsLinkedToAnExistingSourceAlsoWhenAFilterWasChosenBeforeTheSave()
+        Dim Main As frmMain = OpenMainWindow(Family)
+        Try
+            AnswerMessageBoxes(Sub() CType(Member(Main, "tsbAddImagesToExistingSource"), ToolStripButton).PerformClick())
+            Dim Types As ComboBox = Member(Main, "ddlEditSourceType")
+            Types.SelectedIndex = Types.FindStringExact("Census")
+            WithDialog(Of frmCensusPicker)(Sub() Main.LnkImages_LinkClicked(Nothing, Nothing),
+                                           Sub(Picker) CType(Member(Picker, "cmdOK"), Button).PerformClick())
+            LinkImage(ImageFile("page3.png"), "Census1881", "Census 1881 page 3")
+            ImageForm.Close()
+            ' The place filter redraws the list of citations.
+            CType(Member(Main, "ddlEditFilterPlace"), ComboBox).SelectedIndex = 1
+            Dim Done As Boolean
+            AnswerMessageBoxes(Sub() Done = SaveSourceEditDataToTree())
+            Assert.True(Done)
+            Assert.Matches("0 @S1@ SOUR\n1 TITL 1881 Census: 12 High Street, Leeds\n1 _TYPE Census\n1 OBJE @O1@\n", Saved())
+        Finally
+            CloseMainWindow(Main)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SavingAnExistingSourceNeedsATypeASourceAndAnImage()
         Dim Main As frmMain = OpenMainWindow(Family)
         Try
