@@ -231,6 +231,8 @@ Public Class CensusTests
             Census.CurrentCell = Census(ColName, 0)
             Click(Main, "menCensusGridMoveDown")
             Assert.Equal("William Hartley", Census(ColName, 1).Value)
+            ' The key person, the first row, moves with him.
+            Assert.Equal("Is Key Person", CType(Member(Main, "menKeyPerson"), ToolStripMenuItem).Text)
             Click(Main, "menRemoveSelectedIndividualFromEntry")
             Assert.Equal({"John Hartley", "Ann Greenwood"}, Enumerable.Range(0, 2).Select(Function(Row) CStr(Census(ColName, Row).Value)).ToArray)
             SetText(Main, "ConPlaceAddress.TxtPlace", "Halifax, Yorkshire, England")
