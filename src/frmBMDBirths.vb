@@ -738,7 +738,7 @@ Public Class frmBMDBirths
         LabCauseTitle.Visible = False
         If ASConBirthday.DateGedcomValue <> "" Then
             item.Data = "From date of birth"
-            item.Value = 0
+            item.Value = bdBirthDate
             ddlBirthDateOption.Items.Add(item)
         End If
         'Calculation from age at death, burial, etc.
@@ -746,17 +746,17 @@ Public Class frmBMDBirths
             If MIProbateMode Then
                 If frmMain.conProbateMI.Individuals(CurrentIndPos).conInd.conDeathDateCause.DateGedcomValue <> "" Then
                     item.Data = "Calc. from age at death"
-                    item.Value = 3
+                    item.Value = bdAgeAtDeath
                     ddlBirthDateOption.Items.Add(item)
                 End If
                 If frmMain.conProbateMI.Individuals(CurrentIndPos).conInd.conBurialDate.DateGedcomValue <> "" Then
                     item.Data = "Calc. from age at " & frmMain.conProbateMI.Individuals(CurrentIndPos).conInd.BurialCremationType
-                    item.Value = 1
+                    item.Value = bdAgeAtEvent
                     ddlBirthDateOption.Items.Add(item)
                 End If
             ElseIf CurrentEntryType <> "05" Then
                 item.Data = "Calculated from age"
-                item.Value = 1
+                item.Value = bdAgeAtEvent
                 ddlBirthDateOption.Items.Add(item)
             Else
                 ' On "05" only position 0 gets calculated dates. The first is from the
@@ -765,15 +765,15 @@ Public Class frmBMDBirths
                 If CurrentIndPos = 0 Then
                     If frmMain.ConRegistrationOrDeathDate.DateGedcomValue <> "" Then
                         item.Data = "Calc. from age at death"
-                        item.Value = 3
+                        item.Value = bdAgeAtDeath
                         ddlBirthDateOption.Items.Add(item)
                     Else
                         item.Data = "Calc. from age at est. death"
-                        item.Value = 4
+                        item.Value = bdAgeAtEstimatedDeath
                         ddlBirthDateOption.Items.Add(item)
                     End If
                     item.Data = "Calc. from age at " & If(frmMain.ConBurialCremation.Option1Selected, "burial", "cremation")
-                    item.Value = 1
+                    item.Value = bdAgeAtEvent
                     ddlBirthDateOption.Items.Add(item)
                 End If
             End If
@@ -783,26 +783,26 @@ Public Class frmBMDBirths
         If CurrentEntryType = "02" And CurrentIndPos = 0 And Opt.GetStringValue("EstimateDOBFromBaptism", "02") <> "" Then
             'baptism = main event so estimate DOB from baptism date
             item.Data = "Estimated from baptism date"
-            item.Value = 2
+            item.Value = bdEstimateFromBaptismDate
             ddlBirthDateOption.Items.Add(item)
         End If
         ' "Enter date" is always added, so the date list is never empty and index 0 below always
         ' exists.
         item.Data = "Enter date"
-        item.Value = 5
+        item.Value = bdEnterDate
         ddlBirthDateOption.Items.Add(item)
 
         'Set up combo of options for place of birth
         If ASBirthPlaceAddress.ConPlaceAddress.TxtPlace.Text.Trim <> "" Or ASBirthPlaceAddress.ConPlaceAddress.CombAddresses.Text.Trim <> "" Then
             item.Data = "From birth place"
-            item.Value = 0
+            item.Value = bdBirthPlace
             ddlBirthPlaceOption.Items.Add(item)
         End If
         If (CurrentEntryType = "02" Or CurrentEntryType = "04" Or CurrentEntryType = "05") And CurrentIndPos = 0 Then
             'residence only for individual in certain entry classes
             If ASConResidence.Checked And (ASConResidence.ConPlaceAddress.TxtPlace.Text.Trim <> "" Or ASConResidence.ConPlaceAddress.CombAddresses.Text.Trim <> "") Then
                 item.Data = "From residence"
-                item.Value = 1
+                item.Value = bdResidence
                 ddlBirthPlaceOption.Items.Add(item)
             End If
         End If
@@ -810,41 +810,41 @@ Public Class frmBMDBirths
             'for baptism allow to enter location of baptism or residence of either parent
             If frmMain.ConFatherResidence.ConPlaceAddress.TxtPlace.Text.Trim <> "" Or frmMain.ConFatherResidence.ConPlaceAddress.CombAddresses.Text.Trim <> "" Then
                 item.Data = "From father's residence"
-                item.Value = 2
+                item.Value = bdFatherResidence
                 ddlBirthPlaceOption.Items.Add(item)
             End If
             If frmMain.ConMotherResidence.ConPlaceAddress.TxtPlace.Text.Trim <> "" Or frmMain.ConMotherResidence.ConPlaceAddress.CombAddresses.Text.Trim <> "" Then
                 item.Data = "From mother's residence"
-                item.Value = 3
+                item.Value = bdMotherResidence
                 ddlBirthPlaceOption.Items.Add(item)
             End If
             ' Value 4 maps to bdEventPlace, which for non-probate entries copies the main place
             ' only; the address is cleared except on "04".
             item.Data = "From baptism venue"
-            item.Value = 4
+            item.Value = bdEventPlace
             ddlBirthPlaceOption.Items.Add(item)
         End If
         ' Always added, so the place list is never empty. On probate/MI birth pages the extra
         ' places below follow it rather than preceding it.
         item.Data = "Enter place"
-        item.Value = 6
+        item.Value = bdEnterPlace
         ddlBirthPlaceOption.Items.Add(item)
 
         If CurrentEntryType = "08" Or CurrentEntryType = "07" Then
             'probate or MI so display all places
             If frmMain.conProbateMI.Individuals(CurrentIndPos).conInd.conDeathPlace.HasPlaceorAddress Then
                 item.Data = "From place of death"
-                item.Value = 5
+                item.Value = bdDeathPlace
                 ddlBirthPlaceOption.Items.Add(item)
             End If
             If frmMain.conProbateMI.Individuals(CurrentIndPos).conInd.conBurialPlace.HasPlaceorAddress Then
                 item.Data = "From " & frmMain.conProbateMI.Individuals(CurrentIndPos).conInd.BurialCremationType & " place"
-                item.Value = 4
+                item.Value = bdEventPlace
                 ddlBirthPlaceOption.Items.Add(item)
             End If
             If frmMain.ConPlaceAddress.TxtPlace.Text <> "" Then
                 item.Data = "From inscription location"
-                item.Value = 7
+                item.Value = bdMILocation
                 ddlBirthPlaceOption.Items.Add(item)
             End If
         Else
@@ -854,18 +854,18 @@ Public Class frmBMDBirths
                     item.Data = "From place of death"
                     ' Value 4 maps to bdEventPlace, which on "04" copies both the main place and
                     ' its address.
-                    item.Value = 4
+                    item.Value = bdEventPlace
                     ddlBirthPlaceOption.Items.Add(item)
                 ElseIf CurrentEntryType = "05" Then
                     If frmMain.ConIndividualDeathPlace.ConPlaceAddress.TxtPlace.Text.Trim <> "" Or frmMain.ConIndividualDeathPlace.ConPlaceAddress.CombAddresses.Text.Trim <> "" Then
                         item.Data = "From place of death"
-                        item.Value = 5
+                        item.Value = bdDeathPlace
                         ddlBirthPlaceOption.Items.Add(item)
                     End If
                     ' Also value 4, so outside "04" only the main place name is copied and the
                     ' address is left blank.
                     item.Data = "From " & If(frmMain.ConBurialCremation.Option1Selected, "burial", "cremation") & " place"
-                    item.Value = 4
+                    item.Value = bdEventPlace
                     ddlBirthPlaceOption.Items.Add(item)
                 End If
             End If
@@ -1035,12 +1035,12 @@ Public Class frmBMDBirths
         If MIProbateMode Then
             If frmMain.conProbateMI.Individuals(CurrentIndPos).conInd.conDeathDateCause.DateGedcomValue <> "" Then
                 item.Data = "From date of death"
-                item.Value = 0
+                item.Value = ddDeathDate
                 ddlBirthDateOption.Items.Add(item)
             End If
             If frmMain.conProbateMI.Individuals(CurrentIndPos).conInd.conBurialDate.DateGedcomValue <> "" Then
                 item.Data = "From est. date of death"
-                item.Value = 2
+                item.Value = ddEstimateFromDeathDate
                 ddlBirthDateOption.Items.Add(item)
             End If
         Else
@@ -1050,20 +1050,20 @@ Public Class frmBMDBirths
             If CurrentIndPos = 0 Then
                 If frmMain.ConRegistrationOrDeathDate.DateGedcomValue <> "" Then
                     item.Data = "From date of death"
-                    item.Value = 0
+                    item.Value = ddDeathDate
                     ddlBirthDateOption.Items.Add(item)
                 Else
                     item.Data = "From est. date of death"
-                    item.Value = 2
+                    item.Value = ddEstimateFromDeathDate
                     ddlBirthDateOption.Items.Add(item)
                 End If
             End If
             item.Data = "From event date"
-            item.Value = 1
+            item.Value = ddEventDate
             ddlBirthDateOption.Items.Add(item)
         End If
         item.Data = "Enter date"
-        item.Value = 5
+        item.Value = ddEnterDate
         ddlBirthDateOption.Items.Add(item)
 
         'Set up combo of options for death place
@@ -1072,23 +1072,23 @@ Public Class frmBMDBirths
             If frmMain.conProbateMI.Individuals(CurrentIndPos).conInd.conDeathPlace.ConPlaceAddress.TxtPlace.Text.Trim <> "" Or _
                 frmMain.conProbateMI.Individuals(CurrentIndPos).conInd.conDeathPlace.ConPlaceAddress.CombAddresses.Text.Trim <> "" Then
                 item.Data = "From place of death"
-                item.Value = 5
+                item.Value = bdDeathPlace
                 ddlBirthPlaceOption.Items.Add(item)
             End If
             If frmMain.conProbateMI.Individuals(CurrentIndPos).conInd.conBurialPlace.ConPlaceAddress.TxtPlace.Text.Trim <> "" Then
                 item.Data = "From " & frmMain.conProbateMI.Individuals(CurrentIndPos).conInd.BurialCremationType & " place"
-                item.Value = 4
+                item.Value = bdEventPlace
                 ddlBirthPlaceOption.Items.Add(item)
             End If
             If frmMain.ConPlaceAddress.TxtPlace.Text.Trim <> "" Then
                 item.Data = "From inscription location"
-                item.Value = 7
+                item.Value = bdMILocation
                 ddlBirthPlaceOption.Items.Add(item)
             End If
             If frmMain.conProbateMI.Individuals(CurrentIndPos).conInd.conResidence.ConPlaceAddress.TxtPlace.Text.Trim <> "" Or _
                 frmMain.conProbateMI.Individuals(CurrentIndPos).conInd.conResidence.ConPlaceAddress.CombAddresses.Text.Trim <> "" Then
                 item.Data = "From residence"
-                item.Value = 1
+                item.Value = bdResidence
                 ddlBirthPlaceOption.Items.Add(item)
             End If
         ElseIf CurrentIndPos = 0 Then
@@ -1097,22 +1097,22 @@ Public Class frmBMDBirths
             If frmMain.ConIndividualDeathPlace.ConPlaceAddress.TxtPlace.Text.Trim <> "" Or _
                 frmMain.ConIndividualDeathPlace.ConPlaceAddress.CombAddresses.Text.Trim <> "" Then
                 item.Data = "From place of death"
-                item.Value = 5
+                item.Value = bdDeathPlace
                 ddlBirthPlaceOption.Items.Add(item)
             End If
             If frmMain.ConIndividualResidence.Checked And _
                 (frmMain.ConIndividualResidence.ConPlaceAddress.TxtPlace.Text.Trim <> "" Or _
                 frmMain.ConIndividualResidence.ConPlaceAddress.CombAddresses.Text.Trim <> "") Then
                 item.Data = "From residence"
-                item.Value = 1
+                item.Value = bdResidence
                 ddlBirthPlaceOption.Items.Add(item)
             End If
             item.Data = "From " & If(frmMain.ConBurialCremation.Option1Selected, "burial", "cremation") & " place"
-            item.Value = 4
+            item.Value = bdEventPlace
             ddlBirthPlaceOption.Items.Add(item)
         End If
         item.Data = "Enter place"
-        item.Value = 6
+        item.Value = bdEnterPlace
         ddlBirthPlaceOption.Items.Add(item)
 
         'Default values to blank
@@ -1220,44 +1220,44 @@ Public Class frmBMDBirths
         Dim item As strucListbox
         If frmMain.conProbateMI.Individuals(CurrentIndPos).conInd.conBurialDate.DateGedcomValue <> "" Then
             item.Data = "From date of " & frmMain.conProbateMI.Individuals(CurrentIndPos).conInd.BurialCremationType
-            item.Value = 1
+            item.Value = ddEventDate
             ddlBirthDateOption.Items.Add(item)
         End If
         If frmMain.conProbateMI.Individuals(CurrentIndPos).conInd.conDeathDateCause.DateGedcomValue <> "" Then
             item.Data = "From est. date of " & frmMain.conProbateMI.Individuals(CurrentIndPos).conInd.BurialCremationType
-            item.Value = 2
+            item.Value = ddEstimateFromDeathDate
             ddlBirthDateOption.Items.Add(item)
         End If
         item.Data = "Enter date"
-        item.Value = 5
+        item.Value = ddEnterDate
         ddlBirthDateOption.Items.Add(item)
 
         If frmMain.conProbateMI.Individuals(CurrentIndPos).conInd.conBurialPlace.ConPlaceAddress.TxtPlace.Text.Trim <> "" Or _
             frmMain.conProbateMI.Individuals(CurrentIndPos).conInd.conBurialPlace.ConPlaceAddress.CombAddresses.Text.Trim <> "" Then
             item.Data = "From " & frmMain.conProbateMI.Individuals(CurrentIndPos).conInd.BurialCremationType & " place"
-            item.Value = 4
+            item.Value = bdEventPlace
             ddlBirthPlaceOption.Items.Add(item)
         End If
         If frmMain.ConPlaceAddress.TxtPlace.Text.Trim <> "" Or _
             frmMain.ConPlaceAddress.Text.Trim <> "" Then
             item.Data = "From inscription location"
-            item.Value = 7
+            item.Value = bdMILocation
             ddlBirthPlaceOption.Items.Add(item)
         End If
         If frmMain.conProbateMI.Individuals(CurrentIndPos).conInd.conDeathPlace.ConPlaceAddress.TxtPlace.Text.Trim <> "" Or _
             frmMain.conProbateMI.Individuals(CurrentIndPos).conInd.conDeathPlace.ConPlaceAddress.CombAddresses.Text.Trim <> "" Then
             item.Data = "From place of death"
-            item.Value = 5
+            item.Value = bdDeathPlace
             ddlBirthPlaceOption.Items.Add(item)
         End If
         If frmMain.conProbateMI.Individuals(CurrentIndPos).conInd.conResidence.ConPlaceAddress.TxtPlace.Text.Trim <> "" Or _
             frmMain.conProbateMI.Individuals(CurrentIndPos).conInd.conResidence.ConPlaceAddress.CombAddresses.Text.Trim <> "" Then
             item.Data = "From residence"
-            item.Value = 1
+            item.Value = bdResidence
             ddlBirthPlaceOption.Items.Add(item)
         End If
         item.Data = "Enter place"
-        item.Value = 6
+        item.Value = bdEnterPlace
         ddlBirthPlaceOption.Items.Add(item)
 
         'Default values to blank
