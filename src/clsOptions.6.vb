@@ -26,7 +26,7 @@ Partial Public Class clsOptions
         SetStringValue("SourceConvertAutoTemplate", "", "08", True, True)
         SetIntegerValue("AssociatedIndividualDefault", 0, "08", True, True)
         SetStringValue("SourceFilter", "TEXT:M.I.;TYPE:MI;TEXT:Grave;TYPE:Grave;TEXT:Memorial;TEXT:Monumental;TEXT:Tomb", "08", True, True)
-        SetIntegerValue("Method", 1, "08", True, True)
+        SetIntegerValue("Method", ESourceTitleMethod.eMethodTemplate, "08", True, True)
         SetStringValue("Method1TitleTemplate", "{SOURCETYPE} {PLACE} ({ADDR}) {KEYPERSON.FULL} =IF[{KEYPERSON.DEATHDATE.YEAR}%(d. {KEYPERSON.DEATHDATE.YEAR})%] =IF[=OR[=EQUALS[{PERSONCOUNT}%1]%=EQUALS[{PERSONCOUNT}%0]]%%=IF[=EQUALS[{PERSONCOUNT}%2]% & one other% & =WORDNUM[=SUB[{PERSONCOUNT}%1]%1] others]]", "08", True, True)
         ' Method1TitleTemplate with " ({IMAGEINFO})" appended. Keep this in step with the title
         ' template.
@@ -34,7 +34,7 @@ Partial Public Class clsOptions
         SetBooleanValue("Method1ReferenceInPublicationInformation", True, "08", True, True)
         SetBooleanValue("Method1ReferenceInWhereInSource", False, "08", True, True)
         SetBooleanValue("Method1AddSourceData", False, "08", True, True)
-        SetIntegerValue("Method2AddImages", 1, "08", True, True)
+        SetIntegerValue("Method2AddImages", ESourceImage.eAddImages, "08", True, True)
         SetBooleanValue("Method2AddImagesJustMainFact", False, "08", True, True)
         SetStringValue("Method2TitleTemplate", "{SOURCETYPE}s {PLACE} ({ADDRESS})", "08", True, True)
         SetBooleanValue("Method2SharedNote", True, "08", True, True)
@@ -112,14 +112,14 @@ Partial Public Class clsOptions
         SetStringValue("SourceConvertAutoTemplate", "", "07", True, True)
         SetIntegerValue("AssociatedIndividualDefault", 0, "07", True, True)
         SetStringValue("SourceFilter", "TEXT:Probate;TYPE:Will;TEXT:Probate;TYPE:Will", "07", True, True)
-        SetIntegerValue("Method", 1, "07", True, True)
+        SetIntegerValue("Method", ESourceTitleMethod.eMethodTemplate, "07", True, True)
         SetStringValue("Method1TitleTemplate", "{SOURCESUBTYPE} {KEYPERSON}=IF[{KEYPERSON.WILLDATE}% {KEYPERSON.WILLDATE.YEAR}% {KEYPERSON.PROBATEDATE.YEAR}]", "07", True, True)
         ' Method1TitleTemplate with " ({IMAGEINFO})" appended. Keep this in step with the title
         ' template.
         SetStringValue("ImageTemplate", "{SOURCESUBTYPE} {KEYPERSON}=IF[{KEYPERSON.WILLDATE}% {KEYPERSON.WILLDATE.YEAR}% {KEYPERSON.PROBATEDATE.YEAR}] ({IMAGEINFO})", "07", True, True)
         SetBooleanValue("Method1ReferenceInPublicationInformation", True, "07", True, True)
         SetBooleanValue("Method1ReferenceInWhereInSource", False, "07", True, True)
-        SetIntegerValue("Method2AddImages", 1, "07", True, True)
+        SetIntegerValue("Method2AddImages", ESourceImage.eAddImages, "07", True, True)
         SetBooleanValue("Method2AddImagesJustMainFact", True, "07", True, True)
         SetStringValue("Method2TitleTemplate", "{SOURCESUBTYPE}", "07", True, True)
         SetBooleanValue("Method2SharedNote", True, "07", True, True)
