@@ -35,7 +35,7 @@ Partial Public Class frmMain
         End If
         AddSourcesToComboBox(DDLSources, GL, CurrentEntryType, True)
 
-        If Opt.GetIntegerValue("Method", CurrentEntryType) = 1 Then
+        If Opt.GetIntegerValue("Method", CurrentEntryType) = ESourceTitleMethod.eMethodTemplate Then
             'citation list
             lnkSourceTemplate2.Visible = False
             lnkSourceTemplate2.Enabled = False

@@ -461,7 +461,7 @@ Public Class ASProbateMI
                 IsTemplatedRepositoryEntered = True
             End If
             SaveRepositoryInformation(sourceid, IsTemplatedRepositoryEntered)
-            If (Opt.GetIntegerValue("Method", CurrentEntryType) = 1 Or (Opt.GetIntegerValue("Method", CurrentEntryType) = 2 And CType(frmMain.DDLSources.SelectedItem, ModListboxFunctions.strucListbox).Value = -1)) Then
+            If (Opt.GetIntegerValue("Method", CurrentEntryType) = ESourceTitleMethod.eMethodTemplate Or (Opt.GetIntegerValue("Method", CurrentEntryType) = 2 And CType(frmMain.DDLSources.SelectedItem, ModListboxFunctions.strucListbox).Value = -1)) Then
                 SourceTemplateToAdd.SaveSourceTemplateToSource(GL, sourceid)
             End If
             If SourceTemplateToAdd.HasCitationFields Then

@@ -202,7 +202,7 @@ Public Module Lanlevo_Sources_Functions
         Dim ShortTitleTemplate As String = ""
         Dim result As DialogResult
         Dim ShortTitle As Boolean = Opt.GetBooleanValue("ShortTitle", CurrentEntryType)
-        If Opt.GetIntegerValue("Method", CurrentEntryType) = 1 Then
+        If Opt.GetIntegerValue("Method", CurrentEntryType) = ESourceTitleMethod.eMethodTemplate Then
             Template = Opt.GetStringValue("Method1TitleTemplate", CurrentEntryType)
             If ShortTitle Then ShortTitleTemplate = Opt.GetStringValue("Method1ShortTitleTemplate", CurrentEntryType)
         Else
@@ -231,7 +231,7 @@ Public Module Lanlevo_Sources_Functions
             TitleChanged = True
         End If
         If TitleChanged And (NewTitle <> frmMain.CurrentLongTitle Or (ShortTitle And NewShortTitle <> frmMain.CurrentShortTitle)) Then   ' Only amend if categories have changed
-            If (TitleLongWarning Or TitleShortWarning) AndAlso Opt.GetIntegerValue("Method", CurrentEntryType) = 1 Then
+            If (TitleLongWarning Or TitleShortWarning) AndAlso Opt.GetIntegerValue("Method", CurrentEntryType) = ESourceTitleMethod.eMethodTemplate Then
                 result = ASMessageBox("Making this edit will cause the Title to automatically change, losing your manual edits. Click No if you don't want the title to be automatically changed", "Ancestral Sources", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1, Nothing)
                 If result = DialogResult.No Then
                     ' Answering No clears both warning flags. Later calls then take the No branch
@@ -375,7 +375,7 @@ Public Module Lanlevo_Sources_Functions
         ' strings.
         BMDFunctions.UpdateIndividualIDsInText(SourceShortTitle)
         BMDFunctions.UpdateIndividualIDsInText(SourceLongTitle)
-        If Method = 1 Then 'Current edit box values have been set by template, USE_TEMPLATE
+        If Method = ESourceTitleMethod.eMethodTemplate Then 'Current edit box values have been set by template, USE_TEMPLATE
             ' Add title for first time.
             If Not Opt.GetBooleanValue("Method1ReferenceInPublicationInformation", CurrentEntryType) Then sourcereference = ""
             ' The reference is dropped unless Method1ReferenceInPublicationInformation is set for

@@ -62,7 +62,7 @@ Partial Public Class clsBMD
             SaveRepositoryInformation(sourceid, IsTemplatedRepositoryEntered)
 
             'now save the source itself and get the source id
-            If (Opt.GetIntegerValue("Method", CurrentEntryType) = 1 Or (Opt.GetIntegerValue("Method", CurrentEntryType) = 2 And CType(frmMain.DDLSources.SelectedItem, ModListboxFunctions.strucListbox).Value = -1)) Then
+            If (Opt.GetIntegerValue("Method", CurrentEntryType) = ESourceTitleMethod.eMethodTemplate Or (Opt.GetIntegerValue("Method", CurrentEntryType) = 2 And CType(frmMain.DDLSources.SelectedItem, ModListboxFunctions.strucListbox).Value = -1)) Then
                 SourceTemplateToAdd.SaveSourceTemplateToSource(GL, sourceid)
             End If
 
@@ -368,7 +368,7 @@ Partial Public Class clsBMD
 
         ' Source data below the new source is added only under Method 1, and is labelled with
         ' TagName, such as BAPM or CHR.
-        If Opt.GetIntegerValue("Method", CurrentEntryType) = 1 And Opt.GetBooleanValue("Method1AddSourceData", CurrentEntryType) Then
+        If Opt.GetIntegerValue("Method", CurrentEntryType) = ESourceTitleMethod.eMethodTemplate And Opt.GetBooleanValue("Method1AddSourceData", CurrentEntryType) Then
             GL.AddSourceDataBelowNewSource(sourceid, TagName, frmMain.ConEventDate.DateGedcomValue, frmMain.ConPlaceAddress.TxtPlace.Text.Trim)
         End If
 

@@ -290,7 +290,7 @@ Partial Public Class frmMain
 
     Private Sub EnableDisableSourceNote() 'VERIFIED
         'Call procedures that need updating only once
-        If CurrentEntryType = "10" OrElse (Opt.GetIntegerValue("Method", CurrentEntryType) = 1 And Opt.GetBooleanValue("Method1DisplaySourceNote", CurrentEntryType) = True) Then
+        If CurrentEntryType = "10" OrElse (Opt.GetIntegerValue("Method", CurrentEntryType) = ESourceTitleMethod.eMethodTemplate And Opt.GetBooleanValue("Method1DisplaySourceNote", CurrentEntryType) = True) Then
             If SpltSourceTextNote.Panel2.Enabled = False Then
                 SpltSourceTextNote.Panel2.Enabled = True
                 SpltSourceTextNote.Panel2Collapsed = False
@@ -323,7 +323,7 @@ Partial Public Class frmMain
                 blnNeedReference = True
             End If
 
-            If Opt.GetIntegerValue("Method", CurrentEntryType) = 1 Then 'AS3
+            If Opt.GetIntegerValue("Method", CurrentEntryType) = ESourceTitleMethod.eMethodTemplate Then 'AS3
                 If blnNeedReference = False Then
                     If Opt.GetStringValue("Method1TitleTemplate", CurrentEntryType).Contains("{REF}") Then
                         blnNeedReference = True
@@ -471,7 +471,7 @@ Partial Public Class frmMain
             ' Under method 1 an enabled source list counts as out of step, and under any other
             ' method a disabled one does. Either mismatch resets all the title variables and
             ' forces SourceListDisplay(True).
-            If Opt.GetIntegerValue("Method", CurrentEntryType) = 1 Then
+            If Opt.GetIntegerValue("Method", CurrentEntryType) = ESourceTitleMethod.eMethodTemplate Then
                 If DDLSources.Enabled = True Then
                     TxtTitle.Text = ""
                     CurrentLongTitle = ""

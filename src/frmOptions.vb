@@ -118,7 +118,7 @@ Public Class frmOptions
         chkMethod2AddImagesJustMainFact.Checked = Opt.GetBooleanValue("Method2AddImagesJustMainFact", ShownType)
         ' Setting the method raises ValueChanged only when it changes, so the templates are shown
         ' here in any case.
-        conMethod.Value = (Opt.GetIntegerValue("Method", ShownType) = 1)
+        conMethod.Value = (Opt.GetIntegerValue("Method", ShownType) = ESourceTitleMethod.eMethodTemplate)
         DisplayMethodTemplates()
 
         ' The panel is shown before its values are set, so the probate controls have loaded.

@@ -1074,7 +1074,7 @@ Public Module modSourceCensusRoutines
             SaveRepositoryInformation(sourceid, SaveRepository)
             ' The template is written to the source for method 1, or for method 2 when the item
             ' with Value -1 is selected.
-            If (Opt.GetIntegerValue("Method", CurrentEntryType) = 1) Or (Opt.GetIntegerValue("Method", CurrentEntryType) = 2 And CType(frmMain.DDLSources.SelectedItem, ModListboxFunctions.strucListbox).Value = -1) Then
+            If (Opt.GetIntegerValue("Method", CurrentEntryType) = ESourceTitleMethod.eMethodTemplate) Or (Opt.GetIntegerValue("Method", CurrentEntryType) = 2 And CType(frmMain.DDLSources.SelectedItem, ModListboxFunctions.strucListbox).Value = -1) Then
                 SourceTemplateToAdd.SaveSourceTemplateToSource(GL, sourceid)
             End If
             ' SourceTemplate stays Nothing unless the template has citation fields, so citations

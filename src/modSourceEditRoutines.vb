@@ -199,7 +199,7 @@ Module modSourceEditRoutines
 
         ' With Method 1 the images go on the source itself, so the rows cannot be ticked. Any
         ' other Method turns checkboxes on.
-        If MainMethod = 1 Then
+        If MainMethod = ESourceTitleMethod.eMethodTemplate Then
             TheText = TheText & " images are attached to the selected source."
             frmMain.lvwEditCitations.CheckBoxes = False
         Else
@@ -739,7 +739,7 @@ Module modSourceEditRoutines
             Dim CurrObject As clsImages.ImageDetails
             Dim SourceID As strucListbox = DirectCast(frmMain.ddlEditSourceList.SelectedItem, strucListbox)
 
-            If Opt.GetIntegerValue("Method", SourceType) = 1 Then
+            If Opt.GetIntegerValue("Method", SourceType) = ESourceTitleMethod.eMethodTemplate Then
                 'add images to sources
                 GL.AddImageLinksBelowNode(GL.FindNodeByID(SourceID.Value, clsGEDCOMNode.TopLevelNodeTypes.gcSource), ASImages)
                 For LoopCount As Integer = 0 To ASImages.ImageCount - 1
