@@ -751,7 +751,7 @@ Partial Public Class clsBMD
                     CurrentEntryType = "05" Then
             ' Religion is recorded only when ReligionRecordingLocation is 1. The spouse's religion
             ' is recorded only for marriages.
-            If Opt.GetIntegerValue("ReligionRecordingLocation", CurrentEntryType) = 1 Then
+            If Opt.GetIntegerValue("ReligionRecordingLocation", CurrentEntryType) = ESourceReligionLocation.eAsSelected Then
                 If frmMain.ConIndividualMarriageStatus.txtReligion.Text.Trim <> "" Then
                     GL.AddEventNode(IndividualID, True, "RELI", frmMain.ConIndividualMarriageStatus.txtReligion.Text.Trim, PersonCitationAge, "", "", "", "", CLng(frmMain.LabSourceID.Text), WhereInSource,
                                     Assessment, ImageCountMainFact, ASImages, CitationEntryDate, CitationText, Noteid, RTFModeOn, SourceTemplate, "", "", True)

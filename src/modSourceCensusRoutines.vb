@@ -89,7 +89,7 @@ Public Module modSourceCensusRoutines
                     Case EnumCensusColumns.cNationality
                         Return If(Opt.GetIntegerValue("NationalityRecordingLocation", "01") = 1, True, False)
                     Case EnumCensusColumns.cReligion
-                        Return If(Opt.GetIntegerValue("ReligionRecordingLocation", "01") = 1, True, False)
+                        Return If(Opt.GetIntegerValue("ReligionRecordingLocation", "01") = ESourceReligionLocation.eAsSelected, True, False)
                     Case EnumCensusColumns.cPhysicalDescription
                         Return If(Opt.GetIntegerValue("DescriptionRecordingLocation", "01") = 1, True, False)
                 End Select
@@ -1198,7 +1198,7 @@ Public Module modSourceCensusRoutines
                 End If
 
                 value = ReturnCensusColumnValue(CurrentCensus, rownumber, EnumCensusColumns.cReligion)
-                If value <> "***-999" And value <> "" And Opt.GetIntegerValue("ReligionRecordingLocation", "01") = 1 Then
+                If value <> "***-999" And value <> "" And Opt.GetIntegerValue("ReligionRecordingLocation", "01") = ESourceReligionLocation.eAsSelected Then
                     GL.AddEventNode(ind.ID, True, "RELI", value, frmMain.txtcensusdate.Text, "", "", "", "", CLng(frmMain.LabSourceID.Text), WhereInSource, ASAssessment, CensusImageTotal, ASImages, CitationEntryDate, CitationText, Noteid, RTFModeOn, SourceTemplate, "", "", True)
                     ASLog.AddSubEntry(clsLog.EntryTypesEnum.asIndividual, ind.ID.ToString.Trim, clsLog.EntryTypesEnum.asFact, "Religion")
                 End If
