@@ -345,7 +345,7 @@ Public Class clsCensusSettings
       thiscolumnele.AppendChild(xmlele)
 
       ' Omitted when 0. On load, a missing element leaves the column at vAlwaysDisplay.
-      If _column.AutoTextVisibility <> 0 Then
+      If _column.AutoTextVisibility <> EnumAutoTextVisibility.vAlwaysDisplay Then
         xmlele = XMLDoc.CreateElement("AutoTextVisibility")
         xmlele.InnerText = _column.AutoTextVisibility
         thiscolumnele.AppendChild(xmlele)

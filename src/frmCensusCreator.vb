@@ -741,7 +741,7 @@ Public Class frmCensusCreator
             End If
             ' RecordingLocation 0 means the column is not recorded in a local note, so no
             ' caption is needed.
-            labNoteCaption.Visible = .RecordingLocation <> 0
+            labNoteCaption.Visible = .RecordingLocation <> EnumRecordingLocation.cDefault
             txtNoteCaption.Visible = labNoteCaption.Visible
 
             ' This must come after the column type is selected, because selecting the type
@@ -992,7 +992,7 @@ Public Class frmCensusCreator
             ElseIf txtColumnShortTitle.Text.Trim.Length = 0 Then
                 ASMessageBox("You must enter a short title for this column", "Ancestral Sources", MessageBoxButtons.OK, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button1, Nothing)
                 txtColumnShortTitle.Focus()
-            ElseIf CType(DDLRecordingLocation.SelectedItem, strucDDLRecordingLocation).Location <> 0 And Not NoteCaptionSync And txtNoteCaption.Text.Trim = "" Then
+            ElseIf CType(DDLRecordingLocation.SelectedItem, strucDDLRecordingLocation).Location <> EnumRecordingLocation.cDefault And Not NoteCaptionSync And txtNoteCaption.Text.Trim = "" Then
                 ASMessageBox("The note caption can not be blank for this column", "Ancestral Sources", MessageBoxButtons.OK, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button1, Nothing)
                 txtNoteCaption.Focus()
             Else
