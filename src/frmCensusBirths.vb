@@ -128,7 +128,7 @@ Public Class frmCensusBirths
         Dim CensusBirthPlace = Trim(ReturnCensusColumnValue(CurrentCensus, BirthChecks(CurrentIndPos), EnumCensusColumns.cPlaceOfBirth))
         ' For the marker value, the user types the place. CurrentCensusBirthPlace is left blank so
         ' that the save takes the text box contents instead.
-        If CensusBirthPlace = "***-999" Then                                   'do we want a birthplace?
+        If CensusBirthPlace = CensusColumnRogueValue Then                                   'do we want a birthplace?
             ' Puts back a place typed on an earlier visit to this individual.
             If Not chosenind.NewBirthPlace = "" Then txtCensusBirthPlace.Text = chosenind.NewBirthPlace Else txtCensusBirthPlace.Text = ""
             LabCensusBirthPlace.Visible = False
@@ -145,7 +145,7 @@ Public Class frmCensusBirths
         Dim DateNextBirthday As Boolean = False
 
         Dim CensusBirthDate = Trim(ReturnCensusColumnValue(CurrentCensus, BirthChecks(CurrentIndPos), EnumCensusColumns.cBirthDate))
-        If CensusBirthDate <> "" And Not CensusBirthDate = "***-999" Then
+        If CensusBirthDate <> "" And Not CensusBirthDate = CensusColumnRogueValue Then
             ' The age columns are consulted only when the date column is blank or the marker. A
             ' date that cannot be normalised leaves the birth date blank.
             If TryNormaliseToStandardGEDCOMDate(CensusBirthDate, False) Then                                                'if the date is a standardGEDCOMdate or can be normalised into one use it
@@ -157,11 +157,11 @@ Public Class frmCensusBirths
             ' Age columns are tried in the order exact, rounded, then age next birthday. At most
             ' one of the two flags is set, telling ReturnBirthDate how to read the age.
             Dim CensusAge = Trim(ReturnCensusColumnValue(CurrentCensus, BirthChecks(CurrentIndPos), EnumCensusColumns.cAge))  'get the exact age in the age column
-            If CensusAge = "***-999" Or CensusAge = "" Then                                                                 'if the exact age column is not  usable get the rounded age column
+            If CensusAge = CensusColumnRogueValue Or CensusAge = "" Then                                                                 'if the exact age column is not  usable get the rounded age column
                 CensusAge = Trim(ReturnCensusColumnValue(CurrentCensus, BirthChecks(CurrentIndPos), EnumCensusColumns.cAgeRounded))
-                If CensusAge = "***-999" Or CensusAge = "" Then                                                             'if the rounded age column is not usable get the next bday age column
+                If CensusAge = CensusColumnRogueValue Or CensusAge = "" Then                                                             'if the rounded age column is not usable get the next bday age column
                     CensusAge = Trim(ReturnCensusColumnValue(CurrentCensus, BirthChecks(CurrentIndPos), EnumCensusColumns.cAgeNextBirthday))
-                    If CensusAge = "***-999" Or CensusAge = "" Then
+                    If CensusAge = CensusColumnRogueValue Or CensusAge = "" Then
                         CensusAge = ""                                                                                      'age is just assumed to have no usable data
 
                     Else

@@ -233,7 +233,7 @@ Public Module modSourceCensusRoutines
         Dim CensusPlace As String
 
         CensusPlace = Trim(ReturnCensusColumnValue(CurrentCensus, RowNumber, EnumCensusColumns.cPlaceOfBirth))
-        If CensusPlace = "***-999" Or CensusPlace = "" Then
+        If CensusPlace = CensusColumnRogueValue Or CensusPlace = "" Then
             Return False
         Else
             If Opt.GetBooleanValue("BirthEventsAlwaysOffer", "01") = False Then
@@ -261,16 +261,16 @@ Public Module modSourceCensusRoutines
                 Return False
             End If
         End If
-        If ReturnCensusColumnValue(CurrentCensus, RowNumber, EnumCensusColumns.cAge) <> "" AndAlso ReturnCensusColumnValue(CurrentCensus, RowNumber, EnumCensusColumns.cAge) <> "***-999" Then
+        If ReturnCensusColumnValue(CurrentCensus, RowNumber, EnumCensusColumns.cAge) <> "" AndAlso ReturnCensusColumnValue(CurrentCensus, RowNumber, EnumCensusColumns.cAge) <> CensusColumnRogueValue Then
             Return True
         End If
-        If ReturnCensusColumnValue(CurrentCensus, RowNumber, EnumCensusColumns.cAgeRounded) <> "" AndAlso ReturnCensusColumnValue(CurrentCensus, RowNumber, EnumCensusColumns.cAgeRounded) <> "***-999" Then
+        If ReturnCensusColumnValue(CurrentCensus, RowNumber, EnumCensusColumns.cAgeRounded) <> "" AndAlso ReturnCensusColumnValue(CurrentCensus, RowNumber, EnumCensusColumns.cAgeRounded) <> CensusColumnRogueValue Then
             Return True
         End If
-        If ReturnCensusColumnValue(CurrentCensus, RowNumber, EnumCensusColumns.cAgeNextBirthday) <> "" AndAlso ReturnCensusColumnValue(CurrentCensus, RowNumber, EnumCensusColumns.cAgeNextBirthday) <> "***-999" Then
+        If ReturnCensusColumnValue(CurrentCensus, RowNumber, EnumCensusColumns.cAgeNextBirthday) <> "" AndAlso ReturnCensusColumnValue(CurrentCensus, RowNumber, EnumCensusColumns.cAgeNextBirthday) <> CensusColumnRogueValue Then
             Return True
         End If
-        If ReturnCensusColumnValue(CurrentCensus, RowNumber, EnumCensusColumns.cBirthDate) <> "" AndAlso ReturnCensusColumnValue(CurrentCensus, RowNumber, EnumCensusColumns.cBirthDate) <> "***-999" Then
+        If ReturnCensusColumnValue(CurrentCensus, RowNumber, EnumCensusColumns.cBirthDate) <> "" AndAlso ReturnCensusColumnValue(CurrentCensus, RowNumber, EnumCensusColumns.cBirthDate) <> CensusColumnRogueValue Then
             Return True
         End If
         Return False
@@ -995,7 +995,7 @@ Public Module modSourceCensusRoutines
 
         ' "***-999" means the census has no column of the requested type. Callers test for it
         ' separately from an empty cell, which means the column exists but holds nothing.
-        value = "***-999"
+        value = CensusColumnRogueValue
         For index = 0 To currentcensus.Columns.Count - 1
             If currentcensus.Columns(index).Column = columnType Then
                 ' The grid column index equals the index in currentcensus.Columns, because
@@ -1005,7 +1005,7 @@ Public Module modSourceCensusRoutines
                 Exit For
             End If
         Next
-        If value <> "***-999" Then
+        If value <> CensusColumnRogueValue Then
             Select Case columnType
                 Case EnumCensusColumns.cAge, EnumCensusColumns.cAgeRounded, EnumCensusColumns.cAgeNextBirthday
                     value = UCase(value)
@@ -1118,11 +1118,11 @@ Public Module modSourceCensusRoutines
                 End If
 
                 age = ReturnCensusColumnValue(CurrentCensus, rownumber, EnumCensusColumns.cAge)
-                If age = "***-999" Then
+                If age = CensusColumnRogueValue Then
                     age = ReturnCensusColumnValue(CurrentCensus, rownumber, EnumCensusColumns.cAgeRounded)
-                    If age = "***-999" Then
+                    If age = CensusColumnRogueValue Then
                         age = ReturnCensusColumnValue(CurrentCensus, rownumber, EnumCensusColumns.cAgeNextBirthday)
-                        If age = "***-999" Then
+                        If age = CensusColumnRogueValue Then
                             age = ""
                         End If
                     End If
@@ -1164,7 +1164,7 @@ Public Module modSourceCensusRoutines
                 End If
 
                 value = ReturnCensusColumnValue(CurrentCensus, rownumber, EnumCensusColumns.cOccupation)
-                If value <> "" And value <> "***-999" Then
+                If value <> "" And value <> CensusColumnRogueValue Then
                     If Not Opt.IgnoreOccupation(value) Then
                         ' "none" in any case, once trimmed, is saved only when OccupationNone is
                         ' off. Other values are saved unless IgnoreOccupation rejects them.
@@ -1192,19 +1192,19 @@ Public Module modSourceCensusRoutines
                 value = ReturnCensusColumnValue(CurrentCensus, rownumber, EnumCensusColumns.cNationality)
                 ' This is recorded as a fact only when its location option is 1, the same test
                 ' Handled uses for shading.
-                If value <> "***-999" And value <> "" And Opt.GetIntegerValue("NationalityRecordingLocation", "01") = 1 Then
+                If value <> CensusColumnRogueValue And value <> "" And Opt.GetIntegerValue("NationalityRecordingLocation", "01") = 1 Then
                     GL.AddEventNode(ind.ID, True, "NATI", value, frmMain.txtcensusdate.Text, "", "", "", "", CLng(frmMain.LabSourceID.Text), WhereInSource, ASAssessment, CensusImageTotal, ASImages, CitationEntryDate, CitationText, Noteid, RTFModeOn, SourceTemplate, "", "", True)
                     ASLog.AddSubEntry(clsLog.EntryTypesEnum.asIndividual, ind.ID.ToString.Trim, clsLog.EntryTypesEnum.asFact, "Nationality")
                 End If
 
                 value = ReturnCensusColumnValue(CurrentCensus, rownumber, EnumCensusColumns.cReligion)
-                If value <> "***-999" And value <> "" And Opt.GetIntegerValue("ReligionRecordingLocation", "01") = ESourceReligionLocation.eAsSelected Then
+                If value <> CensusColumnRogueValue And value <> "" And Opt.GetIntegerValue("ReligionRecordingLocation", "01") = ESourceReligionLocation.eAsSelected Then
                     GL.AddEventNode(ind.ID, True, "RELI", value, frmMain.txtcensusdate.Text, "", "", "", "", CLng(frmMain.LabSourceID.Text), WhereInSource, ASAssessment, CensusImageTotal, ASImages, CitationEntryDate, CitationText, Noteid, RTFModeOn, SourceTemplate, "", "", True)
                     ASLog.AddSubEntry(clsLog.EntryTypesEnum.asIndividual, ind.ID.ToString.Trim, clsLog.EntryTypesEnum.asFact, "Religion")
                 End If
 
                 value = ReturnCensusColumnValue(CurrentCensus, rownumber, EnumCensusColumns.cPhysicalDescription)
-                If value <> "***-999" And value <> "" And Opt.GetIntegerValue("DescriptionRecordingLocation", "01") = 1 Then
+                If value <> CensusColumnRogueValue And value <> "" And Opt.GetIntegerValue("DescriptionRecordingLocation", "01") = 1 Then
                     GL.AddEventNode(ind.ID, True, "DSCR", value, frmMain.txtcensusdate.Text, "", "", "", "", CLng(frmMain.LabSourceID.Text), WhereInSource, ASAssessment, CensusImageTotal, ASImages, CitationEntryDate, CitationText, Noteid, RTFModeOn, SourceTemplate, "", "", True)
                     ASLog.AddSubEntry(clsLog.EntryTypesEnum.asIndividual, ind.ID.ToString.Trim, clsLog.EntryTypesEnum.asFact, "Description")
                 End If
