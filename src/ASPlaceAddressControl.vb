@@ -85,7 +85,7 @@ Public Class ASPlaceAddressControl
             If SourceTemplateField = False Then
                 ' A source template field gets the raw text with ChrW(7) kept. Otherwise ChrW(7)
                 ' becomes a comma, and tidying is skipped when FULL is True.
-                returnstring = returnstring.Replace(ChrW(7), ",")
+                returnstring = returnstring.Replace(NewLineChar, ",")
                 If FULL = False Then
                     Lanlevo_Sources_Functions.PlaceAddressTidy(returnstring)
                 End If

@@ -300,7 +300,7 @@ Public Module Lanlevo_Sources_Functions
     Public Function GetShortPlaceAddress(ByVal PlaceAddress As String) As String
         Dim FirstCommaPos As Integer = PlaceAddress.IndexOf(",")
         If FirstCommaPos = -1 Then
-            FirstCommaPos = PlaceAddress.IndexOf(CStr(Chr(7)))
+            FirstCommaPos = PlaceAddress.IndexOf(NewLineChar)
             If FirstCommaPos = -1 Then
                 Return PlaceAddress
             End If
@@ -318,11 +318,11 @@ Public Module Lanlevo_Sources_Functions
         Dim FirstCommaPos As Integer = PlaceAddress.IndexOf(",")
         Dim SecondCommaPos As Integer
         If FirstCommaPos = -1 Then
-            FirstCommaPos = PlaceAddress.IndexOf(CStr(Chr(7)))
+            FirstCommaPos = PlaceAddress.IndexOf(NewLineChar)
             If FirstCommaPos = -1 Then
                 Return PlaceAddress
             End If
-            SecondCommaPos = PlaceAddress.IndexOf(CStr(Chr(7)), FirstCommaPos + 1)
+            SecondCommaPos = PlaceAddress.IndexOf(NewLineChar, FirstCommaPos + 1)
             If SecondCommaPos = -1 Then
                 Return PlaceAddress
             Else

@@ -238,7 +238,7 @@ Partial Public Class clsGEDCOMTree
             Dim cnode As clsGEDCOMNode = AddressNode.FirstChild
             Do Until cnode Is Nothing
                 If cnode.keyword.ToUpper = "CONT" Then
-                    AddressText &= ChrW(7) & cnode.value
+                    AddressText &= NewLineChar & cnode.value
                 End If
                 cnode = cnode.NextNode
             Loop

@@ -286,7 +286,7 @@ Partial Public Class clsGEDCOMTree
         Dim NewNode As clsGEDCOMNode
         If NLReplace Then
             ' to use replace it is easiest to use one character not used for any other purpose
-            s = s.Replace(Chr(7), vbCrLf)
+            s = s.Replace(NewLineChar, vbCrLf)
         End If
         Do While Len(s) > 0
             Newline = InStr(s, vbCrLf)
