@@ -410,7 +410,7 @@ Public Class ASPlaceAddressControl
                 ' Without the multiline option, the edit button appears only for a selected
                 ' address containing ChrW(7), the separator that AutoTextAddress turns into
                 ' commas.
-                If CombAddresses.Items.Count > 0 AndAlso CombAddresses.SelectedItem IsNot Nothing AndAlso CombAddresses.SelectedItem.ToString.Contains(ChrW(7)) Then
+                If CombAddresses.Items.Count > 0 AndAlso CombAddresses.SelectedItem IsNot Nothing AndAlso CombAddresses.SelectedItem.ToString.Contains(NewLineChar) Then
                     cmdAddressEditFlatButton.Visible = True
                 End If
             End If
