@@ -655,9 +655,9 @@ Partial Public Class ASRichText
 
         rtfHidden.Rtf = rtfSource.Rtf
         rtfHidden.SelectionStart = rtfSource.SelectionStart
-        rtfHidden.SelectedText = "##xxx#G#xxx##"
+        rtfHidden.SelectedText = TableEditInfo.SpecialMarker
 
-        pos = rtfHidden.Rtf.IndexOf("##xxx#G#xxx##")
+        pos = rtfHidden.Rtf.IndexOf(TableEditInfo.SpecialMarker)
         InTable = False
         While pos > 1
             If rtfHidden.Rtf.Substring(pos, 4) = "\row" AndAlso rtfHidden.Rtf.Substring(pos - 1, 1) <> "\" Then
@@ -680,9 +680,9 @@ Partial Public Class ASRichText
 
         rtfHidden.Rtf = rtfSource.Rtf
         rtfHidden.SelectionStart = rtfSource.SelectionStart
-        rtfHidden.SelectedText = "##xxx#G#xxx##"
+        rtfHidden.SelectedText = TableEditInfo.SpecialMarker
 
-        pos = rtfHidden.Rtf.IndexOf("##xxx#G#xxx##")
+        pos = rtfHidden.Rtf.IndexOf(TableEditInfo.SpecialMarker)
         If pos = -1 Then 'Indicates the end of the document 
             Return True
         End If
