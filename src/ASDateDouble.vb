@@ -141,7 +141,7 @@ Public Class ASDateDouble
         End Get
     End Property
 
-    Private Sub ASDeathDateCause_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub ASDateDouble_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ASDateDouble_Resize(Nothing, Nothing)
     End Sub
 

@@ -1343,7 +1343,7 @@ Public Class ASIndividualNameID
         RaiseEvent ControlGotFocus(Me)
     End Sub
 
-    Private Sub Label1_Click(sender As Object, e As EventArgs) Handles lblGender.Click
+    Private Sub lblGender_Click(sender As Object, e As EventArgs) Handles lblGender.Click
 
     End Sub
 End Class

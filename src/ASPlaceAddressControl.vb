@@ -451,7 +451,7 @@ Public Class ASPlaceAddressControl
     Private Sub cmdAddressEditFlatButton_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdAddressEditFlatButton.GotFocus
         RaiseEvent ControlGotFocus(Me)
     End Sub
-    Private Sub cmdPlacePickertTinyFont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPlacePickerFlatButton.Click
+    Private Sub cmdPlacePicker_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPlacePickerFlatButton.Click
         Dim placepicker As New frmPlacePicker
         Lanlevo_Sources_Functions.ChangeStartUpPositionIfNecessary(placepicker, Me.ParentForm)
         placepicker.Owner = Me.ParentForm

@@ -30,7 +30,7 @@ Public Class ASRoleNote
     End Sub
 
 
-    Private Sub txtCertified_TextChanged(sender As Object, e As EventArgs) Handles txtNote.TextChanged
+    Private Sub txtNote_TextChanged(sender As Object, e As EventArgs) Handles txtNote.TextChanged
         My.Forms.frmMain.AutoUpdateAutoText()
     End Sub
 End Class

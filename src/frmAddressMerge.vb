@@ -246,7 +246,7 @@ Public Class frmAddressMerge
 
     End Sub
 
-    Private Sub frmPlacePicker_MouseClick(sender As Object, e As MouseEventArgs) Handles MyBase.MouseClick
+    Private Sub frmAddressMerge_MouseClick(sender As Object, e As MouseEventArgs) Handles MyBase.MouseClick
     End Sub
 
     Private Sub frmAddressMerge_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
@@ -277,7 +277,7 @@ Public Class frmAddressMerge
         End If
     End Sub
 
-    Private Sub ListBox1_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles lstAddress.MouseDoubleClick
+    Private Sub lstAddress_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles lstAddress.MouseDoubleClick
         ' A double-click on empty space below the items is ignored.
         If lstAddress.IndexFromPoint(e.Location) <> ListBox.NoMatches Then
             cmdAdd_Click(Nothing, Nothing)

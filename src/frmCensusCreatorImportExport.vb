@@ -97,7 +97,7 @@ Public Class frmCensusCreatorImportExport
         End If
 
     End Function
-    Private Sub frmCensusCreatorItems_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmCensusCreatorImportExport_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Call SetColours()
         Call SetFormFont(Me, ASFont, False)

@@ -84,16 +84,16 @@ Public Class frmFlags
             ' Adds flags from the working list whose tag is not already offered, so names saved in
             ' this session appear. Nothing is listed when GL is Nothing.
             For Each Fl In CensusFlagCopy 'The current flag list in case the user has added flags
-                Dim Allreay As Boolean = False
+                Dim AlreadyListed As Boolean = False
                 For Each Itm In CmbFlag.Items
                     ' Every item added to CmbFlag is a clsGEDCOMTree.strucFlags, which is what
                     ' makes this cast hold.
                     If CType(Itm, clsGEDCOMTree.strucFlags).FlagTag = Fl.FlagTag Then
-                        Allreay = True
+                        AlreadyListed = True
                         Exit For
                     End If
                 Next
-                If Allreay = False Then
+                If AlreadyListed = False Then
                     Dim FlInstance As clsGEDCOMTree.strucFlags
                     FlInstance.Flagname = Fl.FlagName
                     FlInstance.FlagTag = Fl.FlagTag

@@ -1,7 +1,7 @@
 Imports AncestralSources
 Public Class frmErrorViewer
 
-    Private Sub frmLogFileViewer_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub frmErrorViewer_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
 
         Opt.SaveFormSize(Me, False, True)
 
@@ -26,7 +26,7 @@ Public Class frmErrorViewer
     End Function
 
 
-    Private Sub frmLogFileViewer_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmErrorViewer_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         SetColours()
 
