@@ -259,7 +259,7 @@ Public Class ASAgeBirthDay
     End Sub
 
     Private Sub txtDOB_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDOB.GotFocus
-        RaiseEvent ControlGotFocus(CType(Me, Object))
+        RaiseEvent ControlGotFocus(Me)
     End Sub
 
     ''' <summary>

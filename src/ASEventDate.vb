@@ -103,6 +103,6 @@ Public Class ASEventDate
     End Function
 
     Private Sub txtEventDate_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtEventDate.GotFocus
-        RaiseEvent ControlGotFocus(CType(Me, Object))
+        RaiseEvent ControlGotFocus(Me)
     End Sub
 End Class

@@ -31,7 +31,7 @@ Public Class frmSourceTemplateEditor
 
   Private Sub Frm_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
     If e.KeyCode = Keys.F1 Then
-      cmdHelp_Click(CType(sender, System.Object), Nothing)
+      cmdHelp_Click(sender, Nothing)
     End If
   End Sub
 
