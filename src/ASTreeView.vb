@@ -285,8 +285,7 @@ Public Class ASTreeView
         'Handle populating when node expand is pressed. Also does children after clicking the 'plus' icon (Expand just until next level populated)
 
         TreChart.BeginUpdate()
-        Dim NextNode As TreeNode = e.Node
-        For Each n As TreeNode In NextNode.Nodes
+        For Each n As TreeNode In e.Node.Nodes
 
             If n.Tag IsNot Nothing Then
                 Dim details As NodeInfo = CType(n.Tag, NodeInfo)

@@ -23,8 +23,7 @@ Friend Class FullRichtextBox
 
     Public Property VScrollPos() As Integer
         Get
-            Dim result As Integer = GetScrollPos(Me.Handle, SB_VERT)
-            Return result
+            Return GetScrollPos(Me.Handle, SB_VERT)
         End Get
         Set(ByVal value As Integer)
             ' SetScrollPos moves only the bar. The posted WM_VSCROLL makes the text follow. wParam

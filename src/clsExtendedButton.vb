@@ -22,8 +22,7 @@ Public Class clsExtendedButton
 
             ' DrawString does not process mnemonics, so the ampersands are removed: "&Save" draws
             ' as "Save", and "&&" loses both characters.
-            Dim strText As String = Me.Text.Replace("&", "")
-            G.DrawString(strText, Me.Font, StringBrush, Me.ClientRectangle, StringFormat)
+            G.DrawString(Me.Text.Replace("&", ""), Me.Font, StringBrush, Me.ClientRectangle, StringFormat)
             StringBrush.Dispose()
             StringFormat.Dispose()
         Else

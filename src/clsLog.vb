@@ -435,8 +435,7 @@ Public Class clsLog
 
         'Creates a string containing the log entry
         Dim ln As String = System.Environment.NewLine
-        Dim result As String = "<Person> <Name>Bob" & Now().ToString & "</Name>" & ln & " <Owner>whatever</Owner>" & ln & " </Person>"
-        Return result
+        Return "<Person> <Name>Bob" & Now().ToString & "</Name>" & ln & " <Owner>whatever</Owner>" & ln & " </Person>"
 
     End Function
 

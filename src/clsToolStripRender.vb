@@ -20,8 +20,7 @@ Friend Class clsToolStripRender
     ''' </summary>
     Protected Overrides Sub OnRenderMenuItemBackground(ByVal e As ToolStripItemRenderEventArgs)
         If e.Item.Selected Then
-            Dim fillColor As Color = System.Drawing.SystemColors.Highlight
-            Using fillBrush As New SolidBrush(fillColor)
+            Using fillBrush As New SolidBrush(System.Drawing.SystemColors.Highlight)
                 e.Graphics.FillRectangle(fillBrush, e.Item.ContentRectangle)
             End Using
         Else

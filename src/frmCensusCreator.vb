@@ -1003,8 +1003,7 @@ Public Class frmCensusCreator
                 strucVariable.FullTitle = TxtColumnTitle.Text
                 strucVariable.ShortTitle = txtColumnShortTitle.Text
                 If strucVariable.Column = EnumCensusColumns.cName Then
-                    Dim f As Integer = ddlFormat.SelectedIndex
-                    strucVariable.Format = f.ToString
+                    strucVariable.Format = ddlFormat.SelectedIndex.ToString
                 Else
                     strucVariable.Format = ""
                 End If

@@ -144,8 +144,7 @@ Public Class frmFlagAssignment
         End If
     End Sub
     Private Function GetChosenSourceType() As String
-        Dim type_text = CType(ddlSourceType.SelectedItem, strucListbox)
-        GetChosenSourceType = type_text.Value.ToString
+        GetChosenSourceType = CType(ddlSourceType.SelectedItem, strucListbox).Value.ToString
         ' Pads a one-digit value to the two-digit key used in the options, e.g. "2" becomes "02".
         If GetChosenSourceType.Length = 1 Then
             GetChosenSourceType = "0" & GetChosenSourceType

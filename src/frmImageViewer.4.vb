@@ -364,9 +364,7 @@ Partial Public Class frmImageViewer
     End Sub
 
     Private Sub CmdSelectFile_Click(sender As Object, e As EventArgs) Handles CmdSelectFile.Click
-        Dim ImageDir As String = GetImagePath()
-
-        OpenFileDialog1.InitialDirectory = ImageDir
+        OpenFileDialog1.InitialDirectory = GetImagePath()
         OpenFileDialog1.FileName = ""
         OpenFileDialog1.Filter = "Image Files|*.bmp;*.gif;*.jpg;*.jpeg;*.pcx;*.tif;*.png;*.tga;*.wmf|Bitmap Files (.bmp)|*.bmp|GIF Files (.gif)|*.gif|JPEG Files (.jpg,.jpeg)|*.jpg;*.jpeg|PCX Files (.pcx)|*.pcx|TIFF Files (.tif)|*.tif|PNG Files (*.png)|*.png|Targa TGA Files (*.tga)|*.tga|Placeable Metafiles (*.wmf)|*.wmf|All Files (*.*)|*.*"
 

@@ -393,8 +393,7 @@ Public Class frmLists
 
     Private Sub PanBottom_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles PanBottom.Resize
         ' Best because anchored doesn't centre
-        Dim l As Integer = CInt((PanBottom.Width - panButton.Width) / 2)
-        panButton.Left = l
+        panButton.Left = CInt((PanBottom.Width - panButton.Width) / 2)
     End Sub
 
     Private Sub cmdSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdSave.Click

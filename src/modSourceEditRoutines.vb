@@ -152,8 +152,7 @@ Module modSourceEditRoutines
         If ThisList.SelectedItem Is Nothing Then Return "-1"
         ' This only works because FillSourceTypeDDL is the only place that fills the list, and it
         ' adds nothing but strucddlSourceType items.
-        Dim ThisItem As strucddlSourceType = DirectCast(ThisList.SelectedItem, strucddlSourceType)
-        Return ThisItem.SourceID
+        Return DirectCast(ThisList.SelectedItem, strucddlSourceType).SourceID
     End Function
 
     ''' <summary>

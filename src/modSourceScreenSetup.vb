@@ -901,8 +901,7 @@ Module modSourceScreenSetup
         r.Offset(1, 1)
       End If
 
-      Dim TabTitle As String = Page.Text
-      TextRenderer.DrawText(g, TabTitle, e.Font, r, Page.ForeColor)
+      TextRenderer.DrawText(g, Page.Text, e.Font, r, Page.ForeColor)
 
       ' The strip is measured from the last tab, so it covers the empty header area past every
       ' tab, whichever tab is being drawn.
