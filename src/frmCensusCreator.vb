@@ -59,7 +59,7 @@ Public Class frmCensusCreator
     Private Sub SetHasChanged(value As Boolean)
         HasChanged = value
         If HasChanged Then
-            'when a change occurs #628
+            'when a change occurs
             '- record the country/year/type text for later display
             CmbCountry.Visible = False
             cmbYear.Visible = False
@@ -227,7 +227,7 @@ Public Class frmCensusCreator
     ''' kept. Selecting it raises SelectedIndexChanged, which rebuilds the year list.
     ''' </summary>
     Private Sub CmbCountry_TextChanged(sender As Object, e As EventArgs) Handles CmbCountry.TextChanged
-        '#726 required a few additional checks before this inferred match category was allowed to take
+        'A few additional checks are needed before this inferred match category is allowed to take
         '      effect - if the more predictive matching being done kicks in - it wins
 
         If CmbCountry.SelectedItem <> CmbCountry.Text Then
@@ -275,7 +275,7 @@ Public Class frmCensusCreator
     End Sub
 
     Private Sub cmbYear_TextChanged(sender As Object, e As EventArgs) Handles cmbYear.TextChanged
-        '#726 required a few additional checks before this inferred match category was allowed to take
+        'A few additional checks are needed before this inferred match category is allowed to take
         '      effect - if the more predictive matching being done kicks in - it wins
         If cmbYear.SelectedValue <> cmbYear.Text Then
 
@@ -1306,7 +1306,7 @@ Public Class frmCensusCreator
     End Sub
 
     Private Sub cmbRecordType_TextChanged(sender As Object, e As EventArgs) Handles cmbRecordType.TextChanged
-        '#726 required a few additional checks before this inferred match category was allowed to take
+        'A few additional checks are needed before this inferred match category is allowed to take
         '      effect - if the more predictive matching being done kicks in - it wins
 
         If cmbRecordType.SelectedItem <> cmbRecordType.Text Then

@@ -174,7 +174,7 @@ Partial Public Class frmMain
                     Bits = ", discarding this current will/probate entry?"
             End Select
 
-            'Fix Bug 78
+            'Also ask when the entry has created new individuals
             If CancelChange = False And NewRecordsToAdd IsNot Nothing Then
                 Dim FoundIndividual As Boolean = False
                 For Each NewRecord In NewRecordsToAdd

@@ -1,7 +1,7 @@
 Imports System.Reflection
 
 ''' <summary>
-''' Tools dialogs reached from the main window's menus (issue 12): Flag Batch Add, Address merge and
+''' Tools dialogs reached from the main window's menus: Flag Batch Add, Address merge and
 ''' Census Source Convert, each run from its menu on a family file of the test's own.
 ''' </summary>
 Public Class ToolsDialogTests

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The tools dialogs of issue 12, each opened from its menu on the real main window and driven
+''' The tools dialogs, each opened from its menu on the real main window and driven
 ''' through its own controls: the autotext template editor, Edit Lists, and the options backup
 ''' (through the routine its menu calls once a file name is chosen).
 ''' </summary>
