@@ -188,13 +188,7 @@ Partial Public Class frmMain
                         ' Only removing the first row triggers a title refresh. Removals elsewhere
                         ' leave the titles as they are.
                         If GrdCensus.CurrentCell.RowIndex = 0 Then blnUpdateTitles = True
-                        If GrdCensus.CurrentCell.RowIndex = CensusKeyPerson And GrdCensus.RowCount > 1 Then
-                            CensusKeyPerson = 0
-                            blnUpdateTitles = True
-                        ElseIf GrdCensus.CurrentCell.RowIndex < CensusKeyPerson Then
-                            CensusKeyPerson -= 1
-                            blnUpdateTitles = True
-                        End If
+                        If KeyPersonFollowsRemovedRow(GrdCensus.CurrentCell.RowIndex) Then blnUpdateTitles = True
                         CensusGridRemoveRow(GrdCensus.CurrentCell.RowIndex)
                         If GrdCensus.RowCount = 0 Then CensusKeyPerson = -1
                         DisplayKeyPersonToolBarButton()
@@ -207,13 +201,7 @@ Partial Public Class frmMain
                 ' Remove the selected rows
                 For Each objRow As DataGridViewRow In collSelectedRows
                     If objRow.Index = 0 Then blnUpdateTitles = True
-                    If objRow.Index = CensusKeyPerson And GrdCensus.RowCount > 1 Then
-                        CensusKeyPerson = 0
-                        blnUpdateTitles = True
-                    ElseIf objRow.Index < CensusKeyPerson Then
-                        CensusKeyPerson -= 1
-                        blnUpdateTitles = True
-                    End If
+                    If KeyPersonFollowsRemovedRow(objRow.Index) Then blnUpdateTitles = True
                     CensusGridRemoveRow(objRow.Index)
                 Next
                 If GrdCensus.RowCount = 0 Then CensusKeyPerson = -1
@@ -224,6 +212,23 @@ Partial Public Class frmMain
             GrdCensusRowSelected = -1
         End If
     End Sub
+
+    ''' <summary>
+    ''' Keeps the key person on the same individual before the grid row RowIndex is removed. If the
+    ''' key person's own row is removed while other rows remain, key person falls back to row 0; a
+    ''' single remaining key person is reset to -1 by the caller once the grid is empty. True when
+    ''' the key person changed, so the titles must be updated.
+    ''' </summary>
+    Private Function KeyPersonFollowsRemovedRow(RowIndex As Integer) As Boolean
+        If RowIndex = CensusKeyPerson And GrdCensus.RowCount > 1 Then
+            CensusKeyPerson = 0
+            Return True
+        ElseIf RowIndex < CensusKeyPerson Then
+            CensusKeyPerson -= 1
+            Return True
+        End If
+        Return False
+    End Function
 
     Private Sub menRemoveSelectedIndividualFromEntry_Click(sender As Object, e As EventArgs) Handles menRemoveSelectedIndividualFromEntry.Click, tsbCensusGridDelete.Click
         ' removes Currentindividual from list
@@ -236,16 +241,7 @@ Partial Public Class frmMain
                 If blnRows IsNot Nothing AndAlso blnRows.Count = 0 Then
                     If blnSelection IsNot Nothing Then
                         If blnSelection.Index = 0 Then BlnUpdateTitles = True
-                        ' If the key person is removed while other rows remain, key person falls
-                        ' back to row 0. A single remaining key person is reset to -1 further down
-                        ' once the grid is empty.
-                        If blnSelection.Index = CensusKeyPerson And GrdCensus.RowCount > 1 Then
-                            CensusKeyPerson = 0
-                            BlnUpdateTitles = True
-                        ElseIf blnSelection.Index < CensusKeyPerson Then
-                            CensusKeyPerson -= 1
-                            BlnUpdateTitles = True
-                        End If
+                        If KeyPersonFollowsRemovedRow(blnSelection.Index) Then BlnUpdateTitles = True
                         CensusGridRemoveRow(blnSelection.Index)
                         DisplayKeyPersonToolBarButton()
 
@@ -255,13 +251,7 @@ Partial Public Class frmMain
                     ' Remove the selected rows
                     For Each Selection As DataGridViewRow In blnRows
                         If Selection.Index = 0 Then BlnUpdateTitles = True
-                        If Selection.Index = CensusKeyPerson And GrdCensus.RowCount > 1 Then
-                            CensusKeyPerson = 0
-                            BlnUpdateTitles = True
-                        ElseIf Selection.Index < CensusKeyPerson Then
-                            CensusKeyPerson -= 1
-                            BlnUpdateTitles = True
-                        End If
+                        If KeyPersonFollowsRemovedRow(Selection.Index) Then BlnUpdateTitles = True
                         CensusGridRemoveRow(Selection.Index)
                         DisplayKeyPersonToolBarButton()
                     Next
