@@ -284,10 +284,8 @@ Partial Public Class clsOptions
             'ListSettings node should either exist or have been created by this point
             'Deal with child nodes
             Dim x As Long
-            Dim ChildList(ListSettings.ChildNodes.Count - 1) As XmlNode
-            For x = 0 To ListSettings.ChildNodes.Count - 1
-                ChildList(CInt(x)) = ListSettings.ChildNodes.Item(CInt(x))
-            Next
+            ' A copy, as the loop removes nodes from ListSettings.
+            Dim ChildList As XmlNode() = ListSettings.ChildNodes.Cast(Of XmlNode)().ToArray()
             For x = 0 To ChildList.Length - 1
                 Dim node As XmlNode = ChildList(CInt(x))
                 If node.Name <> "List" Then
