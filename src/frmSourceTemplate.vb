@@ -211,7 +211,6 @@ Public Class frmSourceTemplate
             oldControl.Dispose()
             If oldFont IsNot Nothing AndAlso oldFont IsNot PafFields.Font AndAlso oldFont IsNot Me.Font Then oldFont.Dispose()
         Loop
-        PafFields.Controls.Clear()
         Dim containsSourceFields As Boolean = False
         Dim containsCitationFields As Boolean = False
 
