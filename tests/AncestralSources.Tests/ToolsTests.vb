@@ -88,7 +88,8 @@ Public Class ToolsTests
         ' The routine BackupASOptions calls once the file name is chosen.
         Assert.Empty(AnswerMessageBoxes(Sub() GetType(clsOptions).GetMethod("SaveSettingsToZIP", Flags).Invoke(Opt, {Backup})))
         Dim Unzipped As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "unzipped")
-        Type.GetType("System.IO.Compression.ZipFile, System.IO.Compression.FileSystem, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089", True).GetMethod("ExtractToDirectory", {GetType(String), GetType(String)}).Invoke(Nothing, {Backup, Unzipped})
+        Dim ZipFile As Type = Type.GetType("System.IO.Compression.ZipFile, System.IO.Compression.FileSystem, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089", True)
+        ZipFile.GetMethod("ExtractToDirectory", {GetType(String), GetType(String)}).Invoke(Nothing, {Backup, Unzipped})
         Dim Xml As String = Path.Combine(Unzipped, "RegSettings.xml")
         Assert.Equal(Environment.MachineName, XDocument.Load(Xml).Root.Element("LocalOptions").Attribute("Computer").Value)
         ' The restore (as frmRecover's OK reads it) accepts it without a message and puts the local
@@ -97,7 +98,6 @@ Public Class ToolsTests
         Assert.Empty(AnswerMessageBoxes(Sub() Opt.SaveOrLoadOptionsXML(False, Xml)))
         Assert.Equal(FileName, Opt.GetStringValue("Default File", "00"))
         ' A backup whose names differ in case is restored by frmRecover too.
-        Dim ZipFile As Type = Type.GetType("System.IO.Compression.ZipFile, System.IO.Compression.FileSystem, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089", True)
         For Each Entry As String In Directory.GetFiles(Unzipped)
             File.Move(Entry, Path.Combine(Unzipped, Path.GetFileName(Entry).ToLower))
         Next
