@@ -524,6 +524,9 @@ Partial Public Class clsBMD
         End If
         'Add All Added Unlinked Records to Saved GEDCOM Tree - No Unlinked Records Should Now Exist
         Dim newaddedrecords As List(Of Long) = CopyUnlinkedRecordsToTree()
+        ' Index of the last record this entry added. The renames below come after it and stay
+        ' when the marriage dialog is cancelled, so the names on the screen still match the tree.
+        Dim NewRecordLastItemOfBMDEntry As Integer = NewRecordsToAdd.Count - 1
         'Add New Individual To Global GEDCOMTree and List box
         frmMain.ConIndividualNameID.NameChangeCreateRecord()
         frmMain.ConFatherNameID.NameChangeCreateRecord() 'add record to GEDCOM tree if new record
@@ -633,6 +636,17 @@ Partial Public Class clsBMD
                     MarriageCitation = True
                 End If
             End If
+        End If
+        ' Cancelling the marriage dialog abandons the entry. The records it already copied to the
+        ' tree are taken out again, so saving it once more does not add them twice.
+        If FamilyFoundButError Then
+            For ItemPos As Integer = NewRecordLastItemOfBMDEntry To NewRecordLastItemBeforeBMDEntry + 1 Step -1
+                DeleteNewRecordToAdd(ItemPos)
+                NewRecordsToAdd.RemoveAt(ItemPos)
+            Next
+            BMDFunctions.ClearIndividualBirthDeathBurialDetails()
+            frmMain.Saving = False
+            Return False
         End If
 
         Return True 'save entry

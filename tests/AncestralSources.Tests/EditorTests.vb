@@ -139,6 +139,22 @@ Public Class EditorTests
             Gedcom = Saved()
             Assert.Matches("0 @I9@ INDI\n1 NAME Mary Ann /Smith/\n2 SOUR @S2@\n1 SEX F\n1 FAMC @F3@\n([123] .*\n)*1 BIRT\n2 DATE 2 SEP 1883\n2 PLAC Leeds, Yorkshire, England\n2 SOUR @S2@\n", Gedcom)
             Assert.Matches("0 @F3@ FAM\n([123] .*\n)*1 CHIL @I9@\n", Gedcom)
+
+            ' A new son of John and Mary with a marriage date other than theirs: Cancel on the
+            ' marriage question writes nothing, and the entry saved again adds him once.
+            AddPerson(Main, 1, "ContextMenuIndividualFather")
+            SetText(Main, "ConIndividualNameID.TxtName", "George /Smith/")
+            CType(Member(Main, "ConIndividualNameID.ddlGender"), ComboBox).SelectedIndex = 1
+            EnterEvent(Main, "4 Jul 1852", "Leeds, Yorkshire, England")
+            SetText(Main, "conMarriageDate.txtEventDate", "1846")
+            Answering(Of frmMarriageExisting)(Sub(Dialog) Click(Dialog, "cmdCancel"), Sub() Save(Main, DialogResult.Yes))
+            Assert.Equal(Gedcom, Saved())
+            SetText(Main, "conMarriageDate.txtEventDate", "")
+            Save(Main, DialogResult.Yes)
+            Gedcom = Saved()
+            Assert.Matches("0 @I10@ INDI\n1 NAME George /Smith/\n2 SOUR @S3@\n1 SEX M\n1 FAMC @F1@\n", Gedcom)
+            Assert.Matches("0 @F1@ FAM\n([123] .*\n)*1 CHIL @I10@\n", Gedcom)
+            Assert.DoesNotContain("@I11@", Gedcom)
         Finally
             CloseMainWindow()
         End Try
