@@ -145,8 +145,8 @@ Partial Public Class clsBMD
                 If value = Windows.Forms.DialogResult.Cancel Or result.ButtonPressed = 0 Then
                     Return False
                 End If
-                ' Once WitnessCheckFH6 is stored as False, this whole block is skipped on later
-                ' saves, so witness roles are then written without being converted.
+                ' Once WitnessCheckFH6 is stored as False, later saves skip the question and apply
+                ' the stored WitnessConvertFH6 choice below.
                 If Not result.CheckBoxTicked Then
                     ' We only need to store the data if the tick box has been disabled
                     Opt.SetBooleanValue("WitnessCheckFH6", False, "00", True, True)
@@ -159,6 +159,9 @@ Partial Public Class clsBMD
                 If result.ButtonPressed = 1 Then
                     WitnessRoleReplace()
                 End If
+            ElseIf Opt.GetBooleanValue("WitnessConvertFH6", "00") Then
+                ' The question is switched off and Replace was the choice stored with it.
+                WitnessRoleReplace()
             End If
         End If
 

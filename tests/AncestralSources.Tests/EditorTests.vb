@@ -211,6 +211,22 @@ Public Class EditorTests
             Save(Main)
             Assert.Matches("0 @I4@ INDI\n([123] .*\n)*1 ASSO @I7@\n2 RELA Godson\n", Saved())
             Assert.Matches("0 @I7@ INDI\n([123] .*\n)*1 ASSO @I4@\n2 RELA Godfather\n", Saved())
+
+            ' Godparents are witness roles, which this file (not from version 6 on) cannot hold:
+            ' Replace with 'always ask' unticked makes them notes, on the later saves too.
+            For Each Child As Long In {8, 6}
+                AddPerson(Main, Child, "ContextMenuIndividualIndividual")
+                EnterEvent(Main, "1 Jun 1856", "Wakefield, Yorkshire, England")
+                CType(Member(Main, "TabMainDetails"), TabControl).SelectedTab = Member(Main, "TabReference")
+                Types.SelectedItem = Types.Items.Cast(Of strucListbox).First(Function(I) I.Data = "Godparent")
+                AddPerson(Main, 1)
+                Click(Linked, "cmdSave")
+                WithDialog(Of frmMessageBoxGeneric)(Sub() Save(Main), Sub(Dialog)
+                                                                         CType(Member(Dialog, "ChkAgree"), CheckBox).Checked = False
+                                                                         Click(Dialog, "cmd1")
+                                                                     End Sub)
+                Assert.Matches($"0 @I{Child}@ INDI\n([123] .*\n)*1 BAPM\n2 DATE 1 JUN 1856\n2 PLAC Wakefield, Yorkshire, England\n2 SOUR @S\d@\n2 NOTE Godparent: John Smith\n", Saved())
+            Next
         Finally
             CloseMainWindow()
         End Try
