@@ -634,6 +634,8 @@ Partial Public Class clsBMD
                 Else
                     ' The details match the existing marriage, so only a citation is added.
                     MarriageCitation = True
+                    MarriageRecord = True
+                    MarriageFamilyIDStr = FamilyId.ToString
                 End If
             End If
         End If

@@ -141,7 +141,8 @@ Public Class EditorTests
             Assert.Matches("0 @F3@ FAM\n([123] .*\n)*1 CHIL @I9@\n", Gedcom)
 
             ' A new son of John and Mary with a marriage date other than theirs: Cancel on the
-            ' marriage question writes nothing, and the entry saved again adds him once.
+            ' marriage question writes nothing, and the entry saved again with their date adds him
+            ' once and cites their marriage.
             AddPerson(Main, 1, "ContextMenuIndividualFather")
             SetText(Main, "ConIndividualNameID.TxtName", "George /Smith/")
             CType(Member(Main, "ConIndividualNameID.ddlGender"), ComboBox).SelectedIndex = 1
@@ -149,11 +150,11 @@ Public Class EditorTests
             SetText(Main, "conMarriageDate.txtEventDate", "1846")
             Answering(Of frmMarriageExisting)(Sub(Dialog) Click(Dialog, "cmdCancel"), Sub() Save(Main, DialogResult.Yes))
             Assert.Equal(Gedcom, Saved())
-            SetText(Main, "conMarriageDate.txtEventDate", "")
+            SetText(Main, "conMarriageDate.txtEventDate", "1845")
             Save(Main, DialogResult.Yes)
             Gedcom = Saved()
             Assert.Matches("0 @I10@ INDI\n1 NAME George /Smith/\n2 SOUR @S3@\n1 SEX M\n1 FAMC @F1@\n", Gedcom)
-            Assert.Matches("0 @F1@ FAM\n([123] .*\n)*1 CHIL @I10@\n", Gedcom)
+            Assert.Matches("0 @F1@ FAM\n([123] .*\n)*1 MARR\n2 DATE 1845\n2 SOUR @S3@\n([123] .*\n)*1 CHIL @I10@\n", Gedcom)
             Assert.DoesNotContain("@I11@", Gedcom)
         Finally
             CloseMainWindow()
