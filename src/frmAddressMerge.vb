@@ -385,10 +385,11 @@ Public Class frmAddressMerge
 
     Private Sub frmAddressMerge_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         ' Closing with merges that have not been saved asks first. Yes restores every recorded
-        ' value and clears the log. No keeps the dialog open.
+        ' value, newest first so a node merged twice gets its original value back, and clears the
+        ' log. No keeps the dialog open.
         If Not Saved AndAlso UndoList.Count > 0 Then
             If ASMessageBox("There are unsaved changes. Are you sure you want to leave this screen without saving them?", "A.S. - Confirm cancellation", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2, Nothing) = DialogResult.Yes Then
-                For Each UndoItem In UndoList
+                For Each UndoItem In Enumerable.Reverse(UndoList)
                     UndoItem.GEDCOMNode.value = UndoItem.Value
                 Next
                 ASLog.Clear()

@@ -75,6 +75,21 @@ Public Class ToolsDialogTests
         Dim Lines As String() = File.ReadAllLines(FileName)
         Assert.Equal(2, Lines.Count(Function(L) L = "2 ADDR High Street"))
         Assert.DoesNotContain("2 ADDR High St", Lines)
+        ' Merged twice (to Main St, then to Market St) and left without saving: Yes puts back the
+        ' addresses they had before.
+        Dim Again As New frmAddressMerge
+        Again.Show()
+        Dim Halifax As clsGEDCOMTree.GEDCOMPlaces = GL.places.Values.Cast(Of clsGEDCOMTree.GEDCOMPlaces).Single(Function(P) P.place = "Halifax, Yorkshire, England")
+        CType(Member(Again, "lstPlace"), ListBox).SelectedItem = Halifax
+        For Each Target As String In {"Main St", "Market St"}
+            CType(Member(Again, "lstAddress"), ListBox).SelectedIndex = 0
+            CType(Member(Again, "cmdAdd"), Button).PerformClick()
+            CType(Member(Again, "txtMergeAddress"), TextBox).Text = Target
+            AnswerMessageBoxes(Sub() CType(Member(Again, "cmdMerge"), Button).PerformClick())
+        Next
+        Assert.Equal({"Market St", "Market St"}, Halifax.addressnodes.Select(Function(N) N.value).ToArray)
+        Assert.Contains("There are unsaved changes. Are you sure you want to leave this screen without saving them?", AnswerMessageBoxes(Sub() Again.Close(), DialogResult.Yes))
+        Assert.Equal({"High Street", "High Street"}, Halifax.addressnodes.Select(Function(N) N.value).ToArray)
         CloseMainWindow(Main)
     End Sub
 
