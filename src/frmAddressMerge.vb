@@ -226,6 +226,9 @@ Public Class frmAddressMerge
                 ASLog.SaveToXML()
                 ASLog.Clear()
             End If
+        Else
+            ' BackupFile has shown why. Nothing was written, so the dialog stays open.
+            Return False
         End If
 
         Return True

@@ -90,6 +90,23 @@ Public Class ToolsDialogTests
         Assert.Equal({"Market St", "Market St"}, Halifax.addressnodes.Select(Function(N) N.value).ToArray)
         Assert.Contains("There are unsaved changes. Are you sure you want to leave this screen without saving them?", AnswerMessageBoxes(Sub() Again.Close(), DialogResult.Yes))
         Assert.Equal({"High Street", "High Street"}, Halifax.addressnodes.Select(Function(N) N.value).ToArray)
+        ' A backup that fails (its folder is a file here) keeps the dialog open with the merge not
+        ' written; Save writes it once the backup works.
+        Opt.SetStringValue("Backup Folder", FileName)
+        Dim Unsaved As New frmAddressMerge
+        Unsaved.Show()
+        CType(Member(Unsaved, "lstPlace"), ListBox).SelectedItem = Halifax
+        CType(Member(Unsaved, "lstAddress"), ListBox).SelectedIndex = 0
+        CType(Member(Unsaved, "cmdAdd"), Button).PerformClick()
+        CType(Member(Unsaved, "txtMergeAddress"), TextBox).Text = "Main St"
+        AnswerMessageBoxes(Sub() CType(Member(Unsaved, "cmdMerge"), Button).PerformClick())
+        Assert.Contains("An error occurred creating the backup file.", String.Join("", AnswerMessageBoxes(Sub() CType(Member(Unsaved, "cmdOK"), Button).PerformClick(), DialogResult.Cancel)))
+        Assert.True(Unsaved.Visible)
+        Assert.Equal(2, File.ReadAllLines(FileName).Count(Function(L) L = "2 ADDR High Street"))
+        ' A folder of its own: the first save's backup may have this second's name.
+        Opt.SetStringValue("Backup Folder", Path.GetDirectoryName(FileName))
+        AnswerMessageBoxes(Sub() CType(Member(Unsaved, "cmdOK"), Button).PerformClick())
+        Assert.Equal(2, File.ReadAllLines(FileName).Count(Function(L) L = "2 ADDR Main St"))
         CloseMainWindow(Main)
     End Sub
 
