@@ -103,6 +103,8 @@ Public Class frmAddressMerge
         lblPlaceCount.Left = lstPlace.Left + (lstPlace.Width - lblPlaceCount.Width)
 
         lstAddress.Items.Clear()
+        ' The rebuilt list has no place selected, so the merge list of the old place goes too.
+        Call ClearMerge()
         ' PrevPlace is reset before txtAddress is cleared. The resulting TextChanged refresh then
         ' gets Nothing and leaves the address list empty.
         PrevPlace = Nothing

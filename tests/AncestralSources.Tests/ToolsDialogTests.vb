@@ -107,6 +107,19 @@ Public Class ToolsDialogTests
         Opt.SetStringValue("Backup Folder", Path.GetDirectoryName(FileName))
         AnswerMessageBoxes(Sub() CType(Member(Unsaved, "cmdOK"), Button).PerformClick())
         Assert.Equal(2, File.ReadAllLines(FileName).Count(Function(L) L = "2 ADDR Main St"))
+        ' Editing the place filter loses the place selection, and Merge with it.
+        RunMenu(Of frmAddressMerge)(Main, "menAddressMerge_Click",
+            Sub(Dialog)
+                Dim Places As ListBox = Member(Dialog, "lstPlace")
+                Places.SelectedItem = Places.Items.Cast(Of clsGEDCOMTree.GEDCOMPlaces).Single(Function(P) P.place = "Halifax, Yorkshire, England")
+                CType(Member(Dialog, "lstAddress"), ListBox).SelectedIndex = 0
+                CType(Member(Dialog, "cmdAdd"), Button).PerformClick()
+                CType(Member(Dialog, "txtMergeAddress"), TextBox).Text = "Market St"
+                Assert.True(CType(Member(Dialog, "cmdMerge"), Button).Enabled)
+                CType(Member(Dialog, "txtPlace"), TextBox).Text = "Hal"
+                Assert.Null(Places.SelectedItem)
+                Assert.False(CType(Member(Dialog, "cmdMerge"), Button).Enabled)
+            End Sub)
         CloseMainWindow(Main)
     End Sub
 
