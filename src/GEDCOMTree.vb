@@ -414,7 +414,7 @@ Partial Public Class clsGEDCOMTree
     ''' <remarks></remarks>
     Public Function WriteFile(ByVal filepath As String, ByVal ParentForm As System.Windows.Forms.Form) As Boolean
         ' Overwrites filepath. Progress is shown only when ParentForm is frmMain.
-        Dim F As StreamWriter
+        Dim F As StreamWriter = Nothing
 
 ' A retry starts again from the first node and recreates the file, so no part of a failed attempt
 ' stays in the file.
@@ -461,6 +461,12 @@ RetrySave:
             Return True
 
         Catch ex As Exception
+            ' The file is released before the prompt, so that a retry or a later save can open it
+            ' again. Closing may fail again on what could not be written, but closes the file.
+            Try
+                If F IsNot Nothing Then F.Dispose()
+            Catch
+            End Try
 
             Dim res As DialogResult = Lanlevo_Sources_Functions.ASMessageBox("An error occurred saving the file " + filepath + ". Error: " + ex.Message, _
                                                           "Ancestral Sources", MessageBoxButtons.RetryCancel, MessageBoxIcon.Error, _

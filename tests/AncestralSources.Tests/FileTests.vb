@@ -54,6 +54,33 @@ Public Class FileTests
             Dim Expected() As Byte = Kind.Item3.GetPreamble.Concat(Kind.Item3.GetBytes(String.Join(vbCrLf, Lines.Where(Function(L) L <> "")) & vbCrLf)).ToArray
             Assert.Equal(Expected, File.ReadAllBytes(FileName))
         Next
+
+        ' A save that stops partway on an error (here a letter the ANSI file can't hold, in a name
+        ' before a long place) and is answered Retry once the name is put right writes the whole
+        ' file on the retry. The same error answered Cancel leaves the file free for the next save.
+        Dim Ansi As Encoding = Encoding.GetEncoding(1252, EncoderFallback.ExceptionFallback, DecoderFallback.ExceptionFallback)
+        GetType(clsGEDCOMTree).GetField("Fileencoding", Flags).SetValue(GL, Ansi)
+        Dim Name As clsGEDCOMNode = GL.Cast(Of clsGEDCOMNode).First(Function(N) N.keyword = "NAME")
+        Name.value = "Józef /Łukasiewicz/"
+        Dim Place As String = String.Join(", ", Enumerable.Repeat("Zürich", 300))
+        GL.Cast(Of clsGEDCOMNode).First(Function(N) N.keyword = "PLAC").value = Place
+        Dim Answers As New List(Of DialogResult)
+        Using Ticker As New Timer With {.Interval = 100}
+            AddHandler Ticker.Tick, Sub()
+                                        For Each Box As Form In Application.OpenForms.Cast(Of Form).Where(Function(Shown) Shown.GetType.Name = "MessageBoxForm" AndAlso Shown.Visible).ToList
+                                            Name.value = "José /Müller/"
+                                            Box.DialogResult = If(Answers.Count = 0, DialogResult.Retry, DialogResult.Cancel)
+                                            Answers.Add(Box.DialogResult)
+                                        Next
+                                    End Sub
+            Ticker.Start()
+            Assert.True(GL.WriteFile(CurrentGEDCOMFilePath, F))
+            Name.value = "Józef /Łukasiewicz/"
+            Assert.False(GL.WriteFile(CurrentGEDCOMFilePath, F))
+            Assert.True(GL.WriteFile(CurrentGEDCOMFilePath, F))
+        End Using
+        Assert.Equal(New DialogResult() {DialogResult.Retry, DialogResult.Cancel}, Answers.ToArray)
+        Assert.Equal(Ansi.GetBytes(String.Join(vbCrLf, GedcomLines("ANSI").Where(Function(L) L <> "").Select(Function(L) If(L = "2 PLAC Zürich", "2 PLAC " & Place, L))) & vbCrLf), File.ReadAllBytes(CurrentGEDCOMFilePath))
         CloseMainWindow(F)
     End Sub
 
