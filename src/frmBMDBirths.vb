@@ -154,10 +154,10 @@ Public Class frmBMDBirths
 
     ''' <summary>
     ''' Removes unused rows and closes the gaps. Age and cause rows stay only on death pages for
-    ''' "05" or probate/MI, and the Additional row only when the mode allows multiple facts. At
-    ''' designer size the age/cause block is 198 - 156 = 42 pixels, the options from chkAge down are
-    ''' 166 - 126 = 40, and the Additional row is 65 - 43 = 22. When all three go, PanMain shrinks
-    ''' and the buttons move up by 104.
+    ''' "05" or probate/MI and on probate/MI burial pages, and the Additional row only when the
+    ''' mode allows multiple facts. At designer size the age/cause block is 198 - 156 = 42
+    ''' pixels, the options from chkAge down are 166 - 126 = 40, and the Additional row is
+    ''' 65 - 43 = 22. When all three go, PanMain shrinks and the buttons move up by 104.
     ''' </summary>
     Private Sub SetSizeAndPosition()
         'Store the difference between the height property and clientsize height as thats
@@ -166,7 +166,7 @@ Public Class frmBMDBirths
 
         Dim heightdiff As Long
         Dim agediff As Long
-        If BirthMode = Modetypes.Death And (CurrentEntryType = "05" Or MIProbateMode) Then
+        If (BirthMode = Modetypes.Death And (CurrentEntryType = "05" Or MIProbateMode)) Or (BirthMode = Modetypes.Burial And MIProbateMode) Then
             heightdiff = 0
             agediff = 0
         Else

@@ -38,9 +38,11 @@ Public Class ProbateMITests
     ''' <summary>
     ''' Saves with the toolbar button. Message boxes are answered OK, and each death or burial page
     ''' is passed through with its suggested choices by Next and Finish; Choices gets the wording of
-    ''' each person's create or update choice. Returns the messages.
+    ''' each person's create or update choice, and Ages the suggested age of each person whose age
+    ''' box is ticked, or "hidden" where the box or the age lies outside its panel. Returns the
+    ''' messages.
     ''' </summary>
-    Private Shared Function Save(Main As frmMain, Optional Choices As List(Of String) = Nothing) As List(Of String)
+    Private Shared Function Save(Main As frmMain, Optional Choices As List(Of String) = Nothing, Optional Ages As List(Of String) = Nothing) As List(Of String)
         Dim Answered As New List(Of Form)
         Using Ticker As New Timer With {.Interval = 200}
             AddHandler Ticker.Tick, Sub()
@@ -49,6 +51,8 @@ Public Class ProbateMITests
                                                 Answered.Add(Page)
                                                 For Person As Integer = 1 To 5
                                                     If Choices IsNot Nothing Then Choices.Add(CType(Member(Page, "radNewUpdate"), RadioButton).Text)
+                                                    Dim Age As Control = Member(Page, "LabDisplayDeathAge"), AgeBox As CheckBox = Member(Page, "chkAge")
+                                                    If Ages IsNot Nothing AndAlso AgeBox.Checked Then Ages.Add(If({Age, AgeBox}.All(Function(Row) Row.Parent.ClientRectangle.Contains(Row.Bounds)), Age.Text, "hidden"))
                                                     If Not CType(Member(Page, "cmdNext"), Button).Enabled Then Exit For
                                                     Click(Page, "cmdNext")
                                                 Next
@@ -133,11 +137,13 @@ Public Class ProbateMITests
             Click(Main, "CmdAutoText")
             Assert.Contains("St Mary, Preston", Main.GetSourceText)
 
-            Dim Choices As New List(Of String)
-            Save(Main, Choices)
+            Dim Choices As New List(Of String), Ages As New List(Of String)
+            Save(Main, Choices, Ages)
             ' Neither has a death or burial yet: each page offers to create the fact.
             Assert.Equal({"Create death fact with the following suggested data:", "Create death fact with the following suggested data:",
                           "Create burial fact with the following suggested data:", "Create cremation fact with the following suggested data:"}, Choices.ToArray)
+            ' The burial page shows the age it suggests and ticks, as the death page does.
+            Assert.Equal({"69", "69"}, Ages.ToArray)
             Dim Gedcom As String = Saved()
             Assert.Matches("0 @S1@ SOUR\n1 TITL Monumental Inscription St Mary, Preston.*\n1 _TYPE Monumental Inscription\n1 TEXT ", Gedcom)
             Assert.Matches("0 @I1@ INDI\n(1 .*\n|2 .*\n)*1 DEAT\n2 DATE 3 JAN 1860\n2 PLAC St Mary, Preston\n2 AGE 69y\n2 SOUR @S1@\n", Gedcom)
