@@ -261,6 +261,19 @@ Public Class SourcePartsTests
             Dim Gedcom As String = Saved()
             Assert.Contains("1 _SRCT @T1@" & vbLf & "1 _FIELD DT-YEAR" & vbLf & "2 DATE 1911" & vbLf & "1 _FIELD PL-PLACE" & vbLf & "2 PLAC Leeds, Yorkshire, England" & vbLf, Gedcom)
             Assert.Contains("2 SOUR @S2@" & vbLf & "3 _FIELD TX-PIECE" & vbLf & "4 TEXT RG14/27123" & vbLf & "3 _FIELD NM-HEAD_OF_HOUSEHOLD" & vbLf & "4 NAME John /Smith/" & vbLf, Gedcom)
+
+            ' In the editor of the template, each function of the Functions menu goes in at the caret
+            ' of the field last left.
+            RunMenu(Of frmSourceTemplateEditor)(Main, "menSourceTemplateEditor_Click",
+                Sub(Editor)
+                    Dim Piece As TextBox = Member(CType(Member(Editor, "PafFields"), Panel).Controls.OfType(Of ASSourceTemplateField).First(Function(Field) Field.Code = "PIECE"), "txtFieldValue")
+                    Piece.Text = ""
+                    GetType(Control).GetMethod("OnLostFocus", Flags).Invoke(Piece, {EventArgs.Empty})
+                    For Each Item As String In {"mnuFunctionMin", "mnuFunctionMax", "mnuFunctionSet", "mnuFunctionGet", "mnuFunctionLoopRecords", "mnuFunctionCommaindex"}
+                        Click(Editor, Item)
+                    Next
+                    Assert.Equal("=MIN[%]=MAX[%]=SET[%]=GET[]=LOOP[%%%]=COMMAINDEX[%]", Piece.Text)
+                End Sub)
         Finally
             CloseMainWindow(Main)
         End Try
