@@ -75,17 +75,21 @@ Public Class ToolsDialogTests
         Dim Lines As String() = File.ReadAllLines(FileName)
         Assert.Equal(2, Lines.Count(Function(L) L = "2 ADDR High Street"))
         Assert.DoesNotContain("2 ADDR High St", Lines)
+        ' The first address of Halifax goes on the merge list of Dialog, to be merged to Target.
+        Dim Halifax As clsGEDCOMTree.GEDCOMPlaces = GL.places.Values.Cast(Of clsGEDCOMTree.GEDCOMPlaces).Single(Function(P) P.place = "Halifax, Yorkshire, England")
+        Dim ChooseForMerge = Sub(Dialog As frmAddressMerge, Target As String)
+                                 CType(Member(Dialog, "lstPlace"), ListBox).SelectedItem = Halifax
+                                 CType(Member(Dialog, "lstAddress"), ListBox).SelectedIndex = 0
+                                 Click(Dialog, "cmdAdd")
+                                 SetText(Dialog, "txtMergeAddress", Target)
+                             End Sub
         ' Merged twice (to Main St, then to Market St) and left without saving: Yes puts back the
         ' addresses they had before.
         Dim Again As New frmAddressMerge
         Again.Show()
-        Dim Halifax As clsGEDCOMTree.GEDCOMPlaces = GL.places.Values.Cast(Of clsGEDCOMTree.GEDCOMPlaces).Single(Function(P) P.place = "Halifax, Yorkshire, England")
-        CType(Member(Again, "lstPlace"), ListBox).SelectedItem = Halifax
         For Each Target As String In {"Main St", "Market St"}
-            CType(Member(Again, "lstAddress"), ListBox).SelectedIndex = 0
-            CType(Member(Again, "cmdAdd"), Button).PerformClick()
-            CType(Member(Again, "txtMergeAddress"), TextBox).Text = Target
-            AnswerMessageBoxes(Sub() CType(Member(Again, "cmdMerge"), Button).PerformClick())
+            ChooseForMerge(Again, Target)
+            AnswerMessageBoxes(Sub() Click(Again, "cmdMerge"))
         Next
         Assert.Equal({"Market St", "Market St"}, Halifax.addressnodes.Select(Function(N) N.value).ToArray)
         Assert.Contains("There are unsaved changes. Are you sure you want to leave this screen without saving them?", AnswerMessageBoxes(Sub() Again.Close(), DialogResult.Yes))
@@ -95,29 +99,22 @@ Public Class ToolsDialogTests
         Opt.SetStringValue("Backup Folder", FileName)
         Dim Unsaved As New frmAddressMerge
         Unsaved.Show()
-        CType(Member(Unsaved, "lstPlace"), ListBox).SelectedItem = Halifax
-        CType(Member(Unsaved, "lstAddress"), ListBox).SelectedIndex = 0
-        CType(Member(Unsaved, "cmdAdd"), Button).PerformClick()
-        CType(Member(Unsaved, "txtMergeAddress"), TextBox).Text = "Main St"
-        AnswerMessageBoxes(Sub() CType(Member(Unsaved, "cmdMerge"), Button).PerformClick())
-        Assert.Contains("An error occurred creating the backup file.", String.Join("", AnswerMessageBoxes(Sub() CType(Member(Unsaved, "cmdOK"), Button).PerformClick(), DialogResult.Cancel)))
+        ChooseForMerge(Unsaved, "Main St")
+        AnswerMessageBoxes(Sub() Click(Unsaved, "cmdMerge"))
+        Assert.Contains("An error occurred creating the backup file.", String.Join("", AnswerMessageBoxes(Sub() Click(Unsaved, "cmdOK"), DialogResult.Cancel)))
         Assert.True(Unsaved.Visible)
         Assert.Equal(2, File.ReadAllLines(FileName).Count(Function(L) L = "2 ADDR High Street"))
         ' A folder of its own: the first save's backup may have this second's name.
         Opt.SetStringValue("Backup Folder", Path.GetDirectoryName(FileName))
-        AnswerMessageBoxes(Sub() CType(Member(Unsaved, "cmdOK"), Button).PerformClick())
+        AnswerMessageBoxes(Sub() Click(Unsaved, "cmdOK"))
         Assert.Equal(2, File.ReadAllLines(FileName).Count(Function(L) L = "2 ADDR Main St"))
         ' Editing the place filter loses the place selection, and Merge with it.
         RunMenu(Of frmAddressMerge)(Main, "menAddressMerge_Click",
             Sub(Dialog)
-                Dim Places As ListBox = Member(Dialog, "lstPlace")
-                Places.SelectedItem = Places.Items.Cast(Of clsGEDCOMTree.GEDCOMPlaces).Single(Function(P) P.place = "Halifax, Yorkshire, England")
-                CType(Member(Dialog, "lstAddress"), ListBox).SelectedIndex = 0
-                CType(Member(Dialog, "cmdAdd"), Button).PerformClick()
-                CType(Member(Dialog, "txtMergeAddress"), TextBox).Text = "Market St"
+                ChooseForMerge(Dialog, "Market St")
                 Assert.True(CType(Member(Dialog, "cmdMerge"), Button).Enabled)
-                CType(Member(Dialog, "txtPlace"), TextBox).Text = "Hal"
-                Assert.Null(Places.SelectedItem)
+                SetText(Dialog, "txtPlace", "Hal")
+                Assert.Null(CType(Member(Dialog, "lstPlace"), ListBox).SelectedItem)
                 Assert.False(CType(Member(Dialog, "cmdMerge"), Button).Enabled)
             End Sub)
         CloseMainWindow(Main)
